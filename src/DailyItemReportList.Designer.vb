@@ -1,0 +1,279 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class DailyItemReportList
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Panel1 = New Insiders.Windows.Forms.Panel()
+        Me.Button4 = New Insiders.Windows.Forms.Button()
+        Me.Button3 = New Insiders.Windows.Forms.Button()
+        Me.Button2 = New Insiders.Windows.Forms.Button()
+        Me.Button1 = New Insiders.Windows.Forms.Button()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.ButtonPeriod0 = New Insiders.Windows.Forms.Button()
+        Me.ButtonPeriod1 = New Insiders.Windows.Forms.Button()
+        Me.ButtonPeriod3 = New Insiders.Windows.Forms.Button()
+        Me.ButtonPeriod2 = New Insiders.Windows.Forms.Button()
+        Me.ButtonTo = New Insiders.Windows.Forms.Button()
+        Me.ButtonFrom = New Insiders.Windows.Forms.Button()
+        Me.DataGridViewQty = New System.Windows.Forms.DataGridView()
+        Me.Panel5 = New Insiders.Windows.Forms.Panel()
+        Me.Button204 = New Insiders.Windows.Forms.Button()
+        Me.DataGridViewQtyTotal = New System.Windows.Forms.DataGridView()
+        Me.DataGridViewAmt = New System.Windows.Forms.DataGridView()
+        Me.DataGridViewAmtTotal = New System.Windows.Forms.DataGridView()
+        Me.Panel1.SuspendLayout()
+        CType(Me.DataGridViewQty, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel5.SuspendLayout()
+        CType(Me.DataGridViewQtyTotal, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DataGridViewAmt, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DataGridViewAmtTotal, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'Panel1
+        '
+        Me.Panel1.Angle = 10
+        Me.Panel1.Controls.Add(Me.Button4)
+        Me.Panel1.Controls.Add(Me.Button3)
+        Me.Panel1.Controls.Add(Me.Button2)
+        Me.Panel1.Controls.Add(Me.Button1)
+        Me.Panel1.Controls.Add(Me.Label8)
+        Me.Panel1.Controls.Add(Me.ButtonPeriod0)
+        Me.Panel1.Controls.Add(Me.ButtonPeriod1)
+        Me.Panel1.Controls.Add(Me.ButtonPeriod3)
+        Me.Panel1.Controls.Add(Me.ButtonPeriod2)
+        Me.Panel1.Controls.Add(Me.ButtonTo)
+        Me.Panel1.Controls.Add(Me.ButtonFrom)
+        Me.Panel1.Location = New System.Drawing.Point(12, 12)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(850, 134)
+        Me.Panel1.TabIndex = 20
+        '
+        'Button4
+        '
+        Me.Button4.Angle = 20
+        Me.Button4.Location = New System.Drawing.Point(753, 84)
+        Me.Button4.Name = "Button4"
+        Me.Button4.Size = New System.Drawing.Size(80, 30)
+        Me.Button4.TabIndex = 278
+        Me.Button4.Text = "OTHER"
+        '
+        'Button3
+        '
+        Me.Button3.Angle = 20
+        Me.Button3.Location = New System.Drawing.Point(667, 84)
+        Me.Button3.Name = "Button3"
+        Me.Button3.Size = New System.Drawing.Size(80, 30)
+        Me.Button3.TabIndex = 277
+        Me.Button3.Text = "MISC"
+        '
+        'Button2
+        '
+        Me.Button2.Angle = 20
+        Me.Button2.Location = New System.Drawing.Point(753, 48)
+        Me.Button2.Name = "Button2"
+        Me.Button2.Size = New System.Drawing.Size(80, 30)
+        Me.Button2.TabIndex = 276
+        Me.Button2.Text = "BEV"
+        '
+        'Button1
+        '
+        Me.Button1.Angle = 20
+        Me.Button1.Location = New System.Drawing.Point(667, 48)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(80, 30)
+        Me.Button1.TabIndex = 275
+        Me.Button1.Text = "FOOD"
+        '
+        'Label8
+        '
+        Me.Label8.BackColor = System.Drawing.Color.Transparent
+        Me.Label8.Font = New System.Drawing.Font("Meiryo UI", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label8.Location = New System.Drawing.Point(203, 18)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(30, 40)
+        Me.Label8.TabIndex = 64
+        Me.Label8.Text = "―"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'ButtonPeriod0
+        '
+        Me.ButtonPeriod0.Angle = 20
+        Me.ButtonPeriod0.Location = New System.Drawing.Point(328, 74)
+        Me.ButtonPeriod0.Name = "ButtonPeriod0"
+        Me.ButtonPeriod0.Size = New System.Drawing.Size(100, 40)
+        Me.ButtonPeriod0.TabIndex = 9
+        Me.ButtonPeriod0.Text = "今日"
+        '
+        'ButtonPeriod1
+        '
+        Me.ButtonPeriod1.Angle = 20
+        Me.ButtonPeriod1.Location = New System.Drawing.Point(222, 74)
+        Me.ButtonPeriod1.Name = "ButtonPeriod1"
+        Me.ButtonPeriod1.Size = New System.Drawing.Size(100, 40)
+        Me.ButtonPeriod1.TabIndex = 8
+        Me.ButtonPeriod1.Text = "全期"
+        '
+        'ButtonPeriod3
+        '
+        Me.ButtonPeriod3.Angle = 20
+        Me.ButtonPeriod3.Location = New System.Drawing.Point(116, 74)
+        Me.ButtonPeriod3.Name = "ButtonPeriod3"
+        Me.ButtonPeriod3.Size = New System.Drawing.Size(100, 40)
+        Me.ButtonPeriod3.TabIndex = 3
+        Me.ButtonPeriod3.Text = "後期"
+        '
+        'ButtonPeriod2
+        '
+        Me.ButtonPeriod2.Angle = 20
+        Me.ButtonPeriod2.Location = New System.Drawing.Point(10, 74)
+        Me.ButtonPeriod2.Name = "ButtonPeriod2"
+        Me.ButtonPeriod2.Size = New System.Drawing.Size(100, 40)
+        Me.ButtonPeriod2.TabIndex = 2
+        Me.ButtonPeriod2.Text = "前期"
+        '
+        'ButtonTo
+        '
+        Me.ButtonTo.Angle = 20
+        Me.ButtonTo.Location = New System.Drawing.Point(239, 18)
+        Me.ButtonTo.Name = "ButtonTo"
+        Me.ButtonTo.Size = New System.Drawing.Size(110, 40)
+        Me.ButtonTo.TabIndex = 1
+        Me.ButtonTo.Text = "3333/33/33"
+        '
+        'ButtonFrom
+        '
+        Me.ButtonFrom.Angle = 20
+        Me.ButtonFrom.Location = New System.Drawing.Point(87, 18)
+        Me.ButtonFrom.Name = "ButtonFrom"
+        Me.ButtonFrom.Size = New System.Drawing.Size(110, 40)
+        Me.ButtonFrom.TabIndex = 0
+        Me.ButtonFrom.Text = "2222/22/22"
+        '
+        'DataGridViewQty
+        '
+        Me.DataGridViewQty.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DataGridViewQty.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridViewQty.Location = New System.Drawing.Point(12, 152)
+        Me.DataGridViewQty.Name = "DataGridViewQty"
+        Me.DataGridViewQty.RowTemplate.Height = 21
+        Me.DataGridViewQty.Size = New System.Drawing.Size(422, 448)
+        Me.DataGridViewQty.TabIndex = 49
+        Me.DataGridViewQty.TabStop = False
+        '
+        'Panel5
+        '
+        Me.Panel5.Angle = 10
+        Me.Panel5.Controls.Add(Me.Button204)
+        Me.Panel5.Location = New System.Drawing.Point(12, 638)
+        Me.Panel5.Name = "Panel5"
+        Me.Panel5.Size = New System.Drawing.Size(850, 60)
+        Me.Panel5.TabIndex = 53
+        '
+        'Button204
+        '
+        Me.Button204.Angle = 20
+        Me.Button204.Location = New System.Drawing.Point(10, 10)
+        Me.Button204.Name = "Button204"
+        Me.Button204.Size = New System.Drawing.Size(823, 40)
+        Me.Button204.TabIndex = 8
+        Me.Button204.Text = "戻る"
+        '
+        'DataGridViewQtyTotal
+        '
+        Me.DataGridViewQtyTotal.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DataGridViewQtyTotal.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridViewQtyTotal.Location = New System.Drawing.Point(12, 600)
+        Me.DataGridViewQtyTotal.Name = "DataGridViewQtyTotal"
+        Me.DataGridViewQtyTotal.RowTemplate.Height = 21
+        Me.DataGridViewQtyTotal.Size = New System.Drawing.Size(422, 32)
+        Me.DataGridViewQtyTotal.TabIndex = 54
+        Me.DataGridViewQtyTotal.TabStop = False
+        '
+        'DataGridViewAmt
+        '
+        Me.DataGridViewAmt.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DataGridViewAmt.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridViewAmt.Location = New System.Drawing.Point(440, 152)
+        Me.DataGridViewAmt.Name = "DataGridViewAmt"
+        Me.DataGridViewAmt.RowTemplate.Height = 21
+        Me.DataGridViewAmt.Size = New System.Drawing.Size(422, 448)
+        Me.DataGridViewAmt.TabIndex = 55
+        Me.DataGridViewAmt.TabStop = False
+        '
+        'DataGridViewAmtTotal
+        '
+        Me.DataGridViewAmtTotal.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.DataGridViewAmtTotal.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridViewAmtTotal.Location = New System.Drawing.Point(440, 600)
+        Me.DataGridViewAmtTotal.Name = "DataGridViewAmtTotal"
+        Me.DataGridViewAmtTotal.RowTemplate.Height = 21
+        Me.DataGridViewAmtTotal.Size = New System.Drawing.Size(422, 32)
+        Me.DataGridViewAmtTotal.TabIndex = 56
+        Me.DataGridViewAmtTotal.TabStop = False
+        '
+        'DailyItemReportList
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(10.0!, 20.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.Black
+        Me.ClientSize = New System.Drawing.Size(872, 707)
+        Me.Controls.Add(Me.DataGridViewAmtTotal)
+        Me.Controls.Add(Me.DataGridViewAmt)
+        Me.Controls.Add(Me.DataGridViewQtyTotal)
+        Me.Controls.Add(Me.Panel5)
+        Me.Controls.Add(Me.DataGridViewQty)
+        Me.Controls.Add(Me.Panel1)
+        Me.Font = New System.Drawing.Font("Meiryo UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ForeColor = System.Drawing.Color.WhiteSmoke
+        Me.Margin = New System.Windows.Forms.Padding(4, 5, 4, 5)
+        Me.Name = "DailyItemReportList"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "　伝票検索"
+        Me.Panel1.ResumeLayout(False)
+        CType(Me.DataGridViewQty, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel5.ResumeLayout(False)
+        CType(Me.DataGridViewQtyTotal, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataGridViewAmt, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataGridViewAmtTotal, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents Panel1 As Insiders.Windows.Forms.Panel
+    Friend WithEvents ButtonPeriod0 As Insiders.Windows.Forms.Button
+    Friend WithEvents ButtonPeriod1 As Insiders.Windows.Forms.Button
+    Friend WithEvents ButtonPeriod3 As Insiders.Windows.Forms.Button
+    Friend WithEvents ButtonPeriod2 As Insiders.Windows.Forms.Button
+    Friend WithEvents ButtonTo As Insiders.Windows.Forms.Button
+    Friend WithEvents ButtonFrom As Insiders.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents DataGridViewQty As System.Windows.Forms.DataGridView
+    Friend WithEvents Panel5 As Insiders.Windows.Forms.Panel
+    Friend WithEvents Button204 As Insiders.Windows.Forms.Button
+    Friend WithEvents DataGridViewQtyTotal As System.Windows.Forms.DataGridView
+    Friend WithEvents Button4 As Insiders.Windows.Forms.Button
+    Friend WithEvents Button3 As Insiders.Windows.Forms.Button
+    Friend WithEvents Button2 As Insiders.Windows.Forms.Button
+    Friend WithEvents Button1 As Insiders.Windows.Forms.Button
+    Friend WithEvents DataGridViewAmt As System.Windows.Forms.DataGridView
+    Friend WithEvents DataGridViewAmtTotal As System.Windows.Forms.DataGridView
+End Class
