@@ -15,6 +15,16 @@ Public Class MessageFormBox
     ''' </summary>
     Public MessageText As String
     Public MessageMode As Integer
+
+    '　MessageMode の値（1:確認のみ 2:はい／いいえ 3:はい／いいえ／キャンセル）
+    Public Enum ModeType
+        Err = 1
+    End Enum
+
+    Public Enum MessageBoxMode
+        OK = 1
+        OKCaption = 1
+    End Enum
     ''' <summary>
     ''' 解像度 取得
     ''' </summary>

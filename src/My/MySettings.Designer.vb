@@ -36,5 +36,14 @@ Namespace My
                 Return CType(Me("dalvaTec_com_dalvatec_www_WebService"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://{0}:8733/dalvaTec/WCF_Server")>  _
+        Public ReadOnly Property WCF_ServerAddress() As String
+            Get
+                Return CType(Me("WCF_ServerAddress"),String)
+            End Get
+        End Property
     End Class
 End Namespace

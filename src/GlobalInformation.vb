@@ -1,0 +1,252 @@
+Imports System.Net.NetworkInformation
+Imports System.Security.Cryptography
+Imports System.Text
+Imports dalvaTec.com.dalvatec.www
+
+''' <summary>
+''' Process-wide state and helpers shared by every screen: the DataSet holding DataUser,
+''' DataControl and MasterPreset, the routing switch for InterfaceMulti, the head-office mirrors
+''' of local writes, and the enums whose names the screens use.
+''' </summary>
+Public Module GlobalInformation
+
+    Public ds As DataSet = New DataSet
+
+    '　0:ローカル／店舗ホスト（DataUser.HOST_IP）　1:本部 Web サービス
+    Public InterfaceAccessMode As Integer = 0
+
+    '　評価期間終了後は Menu_Load が False にする（閲覧モード）
+    Public ActivateMode As Boolean = True
+
+    Public GridDefaultFont As String = "Meiryo UI"
+    Public GridDefaultFontSize As Single = 12
+    Public ControlDefaultFont As String = "Meiryo UI"
+    Public ControlDefaultFontSize As Single = 12
+
+    '　製品版購入ページへ渡す値の暗号キー（販売元サイトと共有する秘密）
+    Public Const PASS_CODE As String = "YOUR_PASS_CODE"
+
+    '　支払方法（名称はそのまま表示・保存に使う）
+    Public Enum PAYMENT
+        現金 = 1
+        カード = 2
+        売掛 = 3
+        ポイント = 4
+        未収 = 5
+        その他 = 6
+    End Enum
+
+    '　DataControl.DATA_MODE
+    Public Enum BUSINESS
+        TODAY = 0
+        PASTDAY = 1
+    End Enum
+
+    '　DataControl.PROCMODE
+    Public Enum CONTROL_PROCMODE
+        FREE = 0
+    End Enum
+
+    '　DataUser.ACTION_MODE
+    Public Enum USER_ACTION_MODE
+        開発 = 10
+    End Enum
+
+    '　DataBaseUpdate の ACTION_MODE
+    Public Enum CmdType
+        Insert = 1
+        Update = 2
+        Delete = 3
+    End Enum
+
+    '　MessageFormBox.MessageMode
+    Public Enum MESSAGE_LEVEL
+        OK_ONLY = 1
+    End Enum
+
+    Public Enum MessageMode
+        ユーザーエラー = 1
+    End Enum
+
+    Public Enum OPERATION_MODE
+        None = 1
+    End Enum
+
+    '　TableInfoEntry.intMode
+    Public Enum ENTRY_MODE
+        Add = 0
+    End Enum
+
+    '　DataIndicator.CONTROL_FLG
+    Public Enum KIND_FLG
+        Table = 0
+    End Enum
+
+    ''' <summary>
+    ''' Stands in for WinINet's function of the same name, which this platform lacks: True when
+    ''' a network interface other than loopback is up.
+    ''' </summary>
+    Public Function InternetGetConnectedState(ByRef lpdwFlags As Integer, ByVal dwReserved As Integer) As Boolean
+        lpdwFlags = 0
+        Try
+            Return NetworkInterface.GetIsNetworkAvailable()
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    Public Function fncDataSetCheck(ByVal ds As DataSet, ByVal TableName As String) As Boolean
+        If ds Is Nothing Then Return False
+        Return ds.Tables.Contains(TableName)
+    End Function
+
+    '　条件に合う行の写しを新しい表で返す（該当なしは Nothing）
+    Public Function DataSearchFirst(ByVal dt As DataTable, ByVal Filter As String, Optional ByVal Sort As String = Nothing) As DataTable
+        If dt Is Nothing Then Return Nothing
+        Dim rows() As DataRow = dt.Select(Filter, Sort)
+        If rows.Length = 0 Then Return Nothing
+        Return rows.CopyToDataTable()
+    End Function
+
+    '　DataSearchFirst の結果をさらに絞り込む（該当なしは dt = Nothing で False）
+    Public Function DataSearch(ByRef dt As DataTable, ByVal Filter As String, Optional ByVal Sort As String = Nothing) As Boolean
+        dt = DataSearchFirst(dt, Filter, Sort)
+        Return dt IsNot Nothing
+    End Function
+
+    Public Function BUSINESS_TODAY(ByVal ds As DataSet) As Integer
+        Return CInt(ds.Tables("DataControl").Rows(0).Item("BUSINESS_DAY"))
+    End Function
+
+    '　画面の表題に営業日と営業状態を付ける
+    Public Function BUSINESS_OPEN_CLOSE(ByVal Title As String) As String
+        Try
+            Dim row As DataRow = ds.Tables("DataControl").Rows(0)
+            Dim state As String = If(CInt(row.Item("PROCMODE")) = 0, "閉店", "開店中")
+            If CInt(row.Item("DATA_MODE")) = BUSINESS.PASTDAY Then state &= "（過去日）"
+            Return Title & "　営業日 " & Format(CInt(row.Item("BUSINESS_DAY")), "0000/00/00") & "　" & state
+        Catch ex As Exception
+            Return Title
+        End Try
+    End Function
+
+    '　Mode 2:秒以下を切り捨てる
+    Public Sub DateTimeRound(ByVal Mode As Integer, ByRef Value As Date)
+        If Mode = 2 Then
+            Value = New Date(Value.Year, Value.Month, Value.Day, Value.Hour, Value.Minute, 0)
+        End If
+    End Sub
+
+    Public Sub DisplayAssociateFile(ByVal FilePath As String)
+        Try
+            Process.Start(New ProcessStartInfo(FilePath) With {.UseShellExecute = True})
+        Catch ex As Exception
+            Dim messageBox As New MessageFormBox
+            messageBox.MessageText = "ファイルを開けませんでした" & vbCrLf & FilePath
+            messageBox.MessageMode = 1
+            messageBox.ShowDialog()
+            messageBox.Dispose()
+        End Try
+    End Sub
+
+    '　この端末の利用者登録を確かめる（9:登録なし → 終了）
+    Public Function ActivationCheck() As Integer
+        Try
+            Dim dsCheck As New DataSet
+            Dim strSQL As String = "SELECT * FROM DataUser WHERE USER_ID = " & ds.Tables("DataUser").Rows(0).Item("USER_ID")
+            If New InterfaceMulti().DataBaseLocalRead(strSQL, dsCheck, "DataUser", -1, False, 0) < 1 Then Return 9
+            Return 0
+        Catch ex As Exception
+            Return 9
+        End Try
+    End Function
+
+    Public Function EncryptString(ByVal PlainText As String, ByVal Key As String) As String
+        Using aes As Aes = Aes.Create()
+            Using sha As SHA256 = SHA256.Create(), md5 As MD5 = MD5.Create()
+                aes.Key = sha.ComputeHash(Encoding.UTF8.GetBytes(Key))
+                aes.IV = md5.ComputeHash(Encoding.UTF8.GetBytes(Key))
+            End Using
+            Dim plain As Byte() = Encoding.UTF8.GetBytes(PlainText)
+            Using encryptor As ICryptoTransform = aes.CreateEncryptor()
+                Return Convert.ToBase64String(encryptor.TransformFinalBlock(plain, 0, plain.Length))
+            End Using
+        End Using
+    End Function
+
+    '　本部へ送るかどうか（本部モードでは書込みが既に本部へ行っている）
+    Private Function ServerReachable() As Boolean
+        Return InterfaceAccessMode <> 1 AndAlso InternetGetConnectedState(0, 0)
+    End Function
+
+    '　ローカルで更新した内容を本部へ反映する（ActionMode 4 = 3 削除のあと 1 追加）
+    Public Sub ServerUp(ByVal SQL As String, ByVal dsUp As DataSet, ByVal TableName As String, ByVal ActionMode As Integer)
+        Try
+            If Not ServerReachable() Then Return
+            Dim modes() As Integer = If(ActionMode = 4, {3, 1}, {ActionMode})
+            For Each mode As Integer In modes
+                Dim dsCopy As New DataSet
+                dsCopy.Tables.Add(dsUp.Tables(TableName).Copy())
+                If Not New WebService().MsSqlUpdate(SQL, dsCopy, TableName, mode, False, 0) Then Return
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerAttendanceUpdate(ByVal ds As DataSet)
+        Try
+            If ServerReachable() Then Call New WebService().AttendanceUpdate(ds)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerAttendanceCreate(ByVal ds As DataSet, ByVal DATE_FROM As Integer, ByVal DATE_TO As Integer, ByVal STAFF_CODE As Integer)
+        Try
+            If ServerReachable() Then Call New WebService().AttendanceDaliyDataCreate(ds, DATE_FROM, DATE_TO, STAFF_CODE)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerStaffSalaryMasterInit(ByVal ds As DataSet)
+        Try
+            If ServerReachable() Then Call New WebService().ServerStaffSalaryMasterInit(ds)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerStaffSalaryCalculation(ByVal ds As DataSet, ByVal WriteMode As Boolean, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
+        Try
+            If ServerReachable() Then Call New WebService().ServerStaffSalaryCalculation(ds, WriteMode, DataPeriod, FROM_DATE, TO_DATE)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerStaffSalaryReCalculation(ByVal ds As DataSet, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
+        Try
+            If ServerReachable() Then Call New WebService().ServerStaffSalaryReCalculation(ds, DataPeriod, FROM_DATE, TO_DATE)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerHostessRewardMasterInit(ByVal ds As DataSet)
+        Try
+            If ServerReachable() Then Call New WebService().ServerHostessRewardMasterInit(ds)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerHostessRewardCalculation(ByVal ds As DataSet, ByVal WriteMode As Boolean, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
+        Try
+            If ServerReachable() Then Call New WebService().ServerHostessRewardCalculation(ds, WriteMode, DataPeriod, FROM_DATE, TO_DATE)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ServerHostessRewardReCalculation(ByVal ds As DataSet, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
+        Try
+            If ServerReachable() Then Call New WebService().ServerHostessRewardReCalculation(ds, DataPeriod, FROM_DATE, TO_DATE)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+End Module
