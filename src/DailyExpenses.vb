@@ -1,0 +1,6 @@
+' Not joined yet: declared with only the members its callers set, so that they compile; the
+' screen itself is written under its own issue and replaces this file (README, "Not joined yet").
+Public Class DailyExpenses
+    Inherits System.Windows.Forms.Form
+    Public BUSINESS_YM As Integer
+End Class

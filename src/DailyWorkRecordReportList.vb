@@ -1,0 +1,7 @@
+' Not joined yet: declared with only the members its callers set, so that they compile; the
+' screen itself is written under its own issue and replaces this file (README, "Not joined yet").
+Public Class DailyWorkRecordReportList
+    Inherits System.Windows.Forms.Form
+    Public BUSINESS_DAY_FROM As Integer
+    Public BUSINESS_DAY_TO As Integer
+End Class
