@@ -14,7 +14,7 @@ Module LineInformation
     ''' an exception.
     ''' </summary>
     Public Function PushMessageCntGet(AccessToken As String) As MessageCnt
-        Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/message/quota/consumption")
+        Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/message/quota/consumption")
 
         objWebRequest.Method = "GET"
         objWebRequest.ContentType = "application/json"
@@ -33,7 +33,7 @@ Module LineInformation
     End Function
 
     Public Function UserInfoGet(AccessToken As String, userId As String) As UserInfo
-        Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/profile/" & userId)
+        Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/profile/" & userId)
 
         objWebRequest.Method = "GET"
         objWebRequest.ContentType = "application/json"
@@ -88,7 +88,7 @@ Module LineInformation
             ' notify. The flag is serialized as a JSON string, not a boolean.
             SendData.notificationDisabled = "true"
 
-            Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/message/broadcast")
+            Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/message/broadcast")
 
             objWebRequest.Method = "POST"
             objWebRequest.ContentType = "application/json"
@@ -148,7 +148,7 @@ Module LineInformation
             SendData.messages = messages
             SendData.notificationDisabled = "false"
 
-            Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/message/push")
+            Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/message/push")
 
             objWebRequest.Method = "POST"
             objWebRequest.ContentType = "application/json"
@@ -194,7 +194,7 @@ Module LineInformation
             SendData.messages = messages
             SendData.notificationDisabled = "false"
 
-            Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/message/push")
+            Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/message/push")
 
             objWebRequest.Method = "POST"
             objWebRequest.ContentType = "application/json"
@@ -248,7 +248,7 @@ Module LineInformation
             SendData.messages = messages
             SendData.notificationDisabled = "false"
 
-            Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/message/push")
+            Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/message/push")
 
             objWebRequest.Method = "POST"
             objWebRequest.ContentType = "application/json"
@@ -284,9 +284,9 @@ Module LineInformation
         ' token, which should be the next value from the previous UserInfoList. Each page holds at
         ' most 1000 user IDs.
         If NextReq = "NextReq" Then
-            objWebRequest = WebRequest.Create("https://api.line.me/v2/bot/followers/ids?limit=1000")
+            objWebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/followers/ids?limit=1000")
         Else
-            objWebRequest = WebRequest.Create("https://api.line.me/v2/bot/followers/ids?limit=1000&start=" & NextReq)
+            objWebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/followers/ids?limit=1000&start=" & NextReq)
         End If
 
         objWebRequest.Method = "GET"
@@ -308,7 +308,7 @@ Module LineInformation
     ''' Sends the same request as UserInfoGet.
     ''' </summary>
     Public Function LineUserInfoGet(AccessToken As String, UserId As String) As UserInfo
-        Dim objWebRequest As WebRequest = WebRequest.Create("https://api.line.me/v2/bot/profile/" & UserId)
+        Dim objWebRequest As WebRequest = WebRequest.Create(My.MySettings.Default.LineApiAddress & "/v2/bot/profile/" & UserId)
 
         objWebRequest.Method = "GET"
         objWebRequest.ContentType = "application/json"

@@ -95,9 +95,9 @@ Public Class QrReaderForm
                 'ひとたびVideoCaptureオブジェクトを作成すればリソースが開放されるまでカメラ占有します。
                 'つまりこれ作成したままでほかのアプリからアクセスできません
                 'プログラムが閉じられればリソースは開放されます
-                QrReader_capture = New OpenCvSharp.VideoCapture(deviceIndex)
+                QrReader_capture = CameraOpen(deviceIndex)
                 '指定のカメラデバイスが取得できない場合は False が返ります
-                If QrReader_capture.IsOpened Then
+                If QrReader_capture Is Nothing OrElse QrReader_capture.IsOpened Then
                     Exit While
                 End If
                 deviceIndex += 1
@@ -105,7 +105,7 @@ Public Class QrReaderForm
 
             ' Setting DialogResult during Load ends the modal dialog with Abort, the same result
             ' as 戻る.
-            If Not QrReader_capture.IsOpened Then
+            If QrReader_capture Is Nothing OrElse Not QrReader_capture.IsOpened Then
                 'カメラが見つかりませんので画面を閉じます
                 '----------------------------------------------------------------------------------
                 'メッセージ
@@ -159,6 +159,21 @@ Public Class QrReaderForm
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Opens camera deviceIndex, or in its place the video file named by the setting QrCameraSource.
+    ''' Nothing when the OpenCV runtime is missing (no build for arm64): no camera, as if none opened.
+    ''' </summary>
+    Private Function CameraOpen(ByVal deviceIndex As Integer) As OpenCvSharp.VideoCapture
+        Try
+            If My.MySettings.Default.QrCameraSource = "" Then Return New OpenCvSharp.VideoCapture(deviceIndex)
+            Return New OpenCvSharp.VideoCapture(My.MySettings.Default.QrCameraSource)
+        Catch ex As TypeInitializationException
+            Return Nothing
+        Catch ex As DllNotFoundException
+            Return Nothing
+        End Try
+    End Function
 
     Private Sub InitProc()
 
@@ -474,15 +489,15 @@ Public Class QrReaderForm
                 'ひとたびVideoCaptureオブジェクトを作成すればリソースが開放されるまでカメラ占有します。
                 'つまりこれ作成したままでほかのアプリからアクセスできません
                 'プログラムが閉じられればリソースは開放されます
-                QrReader_capture = New OpenCvSharp.VideoCapture(deviceIndex)
+                QrReader_capture = CameraOpen(deviceIndex)
                 '指定のカメラデバイスが取得できない場合は False が返ります
-                If QrReader_capture.IsOpened Then
+                If QrReader_capture Is Nothing OrElse QrReader_capture.IsOpened Then
                     Exit While
                 End If
                 deviceIndex += 1
             End While
 
-            If Not QrReader_capture.IsOpened Then
+            If QrReader_capture Is Nothing OrElse Not QrReader_capture.IsOpened Then
                 'カメラが見つかりませんので画面を閉じます
                 Dim MessageForm = New MessageFormBox With {.MessageText = "カメラが接続されていません", .MessageMode = 0}
                 MessageForm.ShowDialog()

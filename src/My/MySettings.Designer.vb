@@ -45,5 +45,23 @@ Namespace My
                 Return CType(Me("WCF_ServerAddress"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://api.line.me")>  _
+        Public ReadOnly Property LineApiAddress() As String
+            Get
+                Return CType(Me("LineApiAddress"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public ReadOnly Property QrCameraSource() As String
+            Get
+                Return CType(Me("QrCameraSource"),String)
+            End Get
+        End Property
     End Class
 End Namespace
