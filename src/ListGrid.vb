@@ -16,7 +16,6 @@ Module ListGrid
                 If part.Length > 3 Then TextColumn.DefaultCellStyle.Format = part(3)
                 .Columns.Add(TextColumn)
             Next
-            .DataSource = dt
 
             .BackgroundColor = Color.FromArgb(13, 23, 74)
             .ColumnHeadersHeight = 30
@@ -38,6 +37,7 @@ Module ListGrid
             .AllowUserToResizeRows = False
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
             .MultiSelect = False
+            .DataSource = dt
             .ClearSelection()
         End With
     End Sub

@@ -16,16 +16,16 @@ Module MemberData
         Return "SELECT * FROM MasterLineCustomer" & SectionWhere() & " ORDER BY LINE_ID"
     End Function
 
-    Public Function MemberRead(ByVal sql As String, ByVal dsRead As DataSet, ByVal TableName As String) As Integer
+    Public Function MemberRead(ByVal sql As String, ByRef dsRead As DataSet, ByVal TableName As String) As Integer
         Return New InterfaceMulti().DataBaseRead(sql, dsRead, TableName, 1, False, 0)
     End Function
 
-    Public Function MemberUpdate(ByVal sql As String, ByVal dsUpdate As DataSet, ByVal TableName As String, ByVal ActionMode As Integer) As Boolean
+    Public Function MemberUpdate(ByVal sql As String, ByRef dsUpdate As DataSet, ByVal TableName As String, ByVal ActionMode As Integer) As Boolean
         Return New InterfaceMulti().DataBaseUpdate(sql, dsUpdate, TableName, ActionMode, 1, False, 0)
     End Function
 
     '　本部から読んで一覧に表示する
-    Public Sub MemberList(ByVal DGV As DataGridView, ByVal sql As String, ByVal dsList As DataSet, ByVal TableName As String, ByVal ParamArray columns() As String)
+    Public Sub MemberList(ByVal DGV As DataGridView, ByVal sql As String, ByRef dsList As DataSet, ByVal TableName As String, ByVal ParamArray columns() As String)
         If MemberRead(sql, dsList, TableName) = -1 Then
             ShowMessage("本部に接続できません", 1)
             Exit Sub
@@ -60,13 +60,6 @@ Module MemberData
         Next
         dsNew.Tables(0).Rows.Add(row)
         Return MemberUpdate(sql, dsNew, TableName, 1)
-    End Function
-
-    '　今の日時（秒未満を切り捨て）
-    Public Function StampNow() As Date
-        Dim Stamp As Date = Now
-        DateTimeRound(2, Stamp)
-        Return Stamp
     End Function
 
     '　公式アカウントの友だち全員の LINE ユーザーID

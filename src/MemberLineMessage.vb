@@ -41,7 +41,7 @@ Public Class MemberLineMessage
                 ShowMessage("送信できませんでした", 1)
                 Exit Sub
             End If
-            If RecordAdd("DataLineDeliveryMessage", StampNow(), "DELIVERY_MESSAGE", TextBoxMessage.Text, "IMAGE_URL", "") = False Then
+            If RecordAdd("DataLineDeliveryMessage", Now, "DELIVERY_MESSAGE", TextBoxMessage.Text, "IMAGE_URL", "") = False Then
                 ShowMessage("送信履歴を登録できませんでした", 1)
             End If
             TextBoxMessage.Text = ""

@@ -6,6 +6,7 @@
 Public Class MemberMaintenance
 
     Private dsMember As New DataSet
+    Private dsCustomer As New DataSet
 
     Private Sub MemberMaintenance_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ListDisplay()
@@ -16,13 +17,13 @@ Public Class MemberMaintenance
         Try
             Dim sql_text As String = "SELECT CUSTOMER_CODE, CUSTOMER_NAME FROM MasterCustomer" & SectionWhere()
             sql_text &= " AND CUSTOMER_CODE > 0 AND CUSTOMER_CODE < 90000 ORDER BY CUSTOMER_CODE"
-            If New InterfaceMulti().DataBaseRead(sql_text, dsMember, "MasterCustomer", -1, False, 0) = -1 Then Exit Sub
+            If New InterfaceMulti().DataBaseRead(sql_text, dsCustomer, "MasterCustomer", -1, False, 0) = -1 Then Exit Sub
             ' The first entry, code 0, is "no customer linked".
-            Dim none As DataRow = dsMember.Tables("MasterCustomer").NewRow
+            Dim none As DataRow = dsCustomer.Tables("MasterCustomer").NewRow
             none("CUSTOMER_CODE") = 0
             none("CUSTOMER_NAME") = ""
-            dsMember.Tables("MasterCustomer").Rows.InsertAt(none, 0)
-            ComboBoxCustomer.DataSource = dsMember.Tables("MasterCustomer")
+            dsCustomer.Tables("MasterCustomer").Rows.InsertAt(none, 0)
+            ComboBoxCustomer.DataSource = dsCustomer.Tables("MasterCustomer")
             ComboBoxCustomer.DisplayMember = "CUSTOMER_NAME"
             ComboBoxCustomer.ValueMember = "CUSTOMER_CODE"
             MemberDisplay()

@@ -56,7 +56,7 @@ Public Class MemberPointMaintenance
             ShowMessage("ポイントが不足しています", 1)
             Exit Sub
         End If
-        Dim Stamp As Date = StampNow()
+        Dim Stamp As Date = Now
         If RecordAdd("DataLinePointHistory", Stamp, "LINE_ID", LINE_UserID, "VOID_FLG", 0, "POINT_PLUS", If(Sign > 0, Points, 0),
                      "POINT_MINUS", If(Sign < 0, Points, 0), "MEMO", TextBoxMemo.Text) = False Then
             ShowMessage("登録できませんでした", 1)

@@ -128,8 +128,11 @@ Public Class QrReaderForm
             End If
 
             '取り込み画像サイズの設定
-            QrReader_capture.FrameWidth = QrReader_WIDTH
-            QrReader_capture.FrameHeight = QrReader_HEIGHT
+            ' A video file in place of the camera (QrCameraSource) keeps its own frame size.
+            If QrReader_capture.CaptureType = OpenCvSharp.CaptureType.Camera Then
+                QrReader_capture.FrameWidth = QrReader_WIDTH
+                QrReader_capture.FrameHeight = QrReader_HEIGHT
+            End If
 
             '描画画像用フレームのMat作成
             QrReader_frame = New OpenCvSharp.Mat(QrReader_HEIGHT, QrReader_WIDTH, OpenCvSharp.MatType.CV_8UC3)
@@ -509,8 +512,11 @@ Public Class QrReaderForm
             End If
 
             '取り込み画像サイズの設定
-            QrReader_capture.FrameWidth = QrReader_WIDTH
-            QrReader_capture.FrameHeight = QrReader_HEIGHT
+            ' A video file in place of the camera (QrCameraSource) keeps its own frame size.
+            If QrReader_capture.CaptureType = OpenCvSharp.CaptureType.Camera Then
+                QrReader_capture.FrameWidth = QrReader_WIDTH
+                QrReader_capture.FrameHeight = QrReader_HEIGHT
+            End If
 
             '描画画像用フレームのMat作成
             QrReader_frame = New OpenCvSharp.Mat(QrReader_HEIGHT, QrReader_WIDTH, OpenCvSharp.MatType.CV_8UC3)
