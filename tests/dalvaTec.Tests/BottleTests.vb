@@ -51,6 +51,20 @@ Public Class BottleTests
                         f.ButtonDelete.PerformClick()
                     End Sub)
         Assert.Equal("1|A-1|鏡月|0.25|20261201", Bottles())
+
+        '　客選択で山田を選ぶと、そのボトルが表示される
+        Dim listed As New List(Of String)
+        TestDatabase.WhenShown(Of CustomerSelectList)(Sub(f)
+                                                          GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.DataGridView2, {New DataGridViewCellEventArgs(0, 0)})
+                                                          For Each row As DataGridViewRow In f.DataGridView3.Rows
+                                                              listed.Add(row.Cells("NECK_NAME").FormattedValue & " " & row.Cells("RESIDUAL_QTY").FormattedValue & " " & row.Cells("ACQUISITION_DATE").Value)
+                                                          Next
+                                                          f.DialogResult = DialogResult.Cancel
+                                                      End Sub)
+        Using form As New CustomerSelectList With {.TABLE_NO = 1, .ENTRY_TIME = Now}
+            form.ShowDialog()
+        End Using
+        Assert.Equal({"A-1 25.0% 26/12/01"}, listed.ToArray())
     End Sub
 
     <Fact>
