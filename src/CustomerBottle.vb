@@ -24,7 +24,7 @@ Public Class CustomerBottle
 
             ComboBoxItem.DataSource = dsBottle.Tables("MasterItem")
             ComboBoxItem.DisplayMember = "ITEM_NAME"
-            ListBind(DataGridViewCustomer, dsBottle.Tables("MasterCustomer"), "CUSTOMER_CODE|コード|80", "CUSTOMER_NAME|顧客名|300")
+            ListBind(DataGridViewCustomer, dsBottle.Tables("MasterCustomer"), "CUSTOMER_CODE|コード|70", "CUSTOMER_NAME|顧客名|220")
             DateTimePicker1.Value = CDate(BUSINESS_TODAY(ds).ToString("0000/00/00"))
         Catch ex As Exception
             ShowMessage(ex.Message, 1)
@@ -37,8 +37,8 @@ Public Class CustomerBottle
         Dim sql_text As String = "SELECT * FROM DataCustomerBottle" & SectionWhere() & " AND CUSTOMER_CODE = " & CustomerCode()
         sql_text &= " ORDER BY ACQUISITION_DATE, NECK_NAME"
         If ip.DataBaseRead(sql_text, dsBottle, "DataCustomerBottle", -1, False, 0) = -1 Then Exit Sub
-        ListBind(DataGridViewBottle, dsBottle.Tables("DataCustomerBottle"), "NECK_NAME|ネック名|180", "ITEM_NAME|ボトル名|220",
-                 "RESIDUAL_QTY|残量|100|#,0.0%", "ACQUISITION_DATE|登録日|130|0000/00/00")
+        ListBind(DataGridViewBottle, dsBottle.Tables("DataCustomerBottle"), "NECK_NAME|ネック名|140", "ITEM_NAME|ボトル名|170",
+                 "RESIDUAL_QTY|残量|80|#,0.0%", "ACQUISITION_DATE|登録日|120|0000/00/00")
     End Sub
 
     Private Function CustomerCode() As Integer

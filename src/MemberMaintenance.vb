@@ -33,8 +33,8 @@ Public Class MemberMaintenance
     End Sub
 
     Private Sub MemberDisplay()
-        MemberList(DataGridViewMember, MemberListSql(), dsMember, "MasterLineCustomer", "DISPLAY_NAME|LINE名|200", "CUSTOMER_NAME|氏名|180",
-                 "PHONE_NO1|電話番号|140", "POINT_BALANCE|ポイント|90|#,0")
+        MemberList(DataGridViewMember, MemberListSql(), dsMember, "MasterLineCustomer", "DISPLAY_NAME|LINE名|150", "CUSTOMER_NAME|氏名|140",
+                 "PHONE_NO1|電話番号|130", "POINT_BALANCE|ポイント|80|#,0")
     End Sub
 
     Private Sub DataGridViewMember_SelectionChanged(sender As Object, e As EventArgs) Handles DataGridViewMember.SelectionChanged
