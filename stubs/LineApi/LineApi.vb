@@ -3,7 +3,8 @@
 ' holds: the followers and their profiles it was given, the messages it received and the count of
 ' messages pushed. Not the real service: no token is checked and nothing is delivered.
 '
-'   LineApi.exe [port] [userId=displayName ...]        (port 8735 when none is given)
+'   LineApi.exe [port [pid]] [userId=displayName ...]   (port 8735 when none is given; it stops
+'                                                        when process pid ends)
 '
 '   GET  /v2/bot/followers/ids              {"userIds":[...]} (one page, no "next")
 '   GET  /v2/bot/profile/{userId}           {"userId","displayName",...}, 404 for an unknown one
@@ -24,18 +25,24 @@ Module LineApi
     Private TotalUsage As Integer
 
     Sub Main(ByVal args() As String)
-        Dim port As String = "8735"
+        Dim numbers As New List(Of String) From {"8735"}
         For Each arg As String In args
             If arg.Contains("=") Then
                 Profiles(arg.Substring(0, arg.IndexOf("="c))) = arg.Substring(arg.IndexOf("="c) + 1)
             Else
-                port = arg
+                numbers.Add(arg)
             End If
         Next
+        Dim port As String = numbers(Math.Min(1, numbers.Count - 1))
+        If numbers.Count > 2 Then
+            Dim parent As Process = Process.GetProcessById(CInt(numbers(2)))
+            AddHandler parent.Exited, Sub() Environment.Exit(0)
+            parent.EnableRaisingEvents = True
+        End If
         Dim listener As New HttpListener
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
         listener.Start()
-        Console.WriteLine("LineApi listening on http://127.0.0.1:" & port & "/")
+        Console.WriteLine("ready http://127.0.0.1:" & port & "/")
         Do
             Dim context As HttpListenerContext = listener.GetContext()
             Try
