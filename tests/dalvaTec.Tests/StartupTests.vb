@@ -58,6 +58,27 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub CategoryClickEndsTheProgramWhenTheUserRecordIsGone()
+        TestDatabase.Create()
+        TestDatabase.Sqlite("UPDATE DataUser SET AGREE = 1, USER_EXPIRED = '2099-12-31 00:00:00';")
+        Assert.True(RunStartup())
+        Using menu As New Menu
+            menu.Show()
+            Application.DoEvents()
+            Assert.True(menu.CategoryButton01.Enabled)
+            TestDatabase.Sqlite("DELETE FROM DataUser;")
+            Dim message As String = Nothing
+            TestDatabase.WhenShown(Of MessageFormBox)(Sub(f)
+                                                          message = f.MessageText
+                                                          f.Close()
+                                                      End Sub)
+            menu.CategoryButton02.PerformClick()
+            Assert.Equal("終了します", message)
+            Assert.False(menu.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MissingUserRecordEndsTheProgram()
         TestDatabase.Create()
         TestDatabase.Sqlite("DELETE FROM DataUser;")
