@@ -1,3 +1,4 @@
+Imports System.IO
 Imports ClosedXML.Excel
 
 Partial Public Class ExcelOutput
@@ -97,6 +98,92 @@ Partial Public Class ExcelOutput
 
             Return True
         Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' スタッフ給与明細書（DataStaffSalary）
+    ''' </summary>
+    Public Function StaffSalaryExcel(ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer) As Boolean
+        Return StatementExcel("DataStaffSalary", "給与明細", FROM_DATE, TO_DATE)
+    End Function
+
+    ''' <summary>
+    ''' キャスト報酬明細書（DataHostessReward）
+    ''' </summary>
+    Public Function HostessRewardExcel(ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer) As Boolean
+        Return StatementExcel("DataHostessReward", "報酬明細", FROM_DATE, TO_DATE)
+    End Function
+
+    ''' <summary>
+    ''' 期間内（TARGET_START_DATE～TARGET_END_DATE が FROM～TO の中）の行を
+    ''' スタッフごとに１シート、Ａ列に項目名、Ｂ列から期間ごとの値で
+    ''' 年月日-年月日分.種類.店舗名.xlsx へ出力する（テンプレート不要）
+    ''' 該当行がなければ作らずに知らせ、False を返す
+    ''' </summary>
+    Private Function StatementExcel(ByVal TABLE_NAME As String, ByVal KIND As String, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer) As Boolean
+        Dim iMulti As New InterfaceMulti
+        Dim dsWork As New DataSet
+
+        Try
+            Dim dtpfrom As Date = CDate(FROM_DATE.ToString("0000/00/00"))
+            Dim dtpto As Date = CDate(TO_DATE.ToString("0000/00/00"))
+
+            Dim sSQL As String
+            sSQL = "SELECT *"
+            sSQL &= " FROM " & TABLE_NAME
+            sSQL &= " WHERE CORP_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0)("CORP_CODE"))
+            sSQL &= " AND SECTYPE_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0)("SECTYPE_CODE"))
+            sSQL &= " AND SECTION_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0)("SECTION_CODE"))
+            sSQL &= " ORDER BY STAFF_CODE, TARGET_MONTH, TARGET_PERIOD"
+            If iMulti.DataBaseRead(sSQL, dsWork, TABLE_NAME, -1, False, 0) = -1 Then Return False
+
+            Dim dt As DataTable = dsWork.Tables(TABLE_NAME)
+            Dim rows = dt.AsEnumerable().Where(Function(r) Not IsDBNull(r("TARGET_START_DATE")) AndAlso Not IsDBNull(r("TARGET_END_DATE")) _
+                AndAlso CDate(r("TARGET_START_DATE")).Date >= dtpfrom AndAlso CDate(r("TARGET_END_DATE")).Date <= dtpto).ToList()
+
+            '該当データなし
+            If rows.Count = 0 Then
+                Dim msgFRM As New MessageFormBox With {.MessageText = "登録データが見つかりません", .MessageMode = 1}
+                msgFRM.ShowDialog()
+                msgFRM.Close()
+                msgFRM.Dispose()
+                Return False
+            End If
+
+            Dim output As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & dtpfrom.ToString("yyyy年M月d日") & "-" & dtpto.ToString("yyyy年M月d日") & "分." & KIND & "." & GlobalInformation.ds.Tables("MasterPreset").Rows(0)("SECTION_NAME") & ".xlsx"
+            If File.Exists(output) Then
+                File.Delete(output)
+            End If
+
+            Using wb As New XLWorkbook
+                For Each staff In rows.GroupBy(Function(r) CInt(r("STAFF_CODE")))
+                    'シート名：コード 氏名（31文字まで）
+                    Dim ws = wb.Worksheets.Add(Left(staff.Key & " " & staff.First()("STAFF_NAME").ToString, 31))
+                    ws.Cell(1, 1).Value = KIND & "書"
+                    ws.Cell(1, 2).Value = GlobalInformation.ds.Tables("MasterPreset").Rows(0)("SECTION_NAME")
+                    Dim iCol As Integer = 2
+                    For Each Row In staff
+                        '会社・業種・店舗コードを除く全項目
+                        For i As Integer = 3 To dt.Columns.Count - 1
+                            ws.Cell(i - 1, 1).Value = dt.Columns(i).ColumnName
+                            If Not IsDBNull(Row(i)) Then ws.Cell(i - 1, iCol).Value = Row(i)
+                        Next
+                        iCol += 1
+                    Next
+                    ws.Column(1).Width = 24
+                Next
+                wb.SaveAs(output)
+            End Using
+
+            Return True
+
+        Catch ex As Exception
+            Dim msgFRM As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
+            msgFRM.ShowDialog()
+            msgFRM.Close()
+            msgFRM.Dispose()
             Return False
         End Try
     End Function

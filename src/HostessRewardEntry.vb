@@ -744,9 +744,9 @@ Public Class HostessRewardEntry
         'excel出力
         Try
             Dim ExcelOutput As New ExcelOutput
-            ' The export covers the dates shown on the buttons. The message is reached only if the
-            ' export does not throw.
-            ExcelOutput.HostessRewardExcel(CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", "")))
+            ' The export covers the dates shown on the buttons. The message is reached only when
+            ' the export wrote the workbook.
+            If Not ExcelOutput.HostessRewardExcel(CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", ""))) Then Exit Sub
 
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = "ドキュメントに作成しました"

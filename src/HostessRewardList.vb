@@ -177,7 +177,7 @@ Public Class HostessRewardList
     ''' for the period shown on the date buttons. It rebuilds DataHostessReward with a totals row
     ''' and rebinds the grid. Errors here are swallowed without a message.
     ''' </summary>
-    Private Sub ListDisplay()
+    Protected Overridable Sub ListDisplay()
 
         Dim CT As New InterfaceMulti
 
@@ -539,37 +539,8 @@ Public Class HostessRewardList
                 Col.HeaderText = "差引支給額"
                 .Columns.Add(Col)
 
-                .BackgroundColor = Color.FromArgb(13, 23, 74)
-
-                .EnableHeadersVisualStyles = False
-                .ColumnHeadersVisible = True
-                ' ColumnHeadersHeight is ignored while the mode is AutoSize, which the designer
-                ' sets. The mode leaves AutoSize here so that the height of 30 takes effect. It is
-                ' then locked with DisableResizing further down.
-                .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
-                .ColumnHeadersHeight = 30
-                .ColumnHeadersDefaultCellStyle.Font = New Font(GlobalInformation.GridDefaultFont, GlobalInformation.GridDefaultFontSize)
-                .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
-                .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.False
-                .ColumnHeadersDefaultCellStyle.BackColor = Color.Black
-                .ColumnHeadersDefaultCellStyle.ForeColor = Color.WhiteSmoke
-                .ColumnHeadersDefaultCellStyle.SelectionBackColor = Color.Black
-                .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-
-                .DefaultCellStyle.SelectionBackColor = Color.Green
-                .DefaultCellStyle.ForeColor = Color.White
-                .DefaultCellStyle.BackColor = Color.FromArgb(13, 23, 74)
-                .ReadOnly = True
-                .RowHeadersVisible = False
-                .AllowUserToAddRows = False
-                .AllowUserToDeleteRows = False
-                .AllowUserToResizeColumns = True
-                .AllowUserToResizeRows = False
-                .ScrollBars = ScrollBars.Both
-                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
-                .MultiSelect = False
-                .Cursor = Cursors.Hand
+                '一覧の色・見出し・選択の設定（StaffSalaryList と共通）
+                GridStyle(DGV)
 
                 .Columns("氏名").Width = 100
                 .Columns("氏名").Visible = True
@@ -1183,9 +1154,9 @@ Public Class HostessRewardList
         Try
             Dim EXCEL As New ExcelOutput
             ' The button text is passed back as yyyyMMdd integers, so it must still be in the
-            ' slashed eight-digit form. The success message appears only when the export call
-            ' returns. A failure ends silently in the empty catch.
-            EXCEL.HostessRewardExcel(CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", "")))
+            ' slashed eight-digit form. The success message appears only when the export wrote
+            ' the workbook.
+            If Not StatementExcel(EXCEL, CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", ""))) Then Exit Sub
             Dim MSG As New MessageFormBox
             MSG.MessageText = "ドキュメントに作成しました"
             MSG.MessageMode = 1
@@ -1195,5 +1166,47 @@ Public Class HostessRewardList
         Catch ex As Exception
         End Try
     End Sub
+
+    '　一覧（DataGridViewList）の色・見出し・選択の設定
+    Protected Sub GridStyle(ByVal DGV As DataGridView)
+        With DGV
+            .BackgroundColor = Color.FromArgb(13, 23, 74)
+
+            .EnableHeadersVisualStyles = False
+            .ColumnHeadersVisible = True
+            ' ColumnHeadersHeight is ignored while the mode is AutoSize, which the designer
+            ' sets. The mode leaves AutoSize here so that the height of 30 takes effect. It is
+            ' then locked with DisableResizing further down.
+            .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
+            .ColumnHeadersHeight = 30
+            .ColumnHeadersDefaultCellStyle.Font = New Font(GlobalInformation.GridDefaultFont, GlobalInformation.GridDefaultFontSize)
+            .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+            .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.False
+            .ColumnHeadersDefaultCellStyle.BackColor = Color.Black
+            .ColumnHeadersDefaultCellStyle.ForeColor = Color.WhiteSmoke
+            .ColumnHeadersDefaultCellStyle.SelectionBackColor = Color.Black
+            .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+
+            .DefaultCellStyle.SelectionBackColor = Color.Green
+            .DefaultCellStyle.ForeColor = Color.White
+            .DefaultCellStyle.BackColor = Color.FromArgb(13, 23, 74)
+            .ReadOnly = True
+            .RowHeadersVisible = False
+            .AllowUserToAddRows = False
+            .AllowUserToDeleteRows = False
+            .AllowUserToResizeColumns = True
+            .AllowUserToResizeRows = False
+            .ScrollBars = ScrollBars.Both
+            .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+            .MultiSelect = False
+            .Cursor = Cursors.Hand
+        End With
+    End Sub
+
+    '　明細書出力（StaffSalaryList は給与明細を出力する）
+    Protected Overridable Function StatementExcel(ByVal EXCEL As ExcelOutput, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer) As Boolean
+        Return EXCEL.HostessRewardExcel(FROM_DATE, TO_DATE)
+    End Function
 
 End Class

@@ -913,10 +913,10 @@ Public Class StaffSalaryEntry
         Try
             Dim clsExcel As New ExcelOutput
             ' The export receives the same yyyyMMdd range shown on the buttons.
-            clsExcel.StaffSalaryExcel(CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", "")))
+            If Not clsExcel.StaffSalaryExcel(CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", ""))) Then Exit Sub
 
 
-            ' The completion message is shown only if the export returns without throwing.
+            ' The completion message is shown only when the export wrote the workbook.
             Dim frmMessage As New MessageFormBox
             frmMessage.MessageText = "ドキュメントに作成しました"
             frmMessage.MessageMode = 1
