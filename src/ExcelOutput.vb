@@ -1,4 +1,3 @@
-Imports System.IO
 Imports ClosedXML.Excel
 
 Partial Public Class ExcelOutput
@@ -153,8 +152,8 @@ Partial Public Class ExcelOutput
             End If
 
             Dim output As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & dtpfrom.ToString("yyyy年M月d日") & "-" & dtpto.ToString("yyyy年M月d日") & "分." & KIND & "." & GlobalInformation.ds.Tables("MasterPreset").Rows(0)("SECTION_NAME") & ".xlsx"
-            If File.Exists(output) Then
-                File.Delete(output)
+            If IO.File.Exists(output) Then
+                IO.File.Delete(output)
             End If
 
             Using wb As New XLWorkbook

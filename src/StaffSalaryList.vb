@@ -19,6 +19,7 @@ Public Class StaffSalaryList
     '　期間（ボタンの日付）の DataStaffSalary を読み、合計行を付けて一覧にする
     Protected Overrides Sub ListDisplay()
         Dim CT As New InterfaceMulti
+        Dim dsWork As New DataSet
 
         Try
             Dim CMD_TEXT As String
@@ -28,12 +29,11 @@ Public Class StaffSalaryList
             CMD_TEXT &= " AND SECTYPE_CODE = " & CInt(ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE"))
             CMD_TEXT &= " AND SECTION_CODE = " & CInt(ds.Tables("DataUser").Rows(0).Item("SECTION_CODE"))
             CMD_TEXT &= " ORDER BY STAFF_CODE"
-            If CT.DataBaseRead(CMD_TEXT, ds, "DataStaffSalaryBase", -1, False, 0) = -1 Then Exit Sub
+            If CT.DataBaseRead(CMD_TEXT, dsWork, "DataStaffSalaryBase", -1, False, 0) = -1 Then Exit Sub
 
             '開始日・終了日がボタンの日付と一致する期間の行（StaffSalaryEntry の一覧と同じ）
-            Dim dt As DataTable = ds.Tables("DataStaffSalaryBase").Clone
-            dt.TableName = "StaffSalaryList"
-            For Each Row As DataRow In ds.Tables("DataStaffSalaryBase").Rows
+            Dim dt As DataTable = dsWork.Tables("DataStaffSalaryBase").Clone
+            For Each Row As DataRow In dsWork.Tables("DataStaffSalaryBase").Rows
                 If IsDBNull(Row("TARGET_START_DATE")) OrElse IsDBNull(Row("TARGET_END_DATE")) Then Continue For
                 If CDate(Row("TARGET_START_DATE")).Date = CDate(ButtonFrom.Text) AndAlso CDate(Row("TARGET_END_DATE")).Date = CDate(ButtonTo.Text) Then dt.ImportRow(Row)
             Next
@@ -50,9 +50,6 @@ Public Class StaffSalaryList
                 Next
                 dt.Rows.Add(newRow)
             End If
-
-            If fncDataSetCheck(ds, "StaffSalaryList") Then ds.Tables.Remove("StaffSalaryList")
-            ds.Tables.Add(dt)
 
             With DataGridViewList
                 .Columns.Clear()
