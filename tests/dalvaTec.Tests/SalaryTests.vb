@@ -12,7 +12,7 @@ Public Class SalaryTests
     '　営業中の店、スタッフ 2 人（101, 102）とキャスト 2 人（201, 202）、11 月の勤務
     Private Shared Sub Prepare()
         TestDatabase.Create()
-        Dim sql As New Text.StringBuilder("UPDATE DataUser SET AGREE = 1, USER_EXPIRED = '2099-12-31 00:00:00'; UPDATE DataControl SET PROCMODE = 1;")
+        Dim sql As New Text.StringBuilder("UPDATE DataUser SET AGREE = 1, USER_EXPIRED = '2099-12-31 00:00:00'; UPDATE DataControl SET PROCMODE = 1; UPDATE MasterPreset SET SECTION_NAME = 'SalaryTests';")
         For Each staff In {"101,'山田太郎',2", "102,'鈴木次郎',2", "201,'佐藤花子',1", "202,'高橋愛',1"}
             sql.Append("INSERT INTO MasterStaff (CORP_CODE, SECTYPE_CODE, SECTION_CODE, STAFF_CODE, STAFF_NAME, STAFF_FLG, USAGE_FEE, BACK_07, LAST_UPDATE_DAY) VALUES (1, 1, 1, " & staff & ", 0, 0, 20261214);")
         Next
@@ -70,7 +70,7 @@ Public Class SalaryTests
         Prepare()
         '　他の期間（10 月）の行は一覧にも明細書にも出ない
         TestDatabase.Sqlite("INSERT INTO DataStaffSalary (CORP_CODE, SECTYPE_CODE, SECTION_CODE, TARGET_MONTH, TARGET_PERIOD, STAFF_CODE, TARGET_START_DATE, TARGET_END_DATE, STAFF_NAME, 差引支給額) VALUES (1, 1, 1, 202610, 1, 101, '2026-10-01 00:00:00', '2026-10-31 00:00:00', '山田太郎', 99999);")
-        Dim path As String = IO.Path.Combine(Documents, "2026年11月1日-2026年11月30日分.給与明細.dalvaTecサンプル店.xlsx")
+        Dim path As String = IO.Path.Combine(Documents, "2026年11月1日-2026年11月30日分.給与明細.SalaryTests.xlsx")
         Dim listed As New List(Of String)
         Try
             Using entry As New StaffSalaryEntry With {.BUSINESS_DAY_FROM = 20261101, .BUSINESS_DAY_TO = 20261130}
@@ -95,7 +95,7 @@ Public Class SalaryTests
     <Fact>
     Public Sub HostessRewardListWritesEachCastsStatement()
         Prepare()
-        Dim path As String = IO.Path.Combine(Documents, "2026年11月16日-2026年11月30日分.報酬明細.dalvaTecサンプル店.xlsx")
+        Dim path As String = IO.Path.Combine(Documents, "2026年11月16日-2026年11月30日分.報酬明細.SalaryTests.xlsx")
         Try
             Using entry As New HostessRewardEntry With {.BUSINESS_DAY_FROM = 20261116, .BUSINESS_DAY_TO = 20261130}
                 entry.Show()
@@ -112,7 +112,7 @@ Public Class SalaryTests
     <Fact>
     Public Sub PeriodWithoutRowsWritesNoStatementAndSaysSo()
         Prepare()
-        Dim path As String = IO.Path.Combine(Documents, "2026年11月1日-2026年11月30日分.給与明細.dalvaTecサンプル店.xlsx")
+        Dim path As String = IO.Path.Combine(Documents, "2026年11月1日-2026年11月30日分.給与明細.SalaryTests.xlsx")
         Dim messages As New List(Of String)
         Using entry As New StaffSalaryEntry With {.BUSINESS_DAY_FROM = 20261101, .BUSINESS_DAY_TO = 20261130}
             entry.Show()
