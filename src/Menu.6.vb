@@ -173,7 +173,9 @@ Partial Class Menu
                             DialogListView.Dispose()
                     End Select
 
-                Case 2
+                Case 2, 12
+                    '　本部（12）の 営業日報・勤務実績・伝票検索・顧客履歴・売上順位表 は月次と同じ位置、収支表は 6
+                    If CategoryButtonNo = 12 AndAlso lwIndex = 6 Then lwIndex = 8
                     Select Case lwIndex
                         Case 1
                             Dim DialogListView As New DailyReportList

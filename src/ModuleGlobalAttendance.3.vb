@@ -87,6 +87,7 @@ Partial Module ModuleGlobalAttendance
             reccount = MsSqlCeDataBase.MsSqlCeDataBaseRead(SqlConnection, SqlCommand, sqlstmt, ds, "MasterStaffSalary", False, 0)
             ' With no staff on the cycle, the sub returns before the commit and writes nothing.
             If reccount = -1 Or reccount = 0 Then
+                MsSqlCeDataBase.MsSqlCeDataBaseClose(SqlConnection, False, 0)
                 Exit Sub
             End If
             '******************'

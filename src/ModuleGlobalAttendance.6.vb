@@ -44,6 +44,7 @@ Partial Module ModuleGlobalAttendance
             intRecordCount1 = MsSqlCeDataBase.MsSqlCeDataBaseRead(MsSqlCeConnection, MsSqlCeCommand, SQL, ds, "MasterHostessReward", False, ErrNumber)
             ' -1 means the read failed and 0 means no masters for this cycle; either way the
             ' routine leaves before reaching the commit.
+            If intRecordCount1 < 1 Then MsSqlCeDataBase.MsSqlCeDataBaseClose(MsSqlCeConnection, False, ErrNumber)
             If intRecordCount1 = -1 Then
                 Exit Sub
             ElseIf intRecordCount1 = 0 Then

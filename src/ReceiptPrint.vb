@@ -48,7 +48,7 @@ Partial Public Class ReceiptPrint
                 Case "CLOSE"             '締印刷
                     AddHandler pd.PrintPage, New PrintPageEventHandler(AddressOf PrintCLOSE)
                     Call PrintStart(PRINT_MODE)
-                Case "INSPECTION"        '点検印刷
+                Case "INSPECTION", "FLASH"        '点検印刷・売上速報
                     AddHandler pd.PrintPage, New PrintPageEventHandler(AddressOf PrintINSPECTION)
                     Call PrintStart(PRINT_MODE)
             End Select
@@ -106,6 +106,9 @@ Partial Public Class ReceiptPrint
                     Call subPrintCLOSE()
                 Case "INSPECTION"        '点検印刷
                     Call subCheckReceiptListPrints(2)
+                    Call subPrintINSPECTION()
+                Case "FLASH"             '売上速報
+                    Call subCheckReceiptListPrints(9)
                     Call subPrintINSPECTION()
             End Select
 

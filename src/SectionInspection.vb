@@ -62,6 +62,8 @@ Partial Class SectionInspection
     Private DataStaffGradeDRINK_BACK_AMOUNT As Integer = 0
     Private DataStaffGradeORDER_BACK_AMOUNT As Integer = 0
     Private HOURLY_WAGE As Integer = 0
+    '　True：売上速報（SectionSalesFlashReport）。集計も期首設定も書かずに売上速報を印刷する
+    Protected FlashMode As Boolean = False
 
     Private Sub prc_Get_MonitorResolution()
         monitorWidth = Screen.PrimaryScreen.Bounds.Width   'モニタ幅を取得
@@ -528,7 +530,8 @@ Partial Class SectionInspection
     ''' <summary>
     ''' Bumps SUMMARY_NO and SUMMARY_TIME in DataControl and saves them. Then it appends one
     ''' DataSalesSummary row with SUMMARY_FLG = 2, built from the InitDisplay totals and the counted
-    ''' cash, and prints the receipt. Returns False on a failed read or save.
+    ''' cash, and prints the receipt. Returns False on a failed read or save. In FlashMode it
+    ''' writes nothing: the row is only built in memory and printed as the 売上速報.
     ''' </summary>
     Private Function InspectionUpdate() As Boolean
         Dim Database As New InterfaceMulti
@@ -543,6 +546,7 @@ Partial Class SectionInspection
         Try
             Dim UpdateCnt As String = ""
             Dim UpdateRetn As Boolean
+            If FlashMode Then GoTo SUMMARY_ROW
             '期首設定マスターを更新する
             GlobalInformation.ds.Tables("DataControl").Rows(0)("SUMMARY_NO") += 1
             GlobalInformation.ds.Tables("DataControl").Rows(0)("SUMMARY_TIME") = UpdateTime
@@ -562,6 +566,7 @@ Partial Class SectionInspection
             Else
                 GlobalInformation.ServerUp(UpdateCnt, GlobalInformation.ds, "DataControl", 2)
             End If
+SUMMARY_ROW:
             '催事番号取得処理
             DataString = "SELECT *"
             DataString += " FROM DataSalesSummary"
@@ -583,6 +588,8 @@ Partial Class SectionInspection
                 Case 0
                 Case Else
             End Select
+            '　売上速報：読んだ行は捨てる（印刷は行 0 を読む）
+            If FlashMode Then GlobalInformation.ds.Tables("DataSalesSummary").Clear()
             '売上集計ワーキングファイルに沢山を書込む
             InsertData = GlobalInformation.ds.Tables("DataSalesSummary").NewRow
             InsertData("CORP_CODE") = GlobalInformation.ds.Tables("DataUser").Rows(0).Item("CORP_CODE")
@@ -684,6 +691,11 @@ Partial Class SectionInspection
             ' The row is added to the table before DataBaseUpdate, so the update finds it among
             ' the table's rows.
             GlobalInformation.ds.Tables("DataSalesSummary").Rows.Add(InsertData)
+            If FlashMode Then
+                '　売上速報：この行だけを印刷する
+                Call New ReceiptPrint().PrintSelect("FLASH")
+                Return True
+            End If
             UpdateRetn = Database.DataBaseUpdate(DataString,
                                               GlobalInformation.ds,
                                               "DataSalesSummary", 1, -1, False, 0)

@@ -1,5 +1,14 @@
-' Not joined yet: declared with only the members its callers set, so that they compile; the
-' screen itself is written under its own issue and replaces this file (README, "Not joined yet").
-Public Class SectionSalesFlashReport
-    Inherits System.Windows.Forms.Form
+''' <summary>
+''' 速報: the running business day's sales figures, computed and shown as SectionInspection does
+''' them. Its button prints the 売上速報 slip instead of writing an inspection summary.
+''' </summary>
+Partial Class SectionSalesFlashReport
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        '　集計は書かずに売上速報を印刷する
+        FlashMode = True
+    End Sub
+
 End Class
