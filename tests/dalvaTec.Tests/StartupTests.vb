@@ -4,7 +4,7 @@ Imports dalvaTec
 
 Public Class StartupTests
 
-    Private Shared Function RunStartup() As Boolean
+    Friend Shared Function RunStartup() As Boolean
         Dim app As New dalvaTec.My.MyApplication()
         Dim args As New StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String)))
         GetType(dalvaTec.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(app, {app, args})

@@ -24,8 +24,8 @@ Public Module TestDatabase
         GlobalInformation.InterfaceAccessMode = 0
     End Sub
 
-    Public Function Sqlite(ByVal sql As String) As String
-        Dim info As New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(AppDirectory, "dalvaTec.sdf") & """") With {
+    Public Function Sqlite(ByVal sql As String, Optional ByVal folder As String = Nothing) As String
+        Dim info As New ProcessStartInfo("sqlite3", """" & IO.Path.Combine(If(folder, AppDirectory), "dalvaTec.sdf") & """") With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(info)
             p.StandardInput.Write(sql)
