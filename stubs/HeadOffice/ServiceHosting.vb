@@ -28,8 +28,10 @@ Public Module ServiceHosting
 
     '　args: ポート [親プロセス ID]。開いたら "ready" を出し、親が終わるまで（無ければ無期限に）応答する
     Public Sub Run(ByVal service As Object, ByVal contract As Type, ByVal address As String, ByVal args() As String)
+        Dim binding As BasicHttpBinding = dalvaTec.WCF_Server.CreateBinding()
+        binding.HostNameComparisonMode = HostNameComparisonMode.Exact   '　127.0.0.1 だけで受ける
         Dim host As New ServiceHost(service)
-        host.AddServiceEndpoint(contract, dalvaTec.WCF_Server.CreateBinding(), address)
+        host.AddServiceEndpoint(contract, binding, address)
         host.Description.Behaviors.Add(New PlainFaults)
         host.Open()
         Console.WriteLine("ready " & address)

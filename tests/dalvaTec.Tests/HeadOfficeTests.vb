@@ -146,8 +146,7 @@ Public Class ReplacementHost
     Private ReadOnly hostProcess As Process
 
     Public Sub New(ByVal exe As String, ByVal port As Integer)
-        Folder = IO.Path.Combine(IO.Path.GetTempPath(), "dalvaTec-test-" & IO.Path.GetFileNameWithoutExtension(exe))
-        If IO.Directory.Exists(Folder) Then IO.Directory.Delete(Folder, True)
+        Folder = IO.Path.Combine(IO.Path.GetTempPath(), "dalvaTec-test-" & IO.Path.GetFileNameWithoutExtension(exe) & "-" & Process.GetCurrentProcess().Id)
         IO.Directory.CreateDirectory(Folder)
         For Each name As String In {exe, "dalvaTec.exe", "System.Data.SqlServerCe.dll", "Insiders.Windows.Forms.dll", "Mono.Data.Sqlite.dll", "dalvaTec.sql"}
             IO.File.Copy(IO.Path.Combine(TestDatabase.AppDirectory, name), IO.Path.Combine(Folder, name))
@@ -160,6 +159,7 @@ Public Class ReplacementHost
     Public Sub Dispose() Implements IDisposable.Dispose
         hostProcess.Kill()
         hostProcess.WaitForExit()
+        IO.Directory.Delete(Folder, True)
     End Sub
 
 End Class
