@@ -102,6 +102,20 @@ Public Class HeadOfficeTests
     End Sub
 
     <Fact>
+    Public Sub StoreClosingUploadsTheDaysSalesToHeadOffice()
+        Using host As New ReplacementHost("HeadOffice.exe", 18731)
+            TestDatabase.WhenShown(Of SectionOpen)(Sub(f) f.Button90.PerformClick())
+            MenuDriver.MenuClick(1, 1)
+            Dim day As Integer = CInt(Now.ToString("yyyyMMdd"))
+            TestDatabase.Sqlite("INSERT INTO DataSalesHeader (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, CHECK_NO, LAST_UPDATE_DAY) VALUES (1, 1, 1, " & day & ", 5, " & day & ");")
+            TestDatabase.WhenShown(Of SectionClose)(Sub(f) f.Button90.PerformClick())
+            MenuDriver.MenuClick(1, 13)
+            Assert.Equal("0", TestDatabase.Sqlite("SELECT PROCMODE FROM DataControl;"))
+            Assert.Equal("5", TestDatabase.Sqlite("SELECT CHECK_NO FROM DataSalesHeader;", host.Folder))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UserRowAndSingleTableDownloadReplaceTheLocalRows()
         Using host As New ReplacementHost("HeadOffice.exe", 18731)
             TestDatabase.Sqlite("UPDATE DataUser SET MAIL_TEXT = 'head@office';" &
