@@ -1,6 +1,11 @@
 Imports dalvaTec
 
 Public Class MemberTests
+    Implements IDisposable
+
+    Private ReadOnly driver As New MenuDriver
+    Private ReadOnly messages As List(Of String) = driver.Messages
+    Private line As Process
 
     '　本部の呼び出し（ServerUp、チャネルの読込み）はこの機械の空いたポートへ
     Public Sub New()
@@ -31,39 +36,127 @@ Public Class MemberTests
         Return video
     End Function
 
-    Private Shared Function Scan(ByVal source As String, ByRef userId As String) As DialogResult
-        dalvaTec.My.MySettings.Default("QrCameraSource") = source
-        Try
-            Using form As New QrReaderForm With {.LINE_UserID = ""}
-                Dim result As DialogResult = form.ShowDialog()
-                userId = form.LINE_UserID
-                Return result
-            End Using
-        Finally
-            dalvaTec.My.MySettings.Default("QrCameraSource") = ""
-        End Try
-    End Function
-
-    <Fact>
-    Public Sub QrCodeInTheCameraSourceGivesTheMembersLineId()
-        TestDatabase.Create()
-        TestDatabase.LoadGlobals()
-        Dim userId As String = Nothing
-        Assert.Equal(DialogResult.OK, Scan(QrVideo("U1111aaaa"), userId))
-        Assert.Equal("U1111aaaa", userId)
-    End Sub
-
     <Fact>
     Public Sub CameraSourceThatDoesNotOpenShowsNoCamera()
         TestDatabase.Create()
         TestDatabase.LoadGlobals()
-        Dim message As String = Nothing
-        TestDatabase.WhenShown(Of MessageFormBox)(Sub(m)
-                                                      message = m.LabelMessage.Text
-                                                      m.Button101.PerformClick()
-                                                  End Sub)
-        Assert.Equal(DialogResult.Abort, Scan(IO.Path.Combine(IO.Path.GetTempPath(), "no-such-camera.avi"), Nothing))
-        Assert.Equal("カメラが接続されていません", message)
+        driver.AnswerMessages()
+        dalvaTec.My.MySettings.Default("QrCameraSource") = IO.Path.Combine(IO.Path.GetTempPath(), "no-such-camera.avi")
+        Using form As New QrReaderForm
+            Assert.Equal(DialogResult.Abort, form.ShowDialog())
+        End Using
+        Assert.Equal({"カメラが接続されていません"}, messages)
+    End Sub
+
+    '　本部の会員データ（チャネル C1、会員 2 人）と LINE の代わり（友だち 3 人）を用意し、営業日を今日にする
+    Private Function StartMembers(ByVal limit As Integer) As ReplacementHost
+        MenuDriver.NewStore()
+        TestDatabase.Sqlite("UPDATE DataControl SET BUSINESS_DAY = " & Now.ToString("yyyyMMdd") & ";" &
+                            "INSERT INTO MasterCustomer (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CUSTOMER_CODE, CUSTOMER_NAME) VALUES (1, 1, 1, 1, '山田');")
+        TestDatabase.LoadGlobals()
+        Dim host As New ReplacementHost("HeadOffice.exe", 18731)
+        TestDatabase.Sqlite("INSERT INTO MasterLineChannel (CHANNEL_ID, ACCESS_TOKEN, CORP_CODE, SECTYPE_CODE, SECTION_CODE, MSG_UPPER_LIMIT) VALUES ('C1', 'T1', 1, 1, 1, " & limit & ");" &
+                            "INSERT INTO MasterLineCustomer (CHANNEL_ID, LINE_ID, DISPLAY_NAME, POINT_BALANCE, CORP_CODE, SECTYPE_CODE, SECTION_CODE) VALUES" &
+                            " ('C1', 'U1', 'はなこ', 100, 1, 1, 1), ('C1', 'U2', 'たろう', 0, 1, 1, 1);", host.Folder)
+        line = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(TestDatabase.AppDirectory, "LineApi.exe") & """ 18735 " &
+                             Process.GetCurrentProcess().Id & " U1=はなこ U2=たろう U3=じろう") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.StartsWith("ready", line.StandardOutput.ReadLine())
+        dalvaTec.My.MySettings.Default("LineApiAddress") = "http://127.0.0.1:18735"
+        Return host
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        driver.Dispose()
+        dalvaTec.My.MySettings.Default("QrCameraSource") = ""
+        If line IsNot Nothing Then
+            line.Kill()
+            line.WaitForExit()
+        End If
+    End Sub
+
+    Private Shared Function Members(ByVal host As ReplacementHost) As String
+        Return TestDatabase.Sqlite("SELECT LINE_ID, DISPLAY_NAME, CUSTOMER_NAME, CUSTOMER_CODE, POINT_BALANCE FROM MasterLineCustomer ORDER BY LINE_ID;", host.Folder)
+    End Function
+
+    <Fact>
+    Public Sub MembersAreListedEditedLinkedAndTakenFromFollowers()
+        Using host As ReplacementHost = StartMembers(100)
+            Dim listed As Integer
+            TestDatabase.WhenShown(Of MemberMaintenance)(Sub(f)
+                                                             listed = f.DataGridViewMember.Rows.Count
+                                                             f.DataGridViewMember.Rows(1).Selected = True
+                                                             f.TextBoxName.Text = "山本太郎"
+                                                             f.ComboBoxCustomer.SelectedValue = 1
+                                                             f.ButtonSave.PerformClick()
+                                                             f.ButtonRefresh.PerformClick()
+                                                             f.Button204.PerformClick()
+                                                         End Sub)
+            MenuDriver.MenuClick(16, 1)
+            Assert.Equal(2, listed)
+            Assert.Equal("U1|はなこ|||100.0" & vbLf & "U2|たろう|山本太郎|1|0.0" & vbLf & "U3|じろう|||0.0", Members(host))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScannedMemberGainsAndUsesPointsShownInHistory()
+        Using host As ReplacementHost = StartMembers(100)
+            driver.AnswerMessages()
+            dalvaTec.My.MySettings.Default("QrCameraSource") = QrVideo("U1")
+            Dim balances As New List(Of String)
+            TestDatabase.WhenShown(Of MemberPointMaintenance)(Sub(f)
+                                                                  balances.Add(f.LabelName.Text & " " & f.LabelBalance.Text)
+                                                                  f.ButtonPlus.PerformClick()
+                                                                  f.TextBoxPoint.Text = "50"
+                                                                  f.ButtonPlus.PerformClick()
+                                                                  f.TextBoxPoint.Text = "30"
+                                                                  f.ButtonMinus.PerformClick()
+                                                                  f.TextBoxPoint.Text = "500"
+                                                                  f.ButtonMinus.PerformClick()
+                                                                  balances.Add(f.LabelBalance.Text)
+                                                                  f.Button204.PerformClick()
+                                                              End Sub)
+            MenuDriver.MenuClick(16, 6)
+            Assert.Equal({"はなこ　 100 pt", "120 pt"}, balances)
+            Assert.Equal({"ポイントが入力されていません", "ポイントが不足しています"}, messages)
+            Assert.Contains("U1|はなこ||", Members(host))
+            Assert.Contains("|120.0", Members(host).Split(vbLf)(0))
+
+            Dim history As New List(Of String)
+            TestDatabase.WhenShown(Of MemberPointReport)(Sub(f)
+                                                             For Each row As DataGridViewRow In f.DataGridViewPoint.Rows
+                                                                 history.Add(row.Cells("DISPLAY_NAME").Value & " " & row.Cells("POINT_PLUS").FormattedValue & " " & row.Cells("POINT_MINUS").FormattedValue)
+                                                             Next
+                                                             f.Button204.PerformClick()
+                                                         End Sub)
+            MenuDriver.MenuClick(16, 2)
+            Assert.Equal({"はなこ 50 0", "はなこ 0 30"}, history)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LineMessageIsBroadcastWithinTheMonthlyLimitAndListed()
+        Using host As ReplacementHost = StartMembers(4)
+            driver.AnswerMessages()
+            Dim listed As New List(Of String)
+            TestDatabase.WhenShown(Of MemberLineMessage)(Sub(f)
+                                                             f.ButtonSend.PerformClick()
+                                                             f.TextBoxMessage.Text = "本日のお知らせ"
+                                                             f.ButtonSend.PerformClick()
+                                                             f.TextBoxMessage.Text = "二通目"
+                                                             f.ButtonSend.PerformClick()
+                                                             For Each row As DataGridViewRow In f.DataGridViewMessage.Rows
+                                                                 listed.Add(row.Cells("DELIVERY_MESSAGE").Value)
+                                                             Next
+                                                             f.Button204.PerformClick()
+                                                         End Sub)
+            MenuDriver.MenuClick(16, 3)
+            Assert.Equal({"メッセージが入力されていません", "友だち全員に送信しますか？", "今月の送信上限を超えるため送信できません"}, messages)
+            Assert.Equal({"本日のお知らせ"}, listed)
+            Dim received As String = New Net.WebClient With {.Encoding = Text.Encoding.UTF8}.DownloadString("http://127.0.0.1:18735/messages")
+            Assert.Contains("""text"":""本日のお知らせ""", received)
+            Assert.DoesNotContain("二通目", received)
+            Assert.Equal("本日のお知らせ", TestDatabase.Sqlite("SELECT DELIVERY_MESSAGE FROM DataLineDeliveryMessage;", host.Folder))
+        End Using
     End Sub
 
 End Class
