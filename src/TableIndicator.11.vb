@@ -30,14 +30,14 @@ Partial Public Class TableIndicator
                 Exit Sub
             End If
 
-            '　フロア選択（1F～5F）は初回だけ結び付け、以後は今のフロアを選び直す
+            '　フロア選択は図形のあるフロア（無ければ 1F）。保存は他のフロアのテーブルも消して
+            '　書き直すので、新しいフロアは選ばせない。初回だけ結び付け、以後は今のフロアを選び直す
             If IsNothing(ComboBox0.DataSource) Then
-                Dim dtFloor As New DataTable
-                dtFloor.Columns.Add("FLOOR_NO", GetType(Integer))
-                dtFloor.Columns.Add("FLOOR_NAME", GetType(String))
-                For intFloor As Integer = 1 To 5
-                    dtFloor.Rows.Add(intFloor, intFloor & "F")
-                Next
+                Dim dtFloor As DataTable = New DataView(GlobalInformation.ds.Tables("DataIndicator"), "", "FLOOR_NO", DataViewRowState.CurrentRows).ToTable(True, "FLOOR_NO")
+                If dtFloor.Rows.Count = 0 Then
+                    dtFloor.Rows.Add(1)
+                End If
+                dtFloor.Columns.Add("FLOOR_NAME", GetType(String), "CONVERT(FLOOR_NO, 'System.String') + 'F'")
                 For Each objCombo As ComboBox In {ComboBox0, ComboBox1}
                     objCombo.DisplayMember = "FLOOR_NAME"
                     objCombo.ValueMember = "FLOOR_NO"
@@ -61,10 +61,7 @@ Partial Public Class TableIndicator
                 TimerInfoInternal.Enabled = False
             End If
         Catch ex As Exception
-            Dim objMessageForm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
-            objMessageForm.ShowDialog()
-            objMessageForm.Close()
-            objMessageForm.Dispose()
+            Call subMessage(ex.Message, 0)
         End Try
     End Sub
 
@@ -125,10 +122,7 @@ Partial Public Class TableIndicator
             End If
         Catch ex As Exception
             TimerInfoInternal.Enabled = (DISPLAY_MODE = 0)
-            Dim objMessageForm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
-            objMessageForm.ShowDialog()
-            objMessageForm.Close()
-            objMessageForm.Dispose()
+            Call subMessage(ex.Message, 0)
         End Try
     End Sub
 
@@ -138,16 +132,10 @@ Partial Public Class TableIndicator
             If fncDataPut() Then
                 CONTROLCHANGED = 0
                 Call subControlDisplay()
-                Dim objMessageForm As New MessageFormBox With {.MessageText = "登録しました", .MessageMode = 1}
-                objMessageForm.ShowDialog()
-                objMessageForm.Close()
-                objMessageForm.Dispose()
+                Call subMessage("登録しました", 1)
             End If
         Catch ex As Exception
-            Dim objMessageForm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
-            objMessageForm.ShowDialog()
-            objMessageForm.Close()
-            objMessageForm.Dispose()
+            Call subMessage(ex.Message, 0)
         End Try
     End Sub
 
@@ -159,6 +147,14 @@ Partial Public Class TableIndicator
         objSelectControlLabelSelect.Height -= 20
         objSelectControlLabelSelect.Width -= 20
         Call Button8_Click_1(sender, e)
+    End Sub
+
+    '　メッセージを表示する（MessageMode 0:エラー 1:確認）
+    Private Sub subMessage(ByVal strText As String, ByVal intMode As Integer)
+        Dim objMessageForm As New MessageFormBox With {.MessageText = strText, .MessageMode = intMode}
+        objMessageForm.ShowDialog()
+        objMessageForm.Close()
+        objMessageForm.Dispose()
     End Sub
 
 End Class
