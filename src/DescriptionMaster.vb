@@ -1,5 +1,12 @@
-' Not joined yet: declared with only the members its callers set, so that they compile; the
-' screen itself is written under its own issue and replaces this file (README, "Not joined yet").
+''' <summary>
+''' 摘要マスタ: MasterDescription, the descriptions 入出金 (DataDandW) and 経費 (DataExpenses) use.
+''' </summary>
 Public Class DescriptionMaster
-    Inherits System.Windows.Forms.Form
+    Inherits MasterMaintenance
+
+    Public Sub New()
+        MyBase.New("　摘要マスタ", "MasterDescription", "DESCRIPTION_CODE", "DESCRIPTION_NAME")
+        AddField("DESCRIPTION_NAME", "摘要", FieldKind.Text)
+    End Sub
+
 End Class

@@ -1,5 +1,14 @@
-' Not joined yet: declared with only the members its callers set, so that they compile; the
-' screen itself is written under its own issue and replaces this file (README, "Not joined yet").
+''' <summary>
+''' 集計用業態マスタ: MasterIndustry, the business types the head office totals by, kept per
+''' company (DataConvert syncs it by CORP_CODE alone).
+''' </summary>
 Public Class IndustryMaster
-    Inherits System.Windows.Forms.Form
+    Inherits MasterMaintenance
+
+    Public Sub New()
+        MyBase.New("　集計用業態マスタ", "MasterIndustry", "INDUSTRY_CODE", "INDUSTRY_NAME")
+        CorpOnly = True
+        AddField("INDUSTRY_NAME", "業態名", FieldKind.Text)
+    End Sub
+
 End Class

@@ -18,8 +18,8 @@
 --     datetime, stored as 'yyyy-MM-dd HH:mm:ss' text.
 --   * Every table has a PRIMARY KEY, because the program writes through a command builder
 --     that derives UPDATE and DELETE from it (MsSqlCeDataBase.MsSqlCeDataBaseUpdate).
---     Only key columns are NOT NULL. Four tables whose natural key the code never shows
---     (DataDandW, DataExpenses, DataCustomerBottle, MasterIndustry) get a surrogate
+--     Only key columns are NOT NULL. Three tables whose natural key the code never shows
+--     (DataDandW, DataExpenses, DataCustomerBottle) get a surrogate
 --     ROW_ID INTEGER PRIMARY KEY, which SQLite fills itself when a row is inserted with NULL.
 --   * Japanese column names are written exactly as the code uses them.
 --
@@ -862,14 +862,16 @@ CREATE TABLE MasterDescription (
     PRIMARY KEY (CORP_CODE, SECTYPE_CODE, SECTION_CODE, DESCRIPTION_CODE)
 );
 
--- Filtered by CORP_CODE alone (and LAST_UPDATE_DAY for uploads). No other column is referenced
--- in this source, so a surrogate key is used.
+-- Filtered by CORP_CODE alone (and LAST_UPDATE_DAY for uploads): the business types are kept
+-- per company. INDUSTRY_CODE/INDUSTRY_NAME are the columns IndustryMaster maintains.
 CREATE TABLE MasterIndustry (
-    ROW_ID           INTEGER PRIMARY KEY,   -- surrogate (GUESS)
-    CORP_CODE        int,
+    CORP_CODE        int NOT NULL,
+    INDUSTRY_CODE    int NOT NULL,
+    INDUSTRY_NAME    nvarchar(100),
     SECTYPE_CODE     int,
     SECTION_CODE     int,
-    LAST_UPDATE_DAY  int
+    LAST_UPDATE_DAY  int,
+    PRIMARY KEY (CORP_CODE, INDUSTRY_CODE)
 );
 
 CREATE TABLE MasterStaff (
