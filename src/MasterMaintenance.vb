@@ -253,23 +253,28 @@ Public Class MasterMaintenance
 
     Private Sub ShowValues()
         For i As Integer = 0 To Fields.Count - 1
-            Dim v As Object = dtNewData.Rows(0)(Fields(i).ColumnName)
-            Select Case Fields(i).Kind
-                Case FieldKind.Choice
-                    DirectCast(FieldControls(i), ComboBox).SelectedValue = If(IsDBNull(v), -1, CInt(v))
-                Case FieldKind.Number
-                    FieldControls(i).Text = If(IsDBNull(v), "", CDbl(v).ToString("#,0.##"))
-                Case FieldKind.DateValue
-                    FieldControls(i).Text = If(IsDBNull(v), "", CDate(v).ToString("yyyy/MM/dd"))
-                Case Else
-                    FieldControls(i).Text = If(IsDBNull(v), "", CStr(v))
-            End Select
+            ShowValue(i)
         Next
+    End Sub
+
+    Private Sub ShowValue(ByVal i As Integer)
+        Dim v As Object = dtNewData.Rows(0)(Fields(i).ColumnName)
+        Select Case Fields(i).Kind
+            Case FieldKind.Choice
+                DirectCast(FieldControls(i), ComboBox).SelectedValue = If(IsDBNull(v), -1, CInt(v))
+            Case FieldKind.Number
+                FieldControls(i).Text = If(IsDBNull(v), "", CDbl(v).ToString("#,0.##"))
+            Case FieldKind.DateValue
+                FieldControls(i).Text = If(IsDBNull(v), "", CDate(v).ToString("yyyy/MM/dd"))
+            Case Else
+                FieldControls(i).Text = If(IsDBNull(v), "", CStr(v))
+        End Select
     End Sub
 
     Private Sub FieldButton_Click(sender As Object, e As EventArgs)
         Try
-            Dim f As MasterField = Fields(CInt(DirectCast(sender, Control).Tag))
+            Dim i As Integer = CInt(DirectCast(sender, Control).Tag)
+            Dim f As MasterField = Fields(i)
             Dim v As Object = dtNewData.Rows(0)(f.ColumnName)
             Select Case f.Kind
                 Case FieldKind.Text
@@ -294,7 +299,7 @@ Public Class MasterMaintenance
                     EntryDateDialog.Close()
                     EntryDateDialog.Dispose()
             End Select
-            ShowValues()
+            ShowValue(i)
         Catch ex As Exception
 
         End Try
@@ -407,12 +412,15 @@ Public Class ItemMaintenance
         AddField("PRICE", "単価", FieldKind.Number, InGrid:=True)
     End Sub
 
-    '　サービス料・消費税・軽減税率・値割引の対象（新しい行の既定値つき）
+    '　サービス料・消費税・軽減税率・値割引の対象とサブスク（新しい行の既定値つき）
     Protected Sub AddTargets()
         For Each target As String() In {New String() {"SERVICE_TARGET", "サービス料", "1"}, New String() {"CTAX_TARGET", "消費税", "1"}, New String() {"RTAX_TARGET", "軽減税率", "0"}, New String() {"DISCOUNT_TARGET", "値割引", "1"}}
             NewRowValues(target(0)) = CInt(target(2))
             AddField(target(0), target(1), FieldKind.Choice, "1:対象,0:対象外")
         Next
+        '　この番号以上のサブスクの会員に その割引率（ModuleGlobalAccount.SubscriptionSetting）
+        NewRowValues("SUBSCRIPTION_CODE") = 0
+        AddField("SUBSCRIPTION_CODE", "サブスク", FieldKind.Choice, ChoicesFrom("MasterSubscription", "SUBSCRIPTION_CODE", "SUBSCRIPTION_NAME", "0:なし"))
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' 従業員マスタ: MasterStaff (STAFF_FLG 1 cast, 2 staff, 3 manager; EXT_DAY the leaving day). A
-''' new cast or staff member gets the reward and salary master rows as the salary screens make them.
+''' new cast or staff member gets the reward and salary master rows as the salary screens make them;
+''' a deleted one loses them, since the next new member takes the freed code.
 ''' </summary>
 Public Class StaffMaintenance
     Inherits MasterMaintenance
@@ -17,11 +18,25 @@ Public Class StaffMaintenance
     End Sub
 
     Protected Overrides Sub AfterWrite(ByVal Mode As Integer, ByVal Row As DataRow)
-        If Mode = 3 Then Exit Sub
-        StaffSalaryMasterInit()
-        ServerStaffSalaryMasterInit(ds)
-        HostessRewardMasterInit()
-        ServerHostessRewardMasterInit(ds)
+        If Mode = 3 Then
+            '　削除した人の給与・報酬マスタも消す（その番号は次に追加する人が使う）
+            Dim inf As New InterfaceMulti
+            For Each table As String In {"MasterStaffSalary", "MasterHostessReward"}
+                Dim strSQL As String = "SELECT * FROM " & table & " WHERE CORP_CODE = " & CInt(Row("CORP_CODE")) & " AND SECTYPE_CODE = " & CInt(Row("SECTYPE_CODE")) & " AND SECTION_CODE = " & CInt(Row("SECTION_CODE")) & " AND STAFF_CODE = " & CInt(Row("STAFF_CODE"))
+                Dim dsPay As New DataSet
+                If inf.DataBaseRead(strSQL, dsPay, table, -1, False, 0) > 0 AndAlso inf.DataBaseUpdate(strSQL, dsPay, table, 3, -1, False, 0) Then ServerUp(strSQL, dsPay, table, 3)
+            Next
+            Exit Sub
+        End If
+        '　キャストは報酬マスタ、スタッフ・管理者は給与マスタ（無ければ作る）
+        Select Case CInt(Row("STAFF_FLG"))
+            Case 1
+                HostessRewardMasterInit()
+                ServerHostessRewardMasterInit(ds)
+            Case 2, 3
+                StaffSalaryMasterInit()
+                ServerStaffSalaryMasterInit(ds)
+        End Select
     End Sub
 
 End Class
