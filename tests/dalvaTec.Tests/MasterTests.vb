@@ -60,14 +60,15 @@ Public Class MasterTests
         m.Button201.PerformClick()
     End Sub
 
-    '　2 件追加、1 件目を変更、2 件目を削除（画面の一覧の順）
-    Private Shared Sub AddTwoChangeOneDeleteOne(ByVal m As MasterMaintenance, ByVal first As String, ByVal second As String, ByVal changed As String)
+    '　2 件追加、1 件目を（more の入力もして）変更、2 件目を削除（画面の一覧の順）
+    Private Shared Sub AddTwoChangeOneDeleteOne(ByVal m As MasterMaintenance, ByVal first As String, ByVal second As String, ByVal changed As String, Optional ByVal more As Action(Of MasterMaintenance) = Nothing)
         Dim before As Integer = m.DataGridViewList.Rows.Count
         Add(m, first)
         Add(m, second)
         Assert.Equal(before + 2, m.DataGridViewList.Rows.Count)
         m.DataGridViewList.Rows(before).Selected = True
         Text(m, 0, changed)
+        If more IsNot Nothing Then more(m)
         m.Button202.PerformClick()
         m.DataGridViewList.Rows(before + 1).Selected = True
         m.Button203.PerformClick()
@@ -102,10 +103,7 @@ Public Class MasterTests
     Public Sub MenuItemIsListedByPositionAndSoldInAccount()
         OpenStore()
         Run(New MenuItemMaintenance, Sub(m)
-                                         AddTwoChangeOneDeleteOne(m, "ビール", "焼酎", "生ビール")
-                                         m.DataGridViewList.Rows(0).Selected = True
-                                         Num(m, 1, 800)
-                                         m.Button202.PerformClick()
+                                         AddTwoChangeOneDeleteOne(m, "ビール", "焼酎", "生ビール", Sub(c) Num(c, 1, 800))
                                      End Sub)
         Assert.Equal("1|生ビール|800|0|3|1|0|20261214", TestDatabase.Sqlite("SELECT ITEM_CODE, ITEM_NAME, PRICE, SET_FLG, DISPLAY_KBN, CTAX_TARGET, RTAX_TARGET, LAST_UPDATE_DAY FROM MasterItem WHERE ITEM_CODE > 0;"))
 
@@ -132,10 +130,7 @@ Public Class MasterTests
     Public Sub SetIsChosenInCustomerSelectList()
         OpenStore()
         Run(New SetItemMaintenance, Sub(m)
-                                        AddTwoChangeOneDeleteOne(m, "Aセット", "Bセット", "VIPセット")
-                                        m.DataGridViewList.Rows(0).Selected = True
-                                        Num(m, 2, 90)
-                                        m.Button202.PerformClick()
+                                        AddTwoChangeOneDeleteOne(m, "Aセット", "Bセット", "VIPセット", Sub(c) Num(c, 2, 90))
                                     End Sub)
         Assert.Equal("VIPセット|1|1|90", TestDatabase.Sqlite("SELECT ITEM_NAME, SET_FLG, DISPLAY_KBN, TIME_UNIT FROM MasterItem WHERE ITEM_CODE > 0;"))
         ShowAndClose(New CustomerSelectList With {.TABLE_NO = 1, .ENTRY_TIME = Now})
@@ -146,11 +141,10 @@ Public Class MasterTests
     Public Sub NominationKindAndBackAreStored()
         OpenStore()
         Run(New NominateItemMaintenance, Sub(m)
-                                             AddTwoChangeOneDeleteOne(m, "本指名", "同伴", "場内指名")
-                                             m.DataGridViewList.Rows(0).Selected = True
-                                             Choose(m, 2, 13)
-                                             Num(m, 3, 1500)
-                                             m.Button202.PerformClick()
+                                             AddTwoChangeOneDeleteOne(m, "本指名", "同伴", "場内指名", Sub(c)
+                                                                                               Choose(c, 2, 13)
+                                                                                               Num(c, 3, 1500)
+                                                                                           End Sub)
                                          End Sub)
         Assert.Equal("場内指名|13|2|1500", TestDatabase.Sqlite("SELECT ITEM_NAME, SET_FLG, DISPLAY_KBN, BACK_PRICE FROM MasterItem WHERE ITEM_CODE > 0;"))
     End Sub
@@ -159,11 +153,10 @@ Public Class MasterTests
     Public Sub DiscountIsListedInDiscountSelectList()
         OpenStore()
         Run(New DiscountMaintenance, Sub(m)
-                                         AddTwoChangeOneDeleteOne(m, "学割", "社割", "早割")
-                                         m.DataGridViewList.Rows(0).Selected = True
-                                         Choose(m, 1, 2)
-                                         Num(m, 3, 1000)
-                                         m.Button202.PerformClick()
+                                         AddTwoChangeOneDeleteOne(m, "学割", "社割", "早割", Sub(c)
+                                                                                           Choose(c, 1, 2)
+                                                                                           Num(c, 3, 1000)
+                                                                                       End Sub)
                                      End Sub)
         Assert.Equal("1|早割|2|1000", TestDatabase.Sqlite("SELECT DISCOUNT_CODE, DISCOUNT_NAME, DISCOUNT_FLG, DISCOUNT_AMOUNT FROM MasterDiscount;"))
         ShowAndClose(New DiscountSelectList)
@@ -174,10 +167,7 @@ Public Class MasterTests
     Public Sub SubscriptionRateAppliesToItsCustomersCheck()
         OpenStore()
         Run(New SubscriptionMaster, Sub(m)
-                                        AddTwoChangeOneDeleteOne(m, "ゴールド", "シルバー", "プラチナ")
-                                        m.DataGridViewList.Rows(0).Selected = True
-                                        Num(m, 1, 20)
-                                        m.Button202.PerformClick()
+                                        AddTwoChangeOneDeleteOne(m, "ゴールド", "シルバー", "プラチナ", Sub(c) Num(c, 1, 20))
                                     End Sub)
         Assert.Equal("1|プラチナ|20", TestDatabase.Sqlite("SELECT SUBSCRIPTION_CODE, SUBSCRIPTION_NAME, DISCOUNT_RATE FROM MasterSubscription;"))
         '　その会員と、サブスク対象の品目を画面で登録する
