@@ -177,6 +177,7 @@ Public Class MasterMaintenance
             With DGV
                 .Columns.Clear()
                 .AutoGenerateColumns = False
+                .RowTemplate.Height = 30
                 .DataSource = dt
 
                 Dim shown As New List(Of MasterField)
@@ -187,9 +188,8 @@ Public Class MasterMaintenance
                     column.SortMode = DataGridViewColumnSortMode.NotSortable
                     column.DefaultCellStyle.Font = New System.Drawing.Font(GridDefaultFont, GridDefaultFontSize)
                     column.DefaultCellStyle.Alignment = If(f.Kind = FieldKind.Number, DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.MiddleLeft)
-                    column.DefaultCellStyle.Format = "#,0.##"
-                    column.Width = If(f.ColumnName = CodeColumn, 70, 100)
-                    If f.ColumnName = NameColumn Then column.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                    column.DefaultCellStyle.Format = If(f.Kind = FieldKind.Number, "#,0.##", If(f.Kind = FieldKind.DateValue, "yyyy/MM/dd", ""))
+                    column.Width = If(f.ColumnName = CodeColumn, 60, 90)
                     .Columns.Add(column)
                 Next
 
@@ -211,7 +211,6 @@ Public Class MasterMaintenance
                 .AllowUserToAddRows = False
                 .AllowUserToDeleteRows = False
                 .AllowUserToResizeRows = False
-                .RowTemplate.Height = 30
                 .SelectionMode = DataGridViewSelectionMode.FullRowSelect
                 .MultiSelect = False
                 .Cursor = Cursors.Hand
@@ -220,6 +219,7 @@ Public Class MasterMaintenance
                 .ClearSelection()
                 .CurrentCell = Nothing
             End With
+            DataGridViewList_Resize(DGV, EventArgs.Empty)
         Catch ex As Exception
             Dim msgfrm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             msgfrm.ShowDialog()
@@ -227,6 +227,16 @@ Public Class MasterMaintenance
             msgfrm.Dispose()
         End Try
         isBinding = False
+    End Sub
+
+    '　名称の列は 一覧の幅からほかの列（とスクロールバー）を除いた残り
+    Private Sub DataGridViewList_Resize(sender As Object, e As EventArgs) Handles DataGridViewList.Resize
+        If Not DataGridViewList.Columns.Contains(NameColumn) Then Exit Sub
+        Dim others As Integer = 0
+        For Each column As DataGridViewColumn In DataGridViewList.Columns
+            If column.Name <> NameColumn Then others += column.Width
+        Next
+        DataGridViewList.Columns(NameColumn).Width = Math.Max(80, DataGridViewList.ClientSize.Width - others - 22)
     End Sub
 
     Private Sub DataGridViewList_SelectionChanged(sender As Object, e As EventArgs) Handles DataGridViewList.SelectionChanged

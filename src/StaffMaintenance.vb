@@ -9,6 +9,7 @@ Public Class StaffMaintenance
     Public Sub New()
         MyBase.New("　従業員マスタ", "MasterStaff", "STAFF_CODE", "STAFF_NAME")
         NewRowValues("STAFF_FLG") = 1
+        NewRowValues("BACK_07") = 0
         AddField("STAFF_NAME", "氏名", FieldKind.Text)
         AddField("STAFF_FLG", "区分", FieldKind.Choice, "1:キャスト,2:スタッフ,3:管理者")
         AddField("E_MAIL", "E-Mail", FieldKind.Text)
