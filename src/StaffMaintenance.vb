@@ -1,7 +1,7 @@
 ''' <summary>
 ''' 従業員マスタ: MasterStaff (STAFF_FLG 1 cast, 2 staff, 3 manager; EXT_DAY the leaving day). A
 ''' new cast or staff member gets the reward and salary master rows as the salary screens make them;
-''' a deleted one loses them, since the next new member takes the freed code.
+''' those rows follow a change of name, and go with a deleted member, whose code the next one takes.
 ''' </summary>
 Public Class StaffMaintenance
     Inherits MasterMaintenance
@@ -19,16 +19,19 @@ Public Class StaffMaintenance
     End Sub
 
     Protected Overrides Sub AfterWrite(ByVal Mode As Integer, ByVal Row As DataRow)
-        If Mode = 3 Then
-            '　削除した人の給与・報酬マスタも消す（その番号は次に追加する人が使う）
+        '　給与・報酬マスタのその人の行は 削除なら消し（番号は次に追加する人が使う）、変更なら氏名を合わせる
+        If Mode <> 1 Then
             Dim inf As New InterfaceMulti
             For Each table As String In {"MasterStaffSalary", "MasterHostessReward"}
                 Dim strSQL As String = "SELECT * FROM " & table & " WHERE CORP_CODE = " & CInt(Row("CORP_CODE")) & " AND SECTYPE_CODE = " & CInt(Row("SECTYPE_CODE")) & " AND SECTION_CODE = " & CInt(Row("SECTION_CODE")) & " AND STAFF_CODE = " & CInt(Row("STAFF_CODE"))
                 Dim dsPay As New DataSet
-                If inf.DataBaseRead(strSQL, dsPay, table, -1, False, 0) > 0 AndAlso inf.DataBaseUpdate(strSQL, dsPay, table, 3, -1, False, 0) Then ServerUp(strSQL, dsPay, table, 3)
+                If inf.DataBaseRead(strSQL, dsPay, table, -1, False, 0) < 1 Then Continue For
+                dsPay.Tables(table).Rows(0)("STAFF_NAME") = Row("STAFF_NAME")
+                dsPay.Tables(table).Rows(0)("LAST_UPDATE_DAY") = BUSINESS_TODAY(ds)
+                If inf.DataBaseUpdate(strSQL, dsPay, table, Mode, -1, False, 0) Then ServerUp(strSQL, dsPay, table, Mode)
             Next
-            Exit Sub
         End If
+        If Mode = 3 Then Exit Sub
         '　キャストは報酬マスタ、スタッフ・管理者は給与マスタ（無ければ作る）
         Select Case CInt(Row("STAFF_FLG"))
             Case 1

@@ -199,7 +199,7 @@ Public Class MasterTests
                                       Add(m, "ボーイ", Sub(c) Choose(c, 1, 2))
                                   End Sub)
         Assert.Equal("1|あいり|1" & vbLf & "2|ボーイ|2", TestDatabase.Sqlite("SELECT STAFF_CODE, STAFF_NAME, STAFF_FLG FROM MasterStaff ORDER BY STAFF_CODE;"))
-        Assert.Equal("1|あい", TestDatabase.Sqlite("SELECT STAFF_CODE, STAFF_NAME FROM MasterHostessReward;"))
+        Assert.Equal("1|あいり", TestDatabase.Sqlite("SELECT STAFF_CODE, STAFF_NAME FROM MasterHostessReward;"))
         Assert.Equal("2|ボーイ", TestDatabase.Sqlite("SELECT STAFF_CODE, STAFF_NAME FROM MasterStaffSalary;"))
         '　会計中（Account が DataDetails を持つ）に、出勤中のキャストを選ぶ
         Call New InterfaceMulti().DataBaseRead("SELECT * FROM DataDetails WHERE CHECK_NO = -1", GlobalInformation.ds, "DataDetails")
