@@ -129,7 +129,7 @@ Partial Public Class AttendanceEntry
         End Try
     End Sub
 
-    Private Sub Button27_Click(sender As Object, e As EventArgs)
+    Private Sub Button27_Click(sender As Object, e As EventArgs) Handles Button27.Click
         Try
             ComboBox2.SelectedIndex = -1
         Catch ex As Exception
@@ -137,7 +137,7 @@ Partial Public Class AttendanceEntry
         End Try
     End Sub
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
         Try
             DataGridViewAttendance.ClearSelection()
             If ComboBox2.SelectedIndex = -1 Then
@@ -150,7 +150,7 @@ Partial Public Class AttendanceEntry
         End Try
     End Sub
 
-    Private Sub Button29_Click(sender As Object, e As EventArgs)
+    Private Sub Button29_Click(sender As Object, e As EventArgs) Handles Button29.Click
         Try
             TextBoxRun.Visible = True
             TextBoxRun2.Visible = True

@@ -143,7 +143,7 @@ Partial Public Class AttendanceEntry
     End Sub
 
     ' [OK]Click
-    Private Sub Button204_Click(sender As Object, e As EventArgs)
+    Private Sub Button204_Click(sender As Object, e As EventArgs) Handles Button204.Click
         Try
             ' On a form shown with ShowDialog, setting DialogResult closes it and returns OK to
             ' the caller.

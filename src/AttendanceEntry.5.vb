@@ -7,7 +7,7 @@ Partial Public Class AttendanceEntry
     ''' This edits COMPANION and shows it in Label20. The other editors below follow the same steps
     ''' for their own column and label.
     ''' </summary>
-    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
         Try
             ' With no grid row selected, the editor does not open and the row is not touched.
             If DataGridViewAttendance.SelectedRows.Count < 1 Then
@@ -49,7 +49,7 @@ Partial Public Class AttendanceEntry
     ''' <summary>
     ''' This edits COMPANION_BACK_AMOUNT, shown in Label19 rounded to a whole number.
     ''' </summary>
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         Try
             If DataGridViewAttendance.SelectedRows.Count < 1 Then
                 Exit Sub
@@ -81,7 +81,7 @@ Partial Public Class AttendanceEntry
     ''' <summary>
     ''' This edits NOMINATION, shown in Label18 rounded to a whole number.
     ''' </summary>
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         Try
             If DataGridViewAttendance.SelectedRows.Count < 1 Then
                 Exit Sub
@@ -113,7 +113,7 @@ Partial Public Class AttendanceEntry
     ''' <summary>
     ''' This edits NOMINATION_BACK_AMOUNT, shown in Label17 rounded to a whole number.
     ''' </summary>
-    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         Try
             If DataGridViewAttendance.SelectedRows.Count < 1 Then
                 Exit Sub
@@ -405,7 +405,7 @@ Partial Public Class AttendanceEntry
     ''' This saves the memo, work condition and recalculation choice, first locally and then to the
     ''' server, and then refreshes the list.
     ''' </summary>
-    Private Sub Button201_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button201_Click(sender As System.Object, e As System.EventArgs) Handles Button201.Click
         Dim RECEIPT As New InterfaceMulti
         Try
             Dim SQL As String

@@ -1,0 +1,163 @@
+''' <summary>
+''' Pieces that the list screens share: scaling on resize, the period buttons (今日・全期・前期・後期),
+''' the entry dialogs for a field and the look of a list grid.
+''' </summary>
+Public Module ModuleScreen
+
+    '　最初の描画時の DPI を百分率にする（96・120・144・192 以外は今の値のまま）
+    Public Function DpiPercentOf(ByVal g As Graphics, ByVal Current As Integer) As Integer
+        Select Case CInt(g.DpiX)
+            Case 96 : Return 100
+            Case 120 : Return 125
+            Case 144 : Return 150
+            Case 192 : Return 200
+        End Select
+        Return Current
+    End Function
+
+    '　前回の大きさとの比で直下のコントロールとフォントを拡大縮小し、基準を今の大きさにする
+    '　（Load が基準を決めるまでは何もしない：Load 前の自動スケーリングはコントロールも縮めている）
+    Public Sub ScaleControls(ByVal f As Form, ByRef OriginalSize As Size)
+        If f.WindowState = FormWindowState.Minimized OrElse OriginalSize.IsEmpty Then Exit Sub
+        f.SuspendLayout()
+        Dim scale As New SizeF(CSng(f.ClientSize.Width / OriginalSize.Width), CSng(f.ClientSize.Height / OriginalSize.Height))
+        For Each ctrl As Control In f.Controls
+            '　ListBox・ComboBox は IntegralHeight を切らないと文字が欠ける
+            If TypeOf ctrl Is ListBox Then CType(ctrl, ListBox).IntegralHeight = False
+            If TypeOf ctrl Is ComboBox Then CType(ctrl, ComboBox).IntegralHeight = False
+            ctrl.Font = New Font(ctrl.Font.FontFamily, ctrl.Font.Size * scale.Height, ctrl.Font.Style, ctrl.Font.Unit)
+            ctrl.Scale(scale)
+        Next
+        OriginalSize = f.ClientSize
+        f.ResumeLayout()
+    End Sub
+
+    '　期間の区分（0:今日 1:全期 2:前期 3:後期）を開始日・終了日（yyyyMMdd）から決める
+    Public Function PeriodOf(ByVal DayFrom As Integer, ByVal DayTo As Integer) As Integer
+        If DayFrom = DayTo Then Return 0
+        If DayTo Mod 100 = 15 Then Return 2
+        If DayFrom Mod 100 = 16 Then Return 3
+        Return 1
+    End Function
+
+    '　押された期間ボタンを緑にし、ほかを元の色に戻す（Buttons は今日・全期・前期・後期の順）
+    Public Sub PeriodColor(ByVal Period As Integer, ByVal ParamArray Buttons() As Control)
+        For i As Integer = 0 To Buttons.Length - 1
+            Buttons(i).BackColor = If(i = Period, Color.Green, Nothing)
+        Next
+    End Sub
+
+    '　期間ボタンの開始日・終了日を From ボタンの年月から書く（今日は営業日）
+    Public Sub PeriodRange(ByVal Period As Integer, ByVal ButtonFrom As Control, ByVal ButtonTo As Control)
+        Dim first As Date = CDate(CInt(Mid(Replace(ButtonFrom.Text, "/", ""), 1, 6) & "01").ToString("0000/00/00"))
+        Dim dayFrom As Date = first
+        Dim dayTo As Date = first.AddMonths(1).AddDays(-1)
+        Select Case Period
+            Case 0
+                dayFrom = CDate(BUSINESS_TODAY(ds).ToString("0000/00/00"))
+                dayTo = dayFrom
+            Case 2
+                dayTo = first.AddDays(14)
+            Case 3
+                dayFrom = first.AddDays(15)
+        End Select
+        ButtonFrom.Text = dayFrom.ToString("yyyy/MM/dd")
+        ButtonTo.Text = dayTo.ToString("yyyy/MM/dd")
+    End Sub
+
+    '　日付入力（確定で True、クリアで Value = Nothing と True、それ以外は False）
+    Public Function EntryDateValue(ByVal Label As String, ByRef Value As Date) As Boolean
+        Using dialog As New EntryDate With {.ENTRY_LABEL = Label, .ENTRY_DATE = Value}
+            Select Case dialog.ShowDialog()
+                Case DialogResult.OK
+                    Value = dialog.ENTRY_DATE.Date
+                    Return True
+                Case DialogResult.Abort
+                    Value = Nothing
+                    Return True
+            End Select
+        End Using
+        Return False
+    End Function
+
+    '　日時入力（確定で True、クリアで Value = Nothing と True、それ以外は False）
+    Public Function EntryTimeValue(ByVal Label As String, ByRef Value As Date) As Boolean
+        Using dialog As New EntryTime With {.ENTRY_LABEL = Label, .ENTRY_DATE = Value}
+            Select Case dialog.ShowDialog()
+                Case DialogResult.OK
+                    Value = dialog.ENTRY_DATE
+                    DateTimeRound(2, Value)
+                    Return True
+                Case DialogResult.Abort
+                    Value = Nothing
+                    Return True
+            End Select
+        End Using
+        Return False
+    End Function
+
+    '　数値入力（確定のときだけ True）
+    Public Function EntryNumValue(ByVal Label As String, ByRef Value As Double) As Boolean
+        Using dialog As New EntryNum With {.ENTRY_LABEL = Label, .ENTRY_NUM = Value}
+            If dialog.ShowDialog() <> DialogResult.OK Then Return False
+            Value = dialog.ENTRY_NUM
+            Return True
+        End Using
+    End Function
+
+    '　文字入力（確定のときだけ True）
+    Public Function EntryStringValue(ByVal Label As String, ByRef Value As String) As Boolean
+        Using dialog As New EntryString With {.ENTRY_LABEL = Label, .ENTRY_STRING = Value}
+            If dialog.ShowDialog() <> DialogResult.OK Then Return False
+            Value = dialog.ENTRY_STRING
+            Return True
+        End Using
+    End Function
+
+    '　一覧グリッドの共通の見た目（読取専用・行選択・並べ替えなし）で dt を表示する
+    Public Sub ListGridStyle(ByVal DGV As DataGridView, ByVal dt As DataTable)
+        With DGV
+            .Columns.Clear()
+            .AutoGenerateColumns = False
+            .DataSource = dt
+            .BackgroundColor = Color.FromArgb(13, 23, 74)
+            .EnableHeadersVisualStyles = False
+            .ColumnHeadersVisible = True
+            .ColumnHeadersHeight = 30
+            .ColumnHeadersDefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
+            .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+            .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+            .ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.False
+            .ColumnHeadersDefaultCellStyle.BackColor = Color.Black
+            .ColumnHeadersDefaultCellStyle.ForeColor = Color.WhiteSmoke
+            .ColumnHeadersDefaultCellStyle.SelectionBackColor = Color.Black
+            .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+            .DefaultCellStyle.SelectionBackColor = Color.Green
+            .DefaultCellStyle.ForeColor = Color.White
+            .DefaultCellStyle.BackColor = Color.FromArgb(13, 23, 74)
+            .DefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
+            .ReadOnly = True
+            .RowHeadersVisible = False
+            .AllowUserToAddRows = False
+            .AllowUserToDeleteRows = False
+            .AllowUserToResizeColumns = True
+            .AllowUserToResizeRows = False
+            .ScrollBars = ScrollBars.Both
+            .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+            .MultiSelect = False
+            .Cursor = Cursors.Hand
+            .RowTemplate.Height = 30
+        End With
+    End Sub
+
+    '　一覧グリッドに列を足す（並べ替えなし：行の位置が表の行の位置のまま）
+    Public Sub ListGridColumn(ByVal DGV As DataGridView, ByVal Name As String, ByVal Header As String, ByVal Width As Integer,
+                              Optional ByVal Format As String = "", Optional ByVal Align As DataGridViewContentAlignment = DataGridViewContentAlignment.MiddleLeft)
+        Dim column As New DataGridViewTextBoxColumn With {.DataPropertyName = Name, .Name = Name, .HeaderText = Header, .Width = Width,
+                                                          .SortMode = DataGridViewColumnSortMode.NotSortable}
+        column.DefaultCellStyle.Format = Format
+        column.DefaultCellStyle.Alignment = Align
+        DGV.Columns.Add(column)
+    End Sub
+
+End Module
