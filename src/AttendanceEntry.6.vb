@@ -75,15 +75,8 @@ Partial Public Class AttendanceEntry
     '　前期（1日～15日）・後期（16日～月末）
     Private Sub ButtonPeriod2_Click(sender As Object, e As EventArgs) Handles ButtonPeriod2.Click, ButtonPeriod3.Click
         Try
-            Dim period As Integer = If(sender Is ButtonPeriod2, 2, 3)
-            PeriodColor(period, ButtonPeriod0, ButtonPeriod1, ButtonPeriod2, ButtonPeriod3)
-            PeriodRange(period, ButtonFrom, ButtonTo)
-            DataGridViewAttendance.ClearSelection()
-            If ComboBox2.SelectedIndex = -1 Then
-                ListDisplay(-1)
-            Else
-                ListDisplay(CInt(ComboBox2.SelectedValue))
-            End If
+            PeriodSelect(sender, ButtonFrom, ButtonTo, ButtonPeriod0, ButtonPeriod1, ButtonPeriod2, ButtonPeriod3)
+            ComboBox2_SelectedIndexChanged(sender, e)
         Catch ex As Exception
 
         End Try
@@ -155,11 +148,7 @@ Partial Public Class AttendanceEntry
             GlobalInformation.ServerAttendanceUpdate(GlobalInformation.ds)
             TextBoxRun.Visible = False
             TextBoxRun2.Visible = False
-            If ComboBox2.SelectedIndex = -1 Then
-                ListDisplay(-1)
-            Else
-                ListDisplay(CInt(ComboBox2.SelectedValue))
-            End If
+            ComboBox2_SelectedIndexChanged(sender, e)
         Catch ex As Exception
 
         End Try

@@ -47,12 +47,14 @@ Public Module ModuleScreen
         Next
     End Sub
 
-    '　期間ボタンの開始日・終了日を From ボタンの年月から書く（今日は営業日）
-    Public Sub PeriodRange(ByVal Period As Integer, ByVal ButtonFrom As Control, ByVal ButtonTo As Control)
+    '　期間ボタンが押されたとき：色を変え、From ボタンの年月から開始日・終了日を書く（今日は営業日）
+    Public Sub PeriodSelect(ByVal Pressed As Object, ByVal ButtonFrom As Control, ByVal ButtonTo As Control, ByVal ParamArray Buttons() As Control)
+        Dim period As Integer = Array.IndexOf(Buttons, Pressed)
+        PeriodColor(period, Buttons)
         Dim first As Date = CDate(CInt(Mid(Replace(ButtonFrom.Text, "/", ""), 1, 6) & "01").ToString("0000/00/00"))
         Dim dayFrom As Date = first
         Dim dayTo As Date = first.AddMonths(1).AddDays(-1)
-        Select Case Period
+        Select Case period
             Case 0
                 dayFrom = CDate(BUSINESS_TODAY(ds).ToString("0000/00/00"))
                 dayTo = dayFrom
@@ -65,28 +67,16 @@ Public Module ModuleScreen
         ButtonTo.Text = dayTo.ToString("yyyy/MM/dd")
     End Sub
 
-    '　日付入力（確定で True、クリアで Value = Nothing と True、それ以外は False）
-    Public Function EntryDateValue(ByVal Label As String, ByRef Value As Date) As Boolean
-        Using dialog As New EntryDate With {.ENTRY_LABEL = Label, .ENTRY_DATE = Value}
-            Select Case dialog.ShowDialog()
-                Case DialogResult.OK
-                    Value = dialog.ENTRY_DATE.Date
-                    Return True
-                Case DialogResult.Abort
-                    Value = Nothing
-                    Return True
-            End Select
-        End Using
-        Return False
-    End Function
-
-    '　日時入力（確定で True、クリアで Value = Nothing と True、それ以外は False）
-    Public Function EntryTimeValue(ByVal Label As String, ByRef Value As Date) As Boolean
-        Using dialog As New EntryTime With {.ENTRY_LABEL = Label, .ENTRY_DATE = Value}
-            Select Case dialog.ShowDialog()
+    '　日付（WithTime で日時）入力：確定で True、クリアで Value = Nothing と True、それ以外は False
+    Public Function EntryDateValue(ByVal Label As String, ByRef Value As Date, Optional ByVal WithTime As Boolean = False) As Boolean
+        Dim dialog As Object = If(WithTime, CType(New EntryTime, Form), New EntryDate)
+        dialog.ENTRY_LABEL = Label
+        dialog.ENTRY_DATE = Value
+        Using CType(dialog, Form)
+            Select Case CType(dialog, Form).ShowDialog()
                 Case DialogResult.OK
                     Value = dialog.ENTRY_DATE
-                    DateTimeRound(2, Value)
+                    If WithTime Then DateTimeRound(2, Value) Else Value = Value.Date
                     Return True
                 Case DialogResult.Abort
                     Value = Nothing

@@ -146,6 +146,7 @@ Partial Public Class ReservationEntry
                 Exit Sub
             End If
 
+            If FieldMissing(Label30.Text = "", "予約テーブルが指定されていません") Then Exit Sub
             ReservationCreate()
 
             ListDisplay()

@@ -334,10 +334,13 @@ CREATE TABLE DataReservation (
     RESERVATION_NO     int NOT NULL,    -- random 11111111..99999999
     TABLE_NAME         nvarchar(50),
     RESERVATION_DATE   datetime,
-    START_TIME         datetime,        -- appears only in ORDER BY, type GUESS
+    START_TIME         datetime,        -- 開始時間 (ReservationEntry Button6)
+    END_TIME           datetime,        -- 終了時間 (Button5)
+    BUDGET_AMOUNT      int,             -- 予算 (Button4)
     GUEST_CODE         int,
     GUEST_NAME         nvarchar(100),
     GUEST_NUMBER       int,
+    CHILD_NUMBER       int,             -- 子供人数 (Button29)
     MULTI_CODE         int,
     MULTI_NAME         nvarchar(100),
     ZIP                nvarchar(50),
