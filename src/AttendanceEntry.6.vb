@@ -42,10 +42,15 @@ Partial Public Class AttendanceEntry
             SQL &= " AND SECTION_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("SECTION_CODE"))
             SQL &= " ORDER BY STAFF_CODE"
             If New InterfaceMulti().DataBaseRead(SQL, ds, "MasterStaff", -1, False, 0) = -1 Then Exit Sub
+            '　先頭の空欄は全員（-1）：選択解除で位置が先頭に戻っても全員の一覧になる
+            Dim staffList As DataTable = ds.Tables("MasterStaff").Copy
+            Dim allStaff As DataRow = staffList.NewRow
+            allStaff("STAFF_CODE") = -1
+            allStaff("STAFF_NAME") = ""
+            staffList.Rows.InsertAt(allStaff, 0)
             ComboBox2.DisplayMember = "STAFF_NAME"
             ComboBox2.ValueMember = "STAFF_CODE"
-            ComboBox2.DataSource = ds.Tables("MasterStaff").Copy
-            ComboBox2.SelectedIndex = -1
+            ComboBox2.DataSource = staffList
 
             ListDisplay(-1)
             Me.Text = BUSINESS_OPEN_CLOSE(Me.Text)
@@ -58,11 +63,7 @@ Partial Public Class AttendanceEntry
     '画面の描画時にDPIを取得する
     '--------------------------------------
     Private Sub AttendanceEntry_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        If isIgnoreEvent = False Then
-            graphicsDpi = CInt(e.Graphics.DpiX)
-            dpiPercent = DpiPercentOf(e.Graphics, dpiPercent)
-            isIgnoreEvent = True
-        End If
+        FirstPaintDpi(e.Graphics, graphicsDpi, dpiPercent, isIgnoreEvent)
     End Sub
 
     '----------------------------------------------------

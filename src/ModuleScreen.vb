@@ -4,16 +4,18 @@
 ''' </summary>
 Public Module ModuleScreen
 
-    '　最初の描画時の DPI を百分率にする（96・120・144・192 以外は今の値のまま）
-    Public Function DpiPercentOf(ByVal g As Graphics, ByVal Current As Integer) As Integer
-        Select Case CInt(g.DpiX)
-            Case 96 : Return 100
-            Case 120 : Return 125
-            Case 144 : Return 150
-            Case 192 : Return 200
+    '　最初の描画時だけ DPI とその百分率（96・120・144・192 以外は今の値のまま）を取る
+    Public Sub FirstPaintDpi(ByVal g As Graphics, ByRef GraphicsDpi As Integer, ByRef DpiPercent As Integer, ByRef IsIgnoreEvent As Boolean)
+        If IsIgnoreEvent Then Exit Sub
+        GraphicsDpi = CInt(g.DpiX)
+        Select Case GraphicsDpi
+            Case 96 : DpiPercent = 100
+            Case 120 : DpiPercent = 125
+            Case 144 : DpiPercent = 150
+            Case 192 : DpiPercent = 200
         End Select
-        Return Current
-    End Function
+        IsIgnoreEvent = True
+    End Sub
 
     '　前回の大きさとの比で直下のコントロールとフォントを拡大縮小し、基準を今の大きさにする
     '　（Load が基準を決めるまでは何もしない：Load 前の自動スケーリングはコントロールも縮めている）

@@ -23,11 +23,7 @@ Partial Public Class ReservationEntry
     '画面の描画時にDPIを取得する
     '--------------------------------------
     Private Sub ReservationEntry_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        If isIgnoreEvent = False Then
-            graphicsDpi = CInt(e.Graphics.DpiX)
-            dpiPercent = DpiPercentOf(e.Graphics, dpiPercent)
-            isIgnoreEvent = True
-        End If
+        FirstPaintDpi(e.Graphics, graphicsDpi, dpiPercent, isIgnoreEvent)
     End Sub
 
     '----------------------------------------------------
@@ -72,6 +68,8 @@ Partial Public Class ReservationEntry
     Private Sub subDataGridView1(ByVal DGV As DataGridView, ByVal dt As DataTable)
         Try
             ListGridStyle(DGV, dt)
+            '　変更・削除・キャンセル・来店は選ばれたセルの数で選択を確かめるので、セル単位で選ぶ
+            DGV.SelectionMode = DataGridViewSelectionMode.CellSelect
             ListGridColumn(DGV, "START_TIME", "開始", 60, "HH:mm", DataGridViewContentAlignment.MiddleCenter)
             ListGridColumn(DGV, "TABLE_NAME", "テーブル", 70)
             ListGridColumn(DGV, "GUEST_NAME", "予約名", 110)
