@@ -38,37 +38,29 @@ Public Module ScreenTry
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
-    '　ボタンを押し、開いた入力画面に値を入れて確定する
-    Public Sub EnterTime(ByVal button As Button, ByVal value As Date)
-        TestDatabase.WhenShown(Of EntryTime)(Sub(f)
-                                                 f.EntryDateTimePicker.Value = value
-                                                 f.ButtonEntry.PerformClick()
-                                             End Sub)
+    '　ボタンを押し、開いた入力画面 T に fill で値を入れて確定する
+    Public Sub Enter(Of T As Form)(ByVal button As Button, ByVal fill As Action(Of T))
+        TestDatabase.WhenShown(Of T)(Sub(f)
+                                         fill(f)
+                                         CObj(f).ButtonEntry.PerformClick()
+                                     End Sub)
         button.PerformClick()
+    End Sub
+
+    Public Sub EnterTime(ByVal button As Button, ByVal value As Date)
+        Enter(Of EntryTime)(button, Sub(f) f.EntryDateTimePicker.Value = value)
     End Sub
 
     Public Sub EnterDate(ByVal button As Button, ByVal value As Date)
-        TestDatabase.WhenShown(Of EntryDate)(Sub(f)
-                                                 f.EntryDateTimePicker.Value = value
-                                                 f.ButtonEntry.PerformClick()
-                                             End Sub)
-        button.PerformClick()
+        Enter(Of EntryDate)(button, Sub(f) f.EntryDateTimePicker.Value = value)
     End Sub
 
     Public Sub EnterNum(ByVal button As Button, ByVal value As Double)
-        TestDatabase.WhenShown(Of EntryNum)(Sub(f)
-                                                f.txtInput.Text = value.ToString()
-                                                f.ButtonEntry.PerformClick()
-                                            End Sub)
-        button.PerformClick()
+        Enter(Of EntryNum)(button, Sub(f) f.txtInput.Text = value.ToString())
     End Sub
 
     Public Sub EnterString(ByVal button As Button, ByVal value As String)
-        TestDatabase.WhenShown(Of EntryString)(Sub(f)
-                                                   f.txtInput.Text = value
-                                                   f.ButtonEntry.PerformClick()
-                                               End Sub)
-        button.PerformClick()
+        Enter(Of EntryString)(button, Sub(f) f.txtInput.Text = value)
     End Sub
 
     '　ボタンを押し、出たメッセージの文を返す（確認で閉じる）
