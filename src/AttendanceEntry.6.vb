@@ -125,8 +125,11 @@ Partial Public Class AttendanceEntry
             Dim row As DataRow = ds.Tables("DataStaffGrade").Rows(e.RowIndex)
             Select Case DataGridViewAttendance.Columns(e.ColumnIndex).Name
                 Case "WORKING_TIME"
-                    Dim minutes As Integer = Math.Max(0, CInt(row("WORKING_TIME")) - CInt(row("BREAK_TIME")))
-                    e.Value = If(IsDBNull(row("END_TIME")), "", (minutes \ 60).ToString("#0") & ":" & (minutes Mod 60).ToString("00"))
+                    e.Value = ""
+                    If Not IsDBNull(row("END_TIME")) Then
+                        Dim minutes As Integer = Math.Max(0, CInt(row("WORKING_TIME")) - CInt(row("BREAK_TIME")))
+                        e.Value = (minutes \ 60).ToString("#0") & ":" & (minutes Mod 60).ToString("00")
+                    End If
                     e.FormattingApplied = True
                 Case "WORK_CONDITION"
                     Dim found() As DataRow = WorkConditions.Select("VALUE = " & CInt(e.Value))
