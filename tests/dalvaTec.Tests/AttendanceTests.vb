@@ -42,7 +42,7 @@ Public Module ScreenTry
     Public Sub Enter(Of T As Form)(ByVal button As Button, ByVal fill As Action(Of T))
         TestDatabase.WhenShown(Of T)(Sub(f)
                                          fill(f)
-                                         CObj(f).ButtonEntry.PerformClick()
+                                         CType(f.Controls.Find("ButtonEntry", True)(0), Button).PerformClick()
                                      End Sub)
         button.PerformClick()
     End Sub
