@@ -133,6 +133,7 @@ Partial Module ModuleGlobalAttendance
             retc = sqlCeDataBase.MsSqlCeDataBaseRead(SqlConnection, SqlCommand, mySql, ds, "MasterStaffSalaryNotExist", False, 0)
             ' -1 is a read failure and 0 means no matching staff; either way nothing is written.
             If retc = -1 OrElse retc = 0 Then
+                sqlCeDataBase.MsSqlCeDataBaseClose(SqlConnection, False, 0)
                 Exit Sub
             End If
 

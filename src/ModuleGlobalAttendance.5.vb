@@ -46,6 +46,7 @@ Partial Module ModuleGlobalAttendance
             ' -1 means the read failed and 0 means no staff with STAFF_FLG = 1; either way nothing
             ' is created.
             If intRecord = -1 OrElse intRecord = 0 Then
+                MsSqlCeDataBase.MsSqlCeDataBaseClose(SqlCeConnection, False, 0)
                 Exit Sub
             End If
 

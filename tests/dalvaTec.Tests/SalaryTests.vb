@@ -123,4 +123,16 @@ Public Class SalaryTests
         Assert.False(IO.File.Exists(path))
     End Sub
 
+    '　給与の対象者がいなくても、次の報酬マスタ作成が書き込める（接続を開いたままにしない）
+    <Fact>
+    Public Sub MasterInitWithNoMatchingStaffLeavesTheDatabaseWritable()
+        TestDatabase.Create()
+        TestDatabase.LoadGlobals()
+        TestDatabase.Sqlite("INSERT INTO MasterStaff (CORP_CODE, SECTYPE_CODE, SECTION_CODE, STAFF_CODE, STAFF_NAME, STAFF_FLG) VALUES (1, 1, 1, 5, 'さくら', 1);")
+        ModuleGlobalAttendance.StaffSalaryMasterInit()
+        ModuleGlobalAttendance.HostessRewardMasterInit()
+        ModuleGlobalAttendance.StaffSalaryMasterInit()
+        Assert.Equal("5", TestDatabase.Sqlite("SELECT STAFF_CODE FROM MasterHostessReward;"))
+    End Sub
+
 End Class
