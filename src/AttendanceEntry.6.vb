@@ -37,9 +37,7 @@ Partial Public Class AttendanceEntry
             '　従業員（予定作成は ds の MasterStaff を使う）
             Dim SQL As String = "SELECT *"
             SQL &= " FROM MasterStaff"
-            SQL &= " WHERE CORP_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("CORP_CODE"))
-            SQL &= " AND SECTYPE_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("SECTYPE_CODE"))
-            SQL &= " AND SECTION_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("SECTION_CODE"))
+            SQL &= SectionWhere()
             SQL &= " ORDER BY STAFF_CODE"
             If New InterfaceMulti().DataBaseRead(SQL, ds, "MasterStaff", -1, False, 0) = -1 Then Exit Sub
             '　先頭の空欄は全員（-1）：選択解除で位置が先頭に戻っても全員の一覧になる
@@ -90,9 +88,7 @@ Partial Public Class AttendanceEntry
         Try
             Dim SQL As String = "SELECT *"
             SQL &= " FROM DataStaffGrade"
-            SQL &= " WHERE CORP_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("CORP_CODE"))
-            SQL &= " AND SECTYPE_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("SECTYPE_CODE"))
-            SQL &= " AND SECTION_CODE = " & CInt(ds.Tables("DataUser").Rows(0)("SECTION_CODE"))
+            SQL &= SectionWhere()
             SQL &= " AND BUSINESS_DAY >= " & CInt(Replace(ButtonFrom.Text, "/", ""))
             SQL &= " AND BUSINESS_DAY <= " & CInt(Replace(ButtonTo.Text, "/", ""))
             If STAFF_CODE > -1 Then SQL &= " AND STAFF_CODE = " & CInt(STAFF_CODE)

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The skeleton every screen of the program carries, shared by the daily screens' bases
 ''' (DailyPeriodList, DailyLineEntry): the monitor and DPI readings, the scaling of the controls
-''' with the form, and the MessageFormBox they show.
+''' with the form (through ModuleScreen).
 ''' </summary>
 Public Class DailyForm
     Inherits System.Windows.Forms.Form
@@ -42,39 +42,11 @@ Public Class DailyForm
     End Sub
 
     Private Sub DailyForm_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        If isIgnoreEvent = True Then Return
-        graphicsDpi = e.Graphics.DpiX
-        Select Case graphicsDpi
-            Case 96 : dpiPercent = 100
-            Case 120 : dpiPercent = 125
-            Case 144 : dpiPercent = 150
-            Case 192 : dpiPercent = 200
-        End Select
-        isIgnoreEvent = True
+        FirstPaintDpi(e.Graphics, graphicsDpi, dpiPercent, isIgnoreEvent)
     End Sub
 
     Private Sub DailyForm_SizeChanged(sender As Object, e As EventArgs) Handles MyBase.SizeChanged
-        Me.SuspendLayout()
-        If Not Me.WindowState = FormWindowState.Minimized AndAlso originalSize.Width > 0 Then
-            Dim scale As New SizeF(CSng(Me.ClientSize.Width / originalSize.Width), CSng(Me.ClientSize.Height / originalSize.Height))
-            For Each c As Control In Me.Controls
-                ' フォント名、スタイルは変更せず、サイズだけ変えます。
-                c.Font = New Font(c.Font.FontFamily, c.Font.Size * scale.Height, c.Font.Style, c.Font.Unit)
-                c.Scale(scale)
-            Next
-            originalSize = Me.ClientSize
-        End If
-        Me.ResumeLayout()
-    End Sub
-
-    '　MessageFormBox を出す（MessageMode 0/1：確認のみ）
-    Friend Shared Sub ShowMessage(ByVal Text As String, ByVal Mode As Integer)
-        Dim MSG As New MessageFormBox
-        MSG.MessageText = Text
-        MSG.MessageMode = Mode
-        MSG.ShowDialog()
-        MSG.Close()
-        MSG.Dispose()
+        ScaleControls(Me, originalSize)
     End Sub
 
 End Class

@@ -19,10 +19,7 @@ Public Class DailyLineEntry
         Try
             PeriodInit()
             '　摘要マスタ
-            Dim User As DataRow = ds.Tables("DataUser").Rows(0)
-            Dim sql As String = "SELECT * FROM MasterDescription WHERE CORP_CODE = " & CInt(User("CORP_CODE"))
-            sql &= " AND SECTYPE_CODE = " & CInt(User("SECTYPE_CODE")) & " AND SECTION_CODE = " & CInt(User("SECTION_CODE"))
-            sql &= " ORDER BY DESCRIPTION_CODE"
+            Dim sql As String = "SELECT * FROM MasterDescription" & SectionWhere() & " ORDER BY DESCRIPTION_CODE"
             If CI.DataBaseRead(sql, dsLines, "MasterDescription", -1, False, 0) = -1 Then Exit Sub
             ComboBoxDescription.DataSource = dsLines.Tables("MasterDescription")
             ComboBoxDescription.DisplayMember = "DESCRIPTION_NAME"
@@ -42,10 +39,7 @@ Public Class DailyLineEntry
 
     '　期間の明細を読む SELECT（extra は条件・並び順）
     Private Function LineSelect(ByVal extra As String) As String
-        Dim User As DataRow = ds.Tables("DataUser").Rows(0)
-        Dim sql As String = "SELECT * FROM " & LineTable & " WHERE CORP_CODE = " & CInt(User("CORP_CODE"))
-        sql &= " AND SECTYPE_CODE = " & CInt(User("SECTYPE_CODE")) & " AND SECTION_CODE = " & CInt(User("SECTION_CODE"))
-        sql &= " AND " & PeriodColumn & " = " & CInt(PeriodValue)
+        Dim sql As String = "SELECT * FROM " & LineTable & SectionWhere() & " AND " & PeriodColumn & " = " & CInt(PeriodValue)
         If DandWMode Then sql &= " AND VOID_FLG = 0"
         Return sql & extra
     End Function
@@ -72,29 +66,15 @@ Public Class DailyLineEntry
                 .Columns.Clear()
                 .AutoGenerateColumns = False
                 .DataSource = dt
-                If DandWMode Then GridColumn("DW_NAME", "区分", 100, "")
-                GridColumn("DESCRIPTION_NAME", "摘要", 260, "")
-                GridColumn(AmountColumn, "金額", 140, "#,0")
-                GridColumn("MEMO", "メモ", 300, "")
+                If DandWMode Then ListGridColumn(DataGridView1, "DW_NAME", "区分", 100)
+                ListGridColumn(DataGridView1, "DESCRIPTION_NAME", "摘要", 260)
+                ListGridColumn(DataGridView1, AmountColumn, "金額", 140, "#,0", DataGridViewContentAlignment.MiddleRight)
+                ListGridColumn(DataGridView1, "MEMO", "メモ", 300)
                 .ClearSelection()
             End With
         Catch ex As Exception
             ShowMessage(ex.Message, 0)
         End Try
-    End Sub
-
-    Private Sub GridColumn(ByVal Name As String, ByVal Header As String, ByVal Width As Integer, ByVal Format As String)
-        Dim Col As New DataGridViewTextBoxColumn
-        Col.DataPropertyName = Name
-        Col.Name = Name
-        Col.HeaderText = Header
-        Col.Width = Width
-        Col.SortMode = DataGridViewColumnSortMode.NotSortable
-        Col.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-        Col.DefaultCellStyle.Font = New Font(GlobalInformation.GridDefaultFont, GlobalInformation.GridDefaultFontSize)
-        Col.DefaultCellStyle.Format = Format
-        If Format <> "" Then Col.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-        DataGridView1.Columns.Add(Col)
     End Sub
 
     '　選択中の明細（なければ Nothing）

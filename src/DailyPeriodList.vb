@@ -51,17 +51,7 @@ Public Class DailyPeriodList
     Private Sub PeriodSet(ByVal DAY_FROM As Integer, ByVal DAY_TO As Integer)
         ButtonFrom.Text = DAY_FROM.ToString("0000/00/00")
         ButtonTo.Text = DAY_TO.ToString("0000/00/00")
-        Dim Selected As Button = ButtonPeriod1
-        If DAY_FROM = DAY_TO Then
-            Selected = ButtonPeriod0
-        ElseIf DAY_TO Mod 100 = 15 Then
-            Selected = ButtonPeriod2
-        ElseIf DAY_FROM Mod 100 = 16 Then
-            Selected = ButtonPeriod3
-        End If
-        For Each b As Button In {ButtonPeriod0, ButtonPeriod1, ButtonPeriod2, ButtonPeriod3}
-            b.BackColor = If(b Is Selected, Color.Green, Nothing)
-        Next
+        PeriodColor(PeriodOf(DAY_FROM, DAY_TO), ButtonPeriod0, ButtonPeriod1, ButtonPeriod2, ButtonPeriod3)
     End Sub
 
     Private Sub ButtonPeriod_Click(sender As Object, e As EventArgs) Handles ButtonPeriod0.Click, ButtonPeriod1.Click, ButtonPeriod2.Click, ButtonPeriod3.Click
@@ -132,17 +122,8 @@ Public Class DailyPeriodList
             .DataSource = dt
             For Each spec As String In Columns
                 Dim part() As String = spec.Split("|"c)
-                Dim Col As New DataGridViewTextBoxColumn
-                Col.DataPropertyName = part(0)
-                Col.Name = part(0)
-                Col.HeaderText = part(1)
-                Col.Width = If(.Columns.Count = 0, 120, 90)
-                Col.SortMode = DataGridViewColumnSortMode.NotSortable
-                Col.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                Col.DefaultCellStyle.Font = New Font(GlobalInformation.GridDefaultFont, GlobalInformation.GridDefaultFontSize)
-                Col.DefaultCellStyle.Alignment = If(.Columns.Count = 0, DataGridViewContentAlignment.MiddleLeft, DataGridViewContentAlignment.MiddleRight)
-                Col.DefaultCellStyle.Format = part(2)
-                .Columns.Add(Col)
+                ListGridColumn(DGV, part(0), part(1), If(.Columns.Count = 0, 120, 90), part(2),
+                               If(.Columns.Count = 0, DataGridViewContentAlignment.MiddleLeft, DataGridViewContentAlignment.MiddleRight))
             Next
             .Columns(0).Frozen = True
             .ClearSelection()

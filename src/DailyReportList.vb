@@ -15,12 +15,9 @@ Partial Class DailyReportList
     Protected Overrides Sub ListDisplay()
         Dim impMulti As New InterfaceMulti
         Try
-            Dim User As DataRow = ds.Tables("DataUser").Rows(0)
             Dim Sql As String = "SELECT DataSalesSummaryA.* FROM DataSalesSummary AS DataSalesSummaryA INNER JOIN"
             ' 営業日ごとに締（SUMMARY_FLG 3）の最後の SUMMARY_NO だけを取る
-            Sql &= " (SELECT CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, MAX(SUMMARY_NO) AS SUMMARY_NO_MAX FROM DataSalesSummary"
-            Sql &= " WHERE CORP_CODE = " & CInt(User("CORP_CODE")) & " AND SECTYPE_CODE = " & CInt(User("SECTYPE_CODE"))
-            Sql &= " AND SECTION_CODE = " & CInt(User("SECTION_CODE"))
+            Sql &= " (SELECT CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, MAX(SUMMARY_NO) AS SUMMARY_NO_MAX FROM DataSalesSummary" & SectionWhere()
             Sql &= " AND (NOT BUSINESS_DAY < " & CInt(DayFrom) & " AND NOT BUSINESS_DAY > " & CInt(DayTo) & ") AND SUMMARY_FLG = 3"
             Sql &= " GROUP BY CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY) AS DataSalesSummaryB"
             Sql &= " ON DataSalesSummaryA.CORP_CODE = DataSalesSummaryB.CORP_CODE AND DataSalesSummaryA.SECTYPE_CODE = DataSalesSummaryB.SECTYPE_CODE"

@@ -132,9 +132,7 @@ Partial Public Class ExcelOutput
             Dim sSQL As String
             sSQL = "SELECT *"
             sSQL &= " FROM " & TABLE_NAME
-            sSQL &= " WHERE CORP_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0)("CORP_CODE"))
-            sSQL &= " AND SECTYPE_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0)("SECTYPE_CODE"))
-            sSQL &= " AND SECTION_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0)("SECTION_CODE"))
+            sSQL &= SectionWhere()
             sSQL &= " ORDER BY STAFF_CODE, TARGET_MONTH, TARGET_PERIOD"
             If iMulti.DataBaseRead(sSQL, dsWork, TABLE_NAME, -1, False, 0) = -1 Then Return False
 
@@ -144,10 +142,7 @@ Partial Public Class ExcelOutput
 
             '該当データなし
             If rows.Count = 0 Then
-                Dim msgFRM As New MessageFormBox With {.MessageText = "登録データが見つかりません", .MessageMode = 1}
-                msgFRM.ShowDialog()
-                msgFRM.Close()
-                msgFRM.Dispose()
+                ShowMessage("登録データが見つかりません", 1)
                 Return False
             End If
 
@@ -179,10 +174,7 @@ Partial Public Class ExcelOutput
             Return True
 
         Catch ex As Exception
-            Dim msgFRM As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
-            msgFRM.ShowDialog()
-            msgFRM.Close()
-            msgFRM.Dispose()
+            ShowMessage(ex.Message, 0)
             Return False
         End Try
     End Function

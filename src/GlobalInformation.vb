@@ -141,11 +141,7 @@ Public Module GlobalInformation
         Try
             Process.Start(New ProcessStartInfo(FilePath) With {.UseShellExecute = True})
         Catch ex As Exception
-            Dim messageBox As New MessageFormBox
-            messageBox.MessageText = "ファイルを開けませんでした" & vbCrLf & FilePath
-            messageBox.MessageMode = 1
-            messageBox.ShowDialog()
-            messageBox.Dispose()
+            ShowMessage("ファイルを開けませんでした" & vbCrLf & FilePath, 1)
         End Try
     End Sub
 

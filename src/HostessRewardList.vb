@@ -1169,39 +1169,11 @@ Public Class HostessRewardList
 
     '　一覧（DataGridViewList）の色・見出し・選択の設定
     Protected Sub GridStyle(ByVal DGV As DataGridView)
-        With DGV
-            .BackgroundColor = Color.FromArgb(13, 23, 74)
-
-            .EnableHeadersVisualStyles = False
-            .ColumnHeadersVisible = True
-            ' ColumnHeadersHeight is ignored while the mode is AutoSize, which the designer
-            ' sets. The mode leaves AutoSize here so that the height of 30 takes effect. It is
-            ' then locked with DisableResizing further down.
-            .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
-            .ColumnHeadersHeight = 30
-            .ColumnHeadersDefaultCellStyle.Font = New Font(GlobalInformation.GridDefaultFont, GlobalInformation.GridDefaultFontSize)
-            .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
-            .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.False
-            .ColumnHeadersDefaultCellStyle.BackColor = Color.Black
-            .ColumnHeadersDefaultCellStyle.ForeColor = Color.WhiteSmoke
-            .ColumnHeadersDefaultCellStyle.SelectionBackColor = Color.Black
-            .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-
-            .DefaultCellStyle.SelectionBackColor = Color.Green
-            .DefaultCellStyle.ForeColor = Color.White
-            .DefaultCellStyle.BackColor = Color.FromArgb(13, 23, 74)
-            .ReadOnly = True
-            .RowHeadersVisible = False
-            .AllowUserToAddRows = False
-            .AllowUserToDeleteRows = False
-            .AllowUserToResizeColumns = True
-            .AllowUserToResizeRows = False
-            .ScrollBars = ScrollBars.Both
-            .SelectionMode = DataGridViewSelectionMode.FullRowSelect
-            .MultiSelect = False
-            .Cursor = Cursors.Hand
-        End With
+        ' ColumnHeadersHeight is ignored while the mode is AutoSize, which the designer
+        ' sets. The mode leaves AutoSize here so that the height of 30 takes effect. It is
+        ' then locked with DisableResizing in GridLook.
+        DGV.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
+        GridLookHand(DGV)
     End Sub
 
     '　明細書出力（StaffSalaryList は給与明細を出力する）

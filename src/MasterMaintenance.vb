@@ -56,7 +56,7 @@ Public Class MasterMaintenance
     Protected Function ChoicesFrom(ByVal TableName As String, ByVal Code As String, ByVal Name As String, ByVal First As String) As String
         Dim dsChoice As New DataSet
         Dim Choices As String = First
-        If New InterfaceMulti().DataBaseRead("SELECT * FROM " & TableName & StoreWhere() & " ORDER BY " & Code, dsChoice, TableName, -1, False, 0) > 0 Then
+        If New InterfaceMulti().DataBaseRead("SELECT * FROM " & TableName & SectionWhere(CorpOnly) & " ORDER BY " & Code, dsChoice, TableName, -1, False, 0) > 0 Then
             For Each dr As DataRow In dsChoice.Tables(TableName).Rows
                 Choices &= "," & CInt(dr(Code)) & ":" & Replace(Replace(CStr(dr(Name)), ",", "、"), ":", "：")
             Next
@@ -127,29 +127,12 @@ Public Class MasterMaintenance
     End Sub
 
     Private Sub MasterMaintenance_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
-        If Me.WindowState = FormWindowState.Minimized OrElse originalSize.Width = 0 Then Exit Sub
-        '縦横比を計算して、すべてのコントロールのサイズとオフセットを変更する
-        Dim raito As New SizeF(CType(ClientSize.Width / originalSize.Width, Single), CType(ClientSize.Height / originalSize.Height, Single))
-        For Each ctrl As Control In Controls
-            ctrl.Font = New System.Drawing.Font(ctrl.Font.FontFamily, ctrl.Font.Size * raito.Height, ctrl.Font.Style, ctrl.Font.Unit)
-            ctrl.Scale(raito)
-        Next ctrl
-        originalSize = Me.ClientSize
+        ScaleControls(Me, originalSize)
     End Sub
-
-    Private Function StoreWhere() As String
-        Dim User As DataRow = ds.Tables("DataUser").Rows(0)
-        Dim strWhere As String = " WHERE CORP_CODE = " & CInt(User("CORP_CODE"))
-        If Not CorpOnly Then
-            strWhere &= " AND SECTYPE_CODE = " & CInt(User("SECTYPE_CODE"))
-            strWhere &= " AND SECTION_CODE = " & CInt(User("SECTION_CODE"))
-        End If
-        Return strWhere
-    End Function
 
     '　一行を指す SQL（番号のない表は店舗の行）
     Private Function KeySql(ByVal Row As DataRow) As String
-        Dim strSQL As String = "SELECT * FROM " & MasterTable & StoreWhere()
+        Dim strSQL As String = "SELECT * FROM " & MasterTable & SectionWhere(CorpOnly)
         If CodeColumn IsNot Nothing Then strSQL &= " AND " & CodeColumn & " = " & CInt(Row(CodeColumn))
         Return strSQL
     End Function
@@ -157,7 +140,7 @@ Public Class MasterMaintenance
     Private Sub ListDisplay()
         Dim inf As New InterfaceMulti
         Try
-            Dim strSQL As String = "SELECT * FROM " & MasterTable & StoreWhere() & ListFilter
+            Dim strSQL As String = "SELECT * FROM " & MasterTable & SectionWhere(CorpOnly) & ListFilter
             If CodeColumn IsNot Nothing Then strSQL &= " ORDER BY " & CodeColumn
             If fncDataSetCheck(dsMaster, MasterTable) Then dsMaster.Tables.Remove(MasterTable)
             If inf.DataBaseRead(strSQL, dsMaster, MasterTable, -1, False, 0) = -1 Then Exit Sub
@@ -193,26 +176,7 @@ Public Class MasterMaintenance
                     .Columns.Add(column)
                 Next
 
-                .BackgroundColor = Color.FromArgb(13, 23, 74)
-                .EnableHeadersVisualStyles = False
-                .ColumnHeadersVisible = True
-                .ColumnHeadersHeight = 30
-                .ColumnHeadersDefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
-                .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-                .ColumnHeadersDefaultCellStyle.BackColor = Color.Black
-                .ColumnHeadersDefaultCellStyle.ForeColor = Color.WhiteSmoke
-                .ColumnHeadersDefaultCellStyle.SelectionBackColor = Color.Black
-                .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-                .DefaultCellStyle.SelectionBackColor = Color.Green
-                .DefaultCellStyle.ForeColor = Color.White
-                .DefaultCellStyle.BackColor = Color.FromArgb(13, 23, 74)
-                .ReadOnly = True
-                .RowHeadersVisible = False
-                .AllowUserToAddRows = False
-                .AllowUserToDeleteRows = False
-                .AllowUserToResizeRows = False
-                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
-                .MultiSelect = False
+                GridLook(DGV)
                 .Cursor = Cursors.Hand
 
                 '初めからあるデータから行を選択状態にするとエラーになるので
@@ -221,10 +185,7 @@ Public Class MasterMaintenance
             End With
             DataGridViewList_Resize(DGV, EventArgs.Empty)
         Catch ex As Exception
-            Dim msgfrm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
-            msgfrm.ShowDialog()
-            msgfrm.Close()
-            msgfrm.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
         isBinding = False
     End Sub
@@ -315,24 +276,15 @@ Public Class MasterMaintenance
         End Try
     End Sub
 
-    Private Sub ShowMessage(ByVal MessageText As String)
-        Dim Message As New MessageFormBox
-        Message.MessageText = MessageText
-        Message.MessageMode = 1
-        Message.ShowDialog()
-        Message.Close()
-        Message.Dispose()
-    End Sub
-
     '　選択なし・名称なしは書かない
     Private Function EntryCheck(ByVal NeedSelect As Boolean, ByVal NeedName As Boolean) As Boolean
         If NeedSelect AndAlso DataGridViewList.SelectedRows.Count = 0 Then
-            ShowMessage("選択されていません")
+            ShowMessage("選択されていません", 1)
             Return False
         End If
         Dim v As Object = dtNewData.Rows(0)(NameColumn)
         If NeedName AndAlso (IsDBNull(v) OrElse Trim(CStr(v)) = "") Then
-            ShowMessage(Fields.First(Function(f) f.ColumnName = NameColumn).Caption & "が入力されていません")
+            ShowMessage(Fields.First(Function(f) f.ColumnName = NameColumn).Caption & "が入力されていません", 1)
             Return False
         End If
         Return True
@@ -356,7 +308,7 @@ Public Class MasterMaintenance
             If Mode = 1 Then
                 '　新しい番号は店舗（会社）の最大番号＋1、数値の空欄は 0、文字の空欄は ""
                 Dim dsCode As New DataSet
-                If inf.DataBaseRead("SELECT * FROM " & MasterTable & StoreWhere(), dsCode, MasterTable, -1, False, 0) = -1 Then Exit Sub
+                If inf.DataBaseRead("SELECT * FROM " & MasterTable & SectionWhere(CorpOnly), dsCode, MasterTable, -1, False, 0) = -1 Then Exit Sub
                 Dim maxCode As Object = DBNull.Value
                 If dsCode.Tables.Contains(MasterTable) Then maxCode = dsCode.Tables(MasterTable).Compute("MAX(" & CodeColumn & ")", If(CodeLimit > 0, CodeColumn & " < " & CodeLimit, ""))
                 dr(CodeColumn) = If(IsDBNull(maxCode), 0, CInt(maxCode)) + 1

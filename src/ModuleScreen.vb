@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Pieces that the list screens share: scaling on resize, the period buttons (今日・全期・前期・後期),
-''' the entry dialogs for a field and the look of a list grid.
+''' the entry dialogs for a field, the look of a list grid, the message box and the store filter.
 ''' </summary>
 Public Module ModuleScreen
 
@@ -112,14 +112,21 @@ Public Module ModuleScreen
             .Columns.Clear()
             .AutoGenerateColumns = False
             .DataSource = dt
+            GridLookHand(DGV)
+            .DefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
+            .RowTemplate.Height = 30
+        End With
+    End Sub
+
+    '　一覧グリッドの色・見出し・選択（どの一覧も同じ）
+    Public Sub GridLook(ByVal DGV As DataGridView)
+        With DGV
             .BackgroundColor = Color.FromArgb(13, 23, 74)
             .EnableHeadersVisualStyles = False
             .ColumnHeadersVisible = True
             .ColumnHeadersHeight = 30
             .ColumnHeadersDefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
-            .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
             .ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            .ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.False
             .ColumnHeadersDefaultCellStyle.BackColor = Color.Black
             .ColumnHeadersDefaultCellStyle.ForeColor = Color.WhiteSmoke
             .ColumnHeadersDefaultCellStyle.SelectionBackColor = Color.Black
@@ -127,18 +134,25 @@ Public Module ModuleScreen
             .DefaultCellStyle.SelectionBackColor = Color.Green
             .DefaultCellStyle.ForeColor = Color.White
             .DefaultCellStyle.BackColor = Color.FromArgb(13, 23, 74)
-            .DefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
             .ReadOnly = True
             .RowHeadersVisible = False
             .AllowUserToAddRows = False
             .AllowUserToDeleteRows = False
-            .AllowUserToResizeColumns = True
             .AllowUserToResizeRows = False
-            .ScrollBars = ScrollBars.Both
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
             .MultiSelect = False
+        End With
+    End Sub
+
+    '　GridLook に 見出しの罫線・折り返しなし・列幅の変更・スクロールバー・手のカーソルを加える
+    Public Sub GridLookHand(ByVal DGV As DataGridView)
+        GridLook(DGV)
+        With DGV
+            .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Single
+            .ColumnHeadersDefaultCellStyle.WrapMode = DataGridViewTriState.False
+            .AllowUserToResizeColumns = True
+            .ScrollBars = ScrollBars.Both
             .Cursor = Cursors.Hand
-            .RowTemplate.Height = 30
         End With
     End Sub
 
@@ -147,9 +161,45 @@ Public Module ModuleScreen
                               Optional ByVal Format As String = "", Optional ByVal Align As DataGridViewContentAlignment = DataGridViewContentAlignment.MiddleLeft)
         Dim column As New DataGridViewTextBoxColumn With {.DataPropertyName = Name, .Name = Name, .HeaderText = Header, .Width = Width,
                                                           .SortMode = DataGridViewColumnSortMode.NotSortable}
+        column.HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+        column.DefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
         column.DefaultCellStyle.Format = Format
         column.DefaultCellStyle.Alignment = Align
         DGV.Columns.Add(column)
     End Sub
+
+    '　列 "COLUMN|見出し|幅" または "COLUMN|見出し|幅|書式" の一覧に dt を表示する（顧客ボトル・会員の画面）
+    Public Sub ListBind(ByVal DGV As DataGridView, ByVal dt As DataTable, ByVal ParamArray columns() As String)
+        With DGV
+            .DataSource = Nothing
+            .Columns.Clear()
+            .AutoGenerateColumns = False
+            For Each column As String In columns
+                Dim part() As String = column.Split("|"c)
+                ListGridColumn(DGV, part(0), part(1), CInt(part(2)), If(part.Length > 3, part(3), ""))
+            Next
+            GridLook(DGV)
+            .DefaultCellStyle.Font = New Font(GridDefaultFont, GridDefaultFontSize)
+            .RowTemplate.Height = 30
+            .DataSource = dt
+            .ClearSelection()
+        End With
+    End Sub
+
+    '　メッセージを表示する（MessageMode 0:エラー 1:確認のみ 2:はい／いいえ）
+    Public Function ShowMessage(ByVal Text As String, ByVal Mode As Integer) As DialogResult
+        Using MessageForm As New MessageFormBox With {.MessageText = Text, .MessageMode = Mode}
+            Return MessageForm.ShowDialog()
+        End Using
+    End Function
+
+    '　表の条件（DataUser の会社・業態・店舗。CorpOnly は会社だけ）
+    Public Function SectionWhere(Optional ByVal CorpOnly As Boolean = False) As String
+        With GlobalInformation.ds.Tables("DataUser").Rows(0)
+            If CorpOnly Then Return " WHERE CORP_CODE = " & CInt(.Item("CORP_CODE"))
+            Return " WHERE CORP_CODE = " & CInt(.Item("CORP_CODE")) & " AND SECTYPE_CODE = " & CInt(.Item("SECTYPE_CODE")) &
+                " AND SECTION_CODE = " & CInt(.Item("SECTION_CODE"))
+        End With
+    End Function
 
 End Module

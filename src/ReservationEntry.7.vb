@@ -238,9 +238,7 @@ Partial Public Class ReservationEntry
     '　項目が指定されていないときは知らせて True を返す
     Private Function FieldMissing(ByVal Missing As Boolean, ByVal Message As String) As Boolean
         If Missing Then
-            Using dg As New MessageFormBox With {.MessageText = Message, .MessageMode = 1}
-                dg.ShowDialog()
-            End Using
+            ShowMessage(Message, 1)
         End If
         Return Missing
     End Function

@@ -25,9 +25,7 @@ Public Class StaffSalaryList
             Dim CMD_TEXT As String
             CMD_TEXT = "SELECT *"
             CMD_TEXT &= " FROM DataStaffSalary"
-            CMD_TEXT &= " WHERE CORP_CODE = " & CInt(ds.Tables("DataUser").Rows(0).Item("CORP_CODE"))
-            CMD_TEXT &= " AND SECTYPE_CODE = " & CInt(ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE"))
-            CMD_TEXT &= " AND SECTION_CODE = " & CInt(ds.Tables("DataUser").Rows(0).Item("SECTION_CODE"))
+            CMD_TEXT &= SectionWhere()
             CMD_TEXT &= " ORDER BY STAFF_CODE"
             If CT.DataBaseRead(CMD_TEXT, dsWork, "DataStaffSalaryBase", -1, False, 0) = -1 Then Exit Sub
 
@@ -75,12 +73,7 @@ Public Class StaffSalaryList
             End With
 
         Catch ex As Exception
-            Dim MSG As New MessageFormBox
-            MSG.MessageText = ex.Message.ToString()
-            MSG.MessageMode = 0
-            MSG.ShowDialog()
-            MSG.Close()
-            MSG.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
     End Sub
 

@@ -22,10 +22,7 @@ Partial Public Class TableIndicator
             TimerInfoInternal.Enabled = False
 
             '　全フロアの図形を読む（CONTROL_ID は全フロアで続き番号）
-            Dim strSQL As String = "SELECT * FROM DataIndicator"
-            strSQL += " WHERE CORP_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0).Item("CORP_CODE"))
-            strSQL += " AND SECTYPE_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE"))
-            strSQL += " AND SECTION_CODE = " & CInt(GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTION_CODE"))
+            Dim strSQL As String = "SELECT * FROM DataIndicator" & SectionWhere()
             If conMulti.DataBaseRead(strSQL, GlobalInformation.ds, "DataIndicator") = -1 Then
                 Exit Sub
             End If
@@ -61,7 +58,7 @@ Partial Public Class TableIndicator
                 TimerInfoInternal.Enabled = False
             End If
         Catch ex As Exception
-            Call subMessage(ex.Message, 0)
+            Call ShowMessage(ex.Message, 0)
         End Try
     End Sub
 
@@ -122,7 +119,7 @@ Partial Public Class TableIndicator
             End If
         Catch ex As Exception
             TimerInfoInternal.Enabled = (DISPLAY_MODE = 0)
-            Call subMessage(ex.Message, 0)
+            Call ShowMessage(ex.Message, 0)
         End Try
     End Sub
 
@@ -132,10 +129,10 @@ Partial Public Class TableIndicator
             If fncDataPut() Then
                 CONTROLCHANGED = 0
                 Call subControlDisplay()
-                Call subMessage("登録しました", 1)
+                Call ShowMessage("登録しました", 1)
             End If
         Catch ex As Exception
-            Call subMessage(ex.Message, 0)
+            Call ShowMessage(ex.Message, 0)
         End Try
     End Sub
 
@@ -147,14 +144,6 @@ Partial Public Class TableIndicator
         objSelectControlLabelSelect.Height -= 20
         objSelectControlLabelSelect.Width -= 20
         Call Button8_Click_1(sender, e)
-    End Sub
-
-    '　メッセージを表示する（MessageMode 0:エラー 1:確認）
-    Private Sub subMessage(ByVal strText As String, ByVal intMode As Integer)
-        Dim objMessageForm As New MessageFormBox With {.MessageText = strText, .MessageMode = intMode}
-        objMessageForm.ShowDialog()
-        objMessageForm.Close()
-        objMessageForm.Dispose()
     End Sub
 
 End Class

@@ -22,10 +22,7 @@ Namespace My
                 End Using
             End If
 
-            Dim user As DataRow = ds.Tables("DataUser").Rows(0)
-            Dim strWhere As String = " WHERE CORP_CODE = " & user.Item("CORP_CODE") &
-                                     " AND SECTYPE_CODE = " & user.Item("SECTYPE_CODE") &
-                                     " AND SECTION_CODE = " & user.Item("SECTION_CODE")
+            Dim strWhere As String = SectionWhere()
 
             '　過去日モードの行があればそれを、なければ当日の行を読む
             Dim iReturn As Integer = clsInterfaceMulti.DataBaseRead("SELECT * FROM DataControl" & strWhere & " AND DATA_MODE = " & BUSINESS.PASTDAY, ds, "DataControl", -1, False, 0)
