@@ -15,7 +15,7 @@ Public Class FloorTests
     End Sub
 
     '　Menu と同じく DISPLAY_MODE を決めて開き、action の後に閉じる
-    Private Shared Sub ShowFloor(ByVal mode As Integer, ByVal action As Action(Of TableIndicator))
+    Friend Shared Sub ShowFloor(ByVal mode As Integer, ByVal action As Action(Of TableIndicator))
         TestDatabase.WhenShown(Of TableIndicator)(Sub(f)
                                                       action(f)
                                                       f.Button13.PerformClick()
@@ -28,7 +28,7 @@ Public Class FloorTests
     End Sub
 
     '　図形へのマウス操作（押す・動かす・離す）を利用者と同じイベントで送る
-    Private Shared Sub Mouse(ByVal target As Control, ByVal kind As String, ByVal x As Integer, ByVal y As Integer)
+    Friend Shared Sub Mouse(ByVal target As Control, ByVal kind As String, ByVal x As Integer, ByVal y As Integer)
         GetType(Control).GetMethod("OnMouse" & kind, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
     End Sub
 

@@ -116,6 +116,16 @@ Public Class HeadOfficeTests
     End Sub
 
     <Fact>
+    Public Sub OrderPaidAtATableIsMirroredAtHeadOffice()
+        Using host As New ReplacementHost("HeadOffice.exe", 18731)
+            MenuDriver.PayAtTable(Nothing)
+            Assert.Equal("1|A|2|6600", TestDatabase.Sqlite(MenuDriver.SALES_HEADER))
+            Dim sales As String = "SELECT * FROM DataSalesHeader; SELECT * FROM DataSalesDetails ORDER BY LINE_NO;"
+            Assert.Equal(TestDatabase.Sqlite(sales), TestDatabase.Sqlite(sales, host.Folder))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UserRowAndSingleTableDownloadReplaceTheLocalRows()
         Using host As New ReplacementHost("HeadOffice.exe", 18731)
             TestDatabase.Sqlite("UPDATE DataUser SET MAIL_TEXT = 'head@office';" &
@@ -209,6 +219,35 @@ Friend Class MenuDriver
                 AnswerMessages()
                 If f.MessageMode = 2 Then f.Button201.PerformClick() Else f.Button101.PerformClick()
             End Sub))
+    End Sub
+
+    Friend Const SALES_HEADER As String = "SELECT CHECK_NO || '|' || TABLE_NAME || '|' || GUEST_NUMBER || '|' || TOTAL_AMOUNT FROM DataSalesHeader;"
+
+    '　folder のデータベース（Nothing は店舗自身）を開店中にしてテーブル A を置き、Menu と同じくフロアを開いて
+    '　A を押し、会計画面で人数 2 名を入れて現金 10,000 円で支払う
+    Friend Shared Sub PayAtTable(ByVal folder As String)
+        TestDatabase.Sqlite("UPDATE DataControl SET PROCMODE = 1; INSERT INTO DataIndicator VALUES (1, 1, 1, 1, 1, 0, 1, 'A', 100, 100, 100, 100, 0);", folder)
+        TestDatabase.LoadGlobals()
+        FloorTests.ShowFloor(0, Sub(f)
+                                    TestDatabase.WhenShown(Of Account)(
+                                        Sub(a)
+                                            TestDatabase.WhenShown(Of CustomerSelectList)(Sub(c)
+                                                                                            c.txtGuestNum.Text = "2"
+                                                                                            c.Button1.PerformClick()
+                                                                                        End Sub)
+                                            a.Button111.PerformClick()
+                                            TestDatabase.WhenShown(Of AccountPayment)(Sub(p)
+                                                                                        p.ButtonPay01.PerformClick()
+                                                                                        p.txtInput.Text = "10000"
+                                                                                        p.ButtonPay99.PerformClick()
+                                                                                        p.Button1.PerformClick()
+                                                                                    End Sub)
+                                            a.Button203.PerformClick()
+                                            a.Button204.PerformClick()
+                                        End Sub)
+                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Down", 5, 5)
+                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Up", 5, 5)
+                                End Sub)
     End Sub
 
     Friend Shared Sub MenuClick(ByVal category As Integer, ByVal button As Integer)

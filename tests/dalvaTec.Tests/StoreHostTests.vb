@@ -44,6 +44,18 @@ Public Class StoreHostTests
     End Sub
 
     <Fact>
+    Public Sub OrderPaidAtTheHostsTableIsStoredInTheHostOnly()
+        Using host As New ReplacementHost("StoreHost.exe", 18733)
+            Dim watch As Stopwatch = Stopwatch.StartNew()
+            MenuDriver.PayAtTable(host.Folder)
+            Assert.Equal("1|A|2|6600", TestDatabase.Sqlite(MenuDriver.SALES_HEADER, host.Folder))
+            Assert.Equal("2", TestDatabase.Sqlite("SELECT COUNT(*) FROM DataSalesDetails;", host.Folder))
+            Assert.Equal("0|0", TestDatabase.Sqlite("SELECT (SELECT COUNT(*) FROM DataSalesHeader) || '|' || (SELECT COUNT(*) FROM DataSalesDetails);"))
+            Assert.InRange(watch.Elapsed.TotalSeconds, 0, 30)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WithTheHostStoppedReadsFailAndTheTerminalDoesNotStart()
         Dim watch As Stopwatch = Stopwatch.StartNew()
         Dim ds As New DataSet
