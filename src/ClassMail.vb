@@ -39,8 +39,8 @@ Public Class ClassMail
             mail.IsBodyHtml = ByHTML
             mail.Body = strBody
             Dim smtp As SmtpClient = New SmtpClient()
-            smtp.Host = "smtp.kagoya.net"
-            smtp.Port = 587
+            smtp.Host = My.MySettings.Default.SmtpHost
+            smtp.Port = My.MySettings.Default.SmtpPort
             smtp.Credentials = New Net.NetworkCredential("YOUR_SMTP_USER", "YOUR_SMTP_PASSWORD")
             ' Timeout is in milliseconds: 100000 gives Send 100 seconds before it fails.
             smtp.Timeout = 100000

@@ -19,6 +19,11 @@ Public Module TestDatabase
         Dim path As String = IO.Path.Combine(AppDirectory, "dalvaTec.sdf")
         If IO.File.Exists(path) Then IO.File.Delete(path)
         Sqlite(IO.File.ReadAllText(IO.Path.Combine(AppDirectory, "dalvaTec.sql")))
+        '　テストの実行では設定ファイルが読まれないので、外部への宛先はここでこの機械へ向ける
+        dalvaTec.My.MySettings.Default("dalvaTec_com_dalvatec_www_WebService") = "http://127.0.0.1:18731/WebServiceRW/WebService.asmx"
+        dalvaTec.My.MySettings.Default("LineApiAddress") = "http://127.0.0.1:18735"
+        dalvaTec.My.MySettings.Default("SmtpHost") = "127.0.0.1"
+        dalvaTec.My.MySettings.Default("SmtpPort") = 18725
         GlobalInformation.ds = New DataSet
         GlobalInformation.ActivateMode = True
         GlobalInformation.InterfaceAccessMode = 0
