@@ -930,8 +930,8 @@ Public Class SectionClose
             oRow("PAY_7_CNT") = 0
             oRow("PAY_8") = 0
             oRow("PAY_8_CNT") = 0
-            oRow("PAY_9") = SalesHeaderPAYMENT_VOID_AMOUNT
-            oRow("PAY_9_CNT") = SalesHeaderPAYMENT_VOID_COUNT
+            oRow("PAY_9") = SalesHeaderVOID_TOTAL_AMOUNT
+            oRow("PAY_9_CNT") = SalesHeaderVOID_TOTAL_COUNT
 
             oRow("SERVICE_TARGET_AMOUNT") = SalesHeaderSERVICE_TARGET_AMOUNT
             oRow("SERVICE_AMOUNT") = SalesHeaderSERVICE_AMOUNT

@@ -631,8 +631,8 @@ SUMMARY_ROW:
             InsertData("PAY_7_CNT") = 0
             InsertData("PAY_8") = 0
             InsertData("PAY_8_CNT") = 0
-            InsertData("PAY_9") = SalesHeaderPAYMENT_VOID_AMOUNT
-            InsertData("PAY_9_CNT") = SalesHeaderPAYMENT_VOID_COUNT
+            InsertData("PAY_9") = SalesHeaderVOID_TOTAL_AMOUNT
+            InsertData("PAY_9_CNT") = SalesHeaderVOID_TOTAL_COUNT
             InsertData("SERVICE_TARGET_AMOUNT") = SalesHeaderSERVICE_TARGET_AMOUNT
             InsertData("SERVICE_AMOUNT") = SalesHeaderSERVICE_AMOUNT
             InsertData("CTAX_TARGET_AMOUNT") = SalesHeaderCTAX_TARGET_AMOUNT
