@@ -211,15 +211,37 @@ Namespace System.Data.SqlServerCe
         ''' <summary>
         ''' Column types follow the declared types: int → Int32, bit → Boolean, datetime →
         ''' DateTime, money/numeric/decimal → Decimal, float → Double, nvarchar → String.
-        ''' Returns the number of rows added.
+        ''' An expression has no declared type (MAX(START_TIME) comes as the stored text): in a
+        ''' column this Fill adds, text whose values are all stored datetimes becomes DateTime,
+        ''' as SQL CE types it. Returns the number of rows added.
         ''' </summary>
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
             Try
-                Return Inner.Fill(dataSet, srcTable)
+                Dim before As Integer = If(dataSet.Tables.Contains(srcTable), dataSet.Tables(srcTable).Columns.Count, 0)
+                Dim n As Integer = Inner.Fill(dataSet, srcTable)
+                TypeDateTimeTexts(dataSet.Tables(srcTable), before)
+                Return n
             Catch ex As SqliteException
                 Throw SqlCeException.Wrap(ex)
             End Try
         End Function
+
+        Private Shared Sub TypeDateTimeTexts(ByVal table As DataTable, ByVal before As Integer)
+            Dim formats() As String = {SqlCeDialect.DateTimeStorageFormat, SqlCeDialect.DateTimeStorageFormat & ".FFFFFFF"}
+            Dim d As DateTime
+            For Each c As DataColumn In table.Columns.Cast(Of DataColumn)().Skip(before).ToArray()
+                Dim texts() As DataRow = table.Rows.Cast(Of DataRow)().Where(Function(r) Not r.IsNull(c)).ToArray()
+                If c.DataType IsNot GetType(String) OrElse texts.Length = 0 OrElse Not texts.All(Function(r) DateTime.TryParseExact(CStr(r(c)), formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d)) Then Continue For
+                Dim typed As DataColumn = table.Columns.Add(c.ColumnName & "_", GetType(DateTime))
+                For Each r As DataRow In texts
+                    r(typed) = DateTime.ParseExact(CStr(r(c)), formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None)
+                    r.AcceptChanges()
+                Next
+                typed.SetOrdinal(c.Ordinal)
+                table.Columns.Remove(c)
+                typed.ColumnName = c.ColumnName
+            Next
+        End Sub
 
         ''' <summary>Runs the commands of the SqlCeCommandBuilder made on this adapter.</summary>
         Public Function Update(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
