@@ -1,6 +1,6 @@
 ''' <summary>
 ''' 入出金: the business day's cash deposits (DW_FLG 1) and withdrawals (DW_FLG 2) in DataDandW,
-''' whose totals (VOID_FLG 0) SectionInspection, SectionClose and IncomeAndExpenses read. 取消
+''' whose totals SectionInspection and SectionClose (VOID_FLG 0) and IncomeAndExpenses read. 取消
 ''' voids a line (VOID_FLG 1) instead of deleting it.
 ''' </summary>
 Partial Class DandWEntry
