@@ -1,10 +1,10 @@
 Imports dalvaTec
 
 ''' <summary>
-''' Faults found by running the report screens as a user would, each checked through the screen
-''' as the Menu opens it.
+''' 顧客履歴 (CustomerHistoryList) as the Menu opens it: a computed date column (MAX of a datetime)
+''' reads back as a date through the SQL CE replacement.
 ''' </summary>
-Public Class SmokeBTests
+Public Class CustomerHistoryTests
 
     '　顧客履歴の来店日（MAX(START_TIME)）は日付として yy/MM/dd で出る
     <Fact>
