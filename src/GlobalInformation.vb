@@ -170,79 +170,56 @@ Public Module GlobalInformation
         End Using
     End Function
 
-    '　本部へ送るかどうか（本部モードでは書込みが既に本部へ行っている）
-    Private Function ServerReachable() As Boolean
-        Return InterfaceAccessMode <> 1 AndAlso InternetGetConnectedState(0, 0)
-    End Function
-
     '　ローカルで更新した内容を本部へ反映する（ActionMode 4 = 3 削除のあと 1 追加）
     Public Sub ServerUp(ByVal SQL As String, ByVal dsUp As DataSet, ByVal TableName As String, ByVal ActionMode As Integer)
+        ServerCall(Sub(service)
+                       For Each mode As Integer In If(ActionMode = 4, {3, 1}, {ActionMode})
+                           Dim dsCopy As New DataSet
+                           dsCopy.Tables.Add(dsUp.Tables(TableName).Copy())
+                           If Not service.MsSqlUpdate(SQL, dsCopy, TableName, mode, False, 0) Then Return
+                       Next
+                   End Sub)
+    End Sub
+
+    '　本部の同名の処理を呼ぶ（結果は使わない。失敗しても例外を出さない）。本部モードでは書込みが
+    '　既に本部へ行っているので送らない
+    Private Sub ServerCall(ByVal work As Action(Of WebService))
         Try
-            If Not ServerReachable() Then Return
-            Dim modes() As Integer = If(ActionMode = 4, {3, 1}, {ActionMode})
-            For Each mode As Integer In modes
-                Dim dsCopy As New DataSet
-                dsCopy.Tables.Add(dsUp.Tables(TableName).Copy())
-                If Not New WebService().MsSqlUpdate(SQL, dsCopy, TableName, mode, False, 0) Then Return
-            Next
+            If InterfaceAccessMode <> 1 AndAlso InternetGetConnectedState(0, 0) Then work(New WebService())
         Catch ex As Exception
         End Try
     End Sub
 
     Public Sub ServerAttendanceUpdate(ByVal ds As DataSet)
-        Try
-            If ServerReachable() Then Call New WebService().AttendanceUpdate(ds)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.AttendanceUpdate(ds))
     End Sub
 
     Public Sub ServerAttendanceCreate(ByVal ds As DataSet, ByVal DATE_FROM As Integer, ByVal DATE_TO As Integer, ByVal STAFF_CODE As Integer)
-        Try
-            If ServerReachable() Then Call New WebService().AttendanceDaliyDataCreate(ds, DATE_FROM, DATE_TO, STAFF_CODE)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.AttendanceDaliyDataCreate(ds, DATE_FROM, DATE_TO, STAFF_CODE))
     End Sub
 
     Public Sub ServerStaffSalaryMasterInit(ByVal ds As DataSet)
-        Try
-            If ServerReachable() Then Call New WebService().ServerStaffSalaryMasterInit(ds)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.ServerStaffSalaryMasterInit(ds))
     End Sub
 
     Public Sub ServerStaffSalaryCalculation(ByVal ds As DataSet, ByVal WriteMode As Boolean, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
-        Try
-            If ServerReachable() Then Call New WebService().ServerStaffSalaryCalculation(ds, WriteMode, DataPeriod, FROM_DATE, TO_DATE)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.ServerStaffSalaryCalculation(ds, WriteMode, DataPeriod, FROM_DATE, TO_DATE))
     End Sub
 
     Public Sub ServerStaffSalaryReCalculation(ByVal ds As DataSet, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
-        Try
-            If ServerReachable() Then Call New WebService().ServerStaffSalaryReCalculation(ds, DataPeriod, FROM_DATE, TO_DATE)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.ServerStaffSalaryReCalculation(ds, DataPeriod, FROM_DATE, TO_DATE))
     End Sub
 
     Public Sub ServerHostessRewardMasterInit(ByVal ds As DataSet)
-        Try
-            If ServerReachable() Then Call New WebService().ServerHostessRewardMasterInit(ds)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.ServerHostessRewardMasterInit(ds))
     End Sub
 
     Public Sub ServerHostessRewardCalculation(ByVal ds As DataSet, ByVal WriteMode As Boolean, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
-        Try
-            If ServerReachable() Then Call New WebService().ServerHostessRewardCalculation(ds, WriteMode, DataPeriod, FROM_DATE, TO_DATE)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.ServerHostessRewardCalculation(ds, WriteMode, DataPeriod, FROM_DATE, TO_DATE))
     End Sub
 
     Public Sub ServerHostessRewardReCalculation(ByVal ds As DataSet, ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
-        Try
-            If ServerReachable() Then Call New WebService().ServerHostessRewardReCalculation(ds, DataPeriod, FROM_DATE, TO_DATE)
-        Catch ex As Exception
-        End Try
+        ServerCall(Sub(service) service.ServerHostessRewardReCalculation(ds, DataPeriod, FROM_DATE, TO_DATE))
     End Sub
 
 End Module
