@@ -228,14 +228,22 @@ Namespace System.Data.SqlServerCe
 
         Private Shared Sub TypeDateTimeTexts(ByVal table As DataTable, ByVal before As Integer)
             Dim formats() As String = {SqlCeDialect.DateTimeStorageFormat, SqlCeDialect.DateTimeStorageFormat & ".FFFFFFF"}
-            Dim d As DateTime
-            For Each c As DataColumn In table.Columns.Cast(Of DataColumn)().Skip(before).ToArray()
-                Dim texts() As DataRow = table.Rows.Cast(Of DataRow)().Where(Function(r) Not r.IsNull(c)).ToArray()
-                If c.DataType IsNot GetType(String) OrElse texts.Length = 0 OrElse Not texts.All(Function(r) DateTime.TryParseExact(CStr(r(c)), formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d)) Then Continue For
+            For Each c As DataColumn In table.Columns.Cast(Of DataColumn)().Skip(before).Where(Function(col) col.DataType Is GetType(String)).ToArray()
+                Dim values As New Dictionary(Of DataRow, DateTime)
+                Dim d As DateTime
+                For Each r As DataRow In table.Rows
+                    If r.IsNull(c) Then Continue For
+                    If Not DateTime.TryParseExact(CStr(r(c)), formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then
+                        values.Clear()
+                        Exit For
+                    End If
+                    values(r) = d
+                Next
+                If values.Count = 0 Then Continue For
                 Dim typed As DataColumn = table.Columns.Add(c.ColumnName & "_", GetType(DateTime))
-                For Each r As DataRow In texts
-                    r(typed) = DateTime.ParseExact(CStr(r(c)), formats, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None)
-                    r.AcceptChanges()
+                For Each pair As KeyValuePair(Of DataRow, DateTime) In values
+                    pair.Key(typed) = pair.Value
+                    pair.Key.AcceptChanges()
                 Next
                 typed.SetOrdinal(c.Ordinal)
                 table.Columns.Remove(c)
