@@ -2,11 +2,6 @@ Imports dalvaTec
 
 Public Class BottleTests
 
-    '　本部の呼び出し（ServerUp、チャネルの読込み）はこの機械の空いたポートへ
-    Public Sub New()
-        dalvaTec.My.MySettings.Default("dalvaTec_com_dalvatec_www_WebService") = "http://127.0.0.1:18731/WebServiceRW/WebService.asmx"
-    End Sub
-
     '　顧客 1 とボトル商品 1 のあるデータベース
     Private Shared Sub CreateStore()
         TestDatabase.Create()

@@ -8,13 +8,11 @@ Imports dalvaTec
 Public Class HeadOfficeTests
     Implements IDisposable
 
-    Private Const URL As String = "http://127.0.0.1:18731/WebServiceRW/WebService.asmx"
     Private ReadOnly driver As New MenuDriver
     Private ReadOnly messages As List(Of String) = driver.Messages
 
     Public Sub New()
         MenuDriver.NewStore()
-        dalvaTec.My.MySettings.Default("dalvaTec_com_dalvatec_www_WebService") = URL
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

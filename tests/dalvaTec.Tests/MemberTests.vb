@@ -7,11 +7,6 @@ Public Class MemberTests
     Private ReadOnly messages As List(Of String) = driver.Messages
     Private line As Process
 
-    '　本部の呼び出し（ServerUp、チャネルの読込み）はこの機械の空いたポートへ
-    Public Sub New()
-        dalvaTec.My.MySettings.Default("dalvaTec_com_dalvatec_www_WebService") = "http://127.0.0.1:18731/WebServiceRW/WebService.asmx"
-    End Sub
-
     '　会員の QR コード（?ci=チャネル&uid=ユーザー、Base64）を映した動画を作る（カメラの代わり）
     Private Shared Function QrVideo(ByVal userId As String) As String
         Dim b64 As Func(Of String, String) = Function(s) Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(s))
@@ -61,7 +56,6 @@ Public Class MemberTests
         line = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(TestDatabase.AppDirectory, "LineApi.exe") & """ 18735 " &
                              Process.GetCurrentProcess().Id & " U1=はなこ U2=たろう U3=じろう") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Assert.StartsWith("ready", line.StandardOutput.ReadLine())
-        dalvaTec.My.MySettings.Default("LineApiAddress") = "http://127.0.0.1:18735"
         Return host
     End Function
 
