@@ -95,15 +95,8 @@ Public Class DailyLineEntry
 
     Private Sub ButtonAmount_Click(sender As Object, e As EventArgs) Handles ButtonAmount.Click
         Try
-            Dim CntForm As New EntryNum With {
-                .ENTRY_LABEL = "金額",
-                .ENTRY_NUM = If(ButtonAmount.Text = "", 0, CInt(Replace(ButtonAmount.Text, ",", "")))
-                }
-            If CntForm.ShowDialog() = DialogResult.OK Then
-                ButtonAmount.Text = If(CntForm.ENTRY_NUM = 0, "", CInt(CntForm.ENTRY_NUM).ToString("#,0"))
-            End If
-            CntForm.Close()
-            CntForm.Dispose()
+            Dim amount As Double = If(ButtonAmount.Text = "", 0, CInt(Replace(ButtonAmount.Text, ",", "")))
+            If EntryNumValue("金額", amount) Then ButtonAmount.Text = If(amount = 0, "", CInt(amount).ToString("#,0"))
         Catch ex As Exception
         End Try
     End Sub

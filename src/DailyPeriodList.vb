@@ -78,16 +78,12 @@ Public Class DailyPeriodList
     Private Sub ButtonDate_Click(sender As Object, e As EventArgs) Handles ButtonFrom.Click, ButtonTo.Click
         Try
             Dim Target As Button = CType(sender, Button)
-            Dim ENTRY As New EntryDate
-            ENTRY.ENTRY_LABEL = If(Target Is ButtonFrom, "開始日", "終了日")
-            ENTRY.ENTRY_DATE = Target.Text
-            If ENTRY.ShowDialog() = DialogResult.OK Then
-                Target.Text = ENTRY.ENTRY_DATE.ToString("yyyy/MM/dd")
+            Dim day As Date = CDate(Target.Text)
+            If EntryDateValue(If(Target Is ButtonFrom, "開始日", "終了日"), day) AndAlso day <> Nothing Then
+                Target.Text = day.ToString("yyyy/MM/dd")
                 PeriodSet(DayFrom, DayTo)
                 ListDisplay()
             End If
-            ENTRY.Close()
-            ENTRY.Dispose()
         Catch ex As Exception
             ShowMessage(ex.Message, 0)
         End Try

@@ -249,26 +249,15 @@ Public Class MasterMaintenance
             Dim v As Object = dtNewData.Rows(0)(f.ColumnName)
             Select Case f.Kind
                 Case FieldKind.Text
-                    Dim EntryStringDialog As New EntryString With {.ENTRY_LABEL = f.Caption, .ENTRY_STRING = If(IsDBNull(v), "", CStr(v))}
-                    If EntryStringDialog.ShowDialog() = DialogResult.OK Then dtNewData.Rows(0)(f.ColumnName) = EntryStringDialog.ENTRY_STRING
-                    EntryStringDialog.Close()
-                    EntryStringDialog.Dispose()
+                    Dim text As String = If(IsDBNull(v), "", CStr(v))
+                    If EntryStringValue(f.Caption, text) Then dtNewData.Rows(0)(f.ColumnName) = text
                 Case FieldKind.Number
-                    Dim EntryNumDialog As New EntryNum With {.ENTRY_LABEL = f.Caption, .ENTRY_NUM = If(IsDBNull(v), 0, CDbl(v))}
-                    If EntryNumDialog.ShowDialog() = DialogResult.OK Then dtNewData.Rows(0)(f.ColumnName) = EntryNumDialog.ENTRY_NUM
-                    EntryNumDialog.Close()
-                    EntryNumDialog.Dispose()
+                    Dim number As Double = If(IsDBNull(v), 0, CDbl(v))
+                    If EntryNumValue(f.Caption, number) Then dtNewData.Rows(0)(f.ColumnName) = number
                 Case FieldKind.DateValue
-                    Dim EntryDateDialog As New EntryDate With {.ENTRY_LABEL = f.Caption, .ENTRY_DATE = If(IsDBNull(v), Today, CDate(v))}
+                    Dim day As Date = If(IsDBNull(v), Today, CDate(v))
                     '　クリア（Abort）は日付なし
-                    Select Case EntryDateDialog.ShowDialog()
-                        Case DialogResult.OK
-                            dtNewData.Rows(0)(f.ColumnName) = EntryDateDialog.ENTRY_DATE.Date
-                        Case DialogResult.Abort
-                            dtNewData.Rows(0)(f.ColumnName) = DBNull.Value
-                    End Select
-                    EntryDateDialog.Close()
-                    EntryDateDialog.Dispose()
+                    If EntryDateValue(f.Caption, day) Then dtNewData.Rows(0)(f.ColumnName) = If(day = Nothing, DBNull.Value, CObj(day))
             End Select
             ShowValue(i)
         Catch ex As Exception
