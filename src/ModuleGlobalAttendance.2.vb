@@ -2,10 +2,10 @@ Partial Module ModuleGlobalAttendance
 
     ''' <summary>
     ''' Rounds n to the nearest multiple of 10^d, with halves going away from zero. With d = 1,
-    ''' 1,234 gives 1,230 and 1,235 gives 1,240. A Double argument is first converted to Integer,
-    ''' which rounds halves to even, before this second rounding.
+    ''' 1,234 gives 1,230, 1,234.6 gives 1,230 and 1,235 gives 1,240 (the yen fraction is not
+    ''' rounded first).
     ''' </summary>
-    Function RoundInt(ByVal n As Integer, ByVal d As Integer) As Integer
+    Function RoundInt(ByVal n As Double, ByVal d As Integer) As Integer
         Dim o10 As Double
         o10 = Math.Pow(10.0#, CDbl(d))
         RoundInt = Math.Round(n / o10, 0, MidpointRounding.AwayFromZero) * o10

@@ -402,9 +402,8 @@ Partial Module ModuleGlobalAttendance
                     Else
                         drow1.Item("課税対象額") = (drow1.Item("課税支給額") - drow1.Item("ホステス控除"))
                     End If
-                    ' The rate is a percentage. For example, 100000 × 10.21 / 100 = 10210. CInt
-                    ' rounds halves to even before RoundInt is applied.
-                    drow1.Item("所得税") = RoundInt(CInt(drow1.Item("課税対象額") * CDbl(drow1.Item("HOSTESS_TAX_RATE")) / 100), 1)
+                    ' The rate is a percentage. For example, 100000 × 10.21 / 100 = 10210.
+                    drow1.Item("所得税") = RoundInt(drow1.Item("課税対象額") * CDbl(drow1.Item("HOSTESS_TAX_RATE")) / 100, 1)
                     ' Advances (仮払金, the summed daily payments) are deducted along with tax, fees
                     ' and fines.
                     drow1.Item("控除合計") = (drow1.Item("所得税") + drow1.Item("店舗使用料") + drow1.Item("罰金") + drow1.Item("仮払金") + drow1.Item("その他減額"))

@@ -583,8 +583,8 @@ Partial Module ModuleGlobalAttendance
                 End If
 
                 ' Tax is the taxable amount times a percentage rate. A base of 100,000 at 10.21
-                ' gives 10,210. CInt rounds halves to even before RoundInt is applied.
-                dr.Item("所得税") = RoundInt(CInt(dr.Item("課税対象額") * CDbl(dr.Item("HOSTESS_TAX_RATE")) / 100), 1)
+                ' gives 10,210.
+                dr.Item("所得税") = RoundInt(dr.Item("課税対象額") * CDbl(dr.Item("HOSTESS_TAX_RATE")) / 100, 1)
                 '-----< 控除額 >----------------------------------------------------------------------
                 dr.Item("控除合計") = dr.Item("所得税") +
                                             dr.Item("店舗使用料") +
