@@ -503,8 +503,9 @@ Partial Public Class Menu
                             Case 12
                                 MenuPanel.Controls("MenuButton" & i.ToString("00")).Text = "操作マニュアル"
                             Case 13
-                                ' The update check needs a connection. When offline, this slot's
-                                ' text is not assigned in this branch.
+                                ' The update check needs a connection. When offline, this slot
+                                ' stays blank (hidden), not showing another category's label.
+                                MenuPanel.Controls("MenuButton" & i.ToString("00")).Text = ""
                                 lpdwFlags = 0
                                 dwReserved = 0
                                 If GlobalInformation.InternetGetConnectedState(lpdwFlags, dwReserved) Then
