@@ -503,8 +503,8 @@ Partial Public Class Menu
                             Case 12
                                 MenuPanel.Controls("MenuButton" & i.ToString("00")).Text = "操作マニュアル"
                             Case 13
-                                ' The update check needs a connection. When offline, this slot
-                                ' stays blank (hidden), not showing another category's label.
+                                ' The update check needs a connection and the version row. Without
+                                ' them the slot stays blank (hidden), not another category's label.
                                 MenuPanel.Controls("MenuButton" & i.ToString("00")).Text = ""
                                 lpdwFlags = 0
                                 dwReserved = 0
