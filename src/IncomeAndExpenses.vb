@@ -295,6 +295,10 @@ Public Class IncomeAndExpenses
                 Case 0
                 Case Else
             End Select
+            '　取り消した入出金（VOID_FLG = 1）は点検・閉店と同じく集計しない
+            For Each drVoid As DataRow In ds.Tables("DataDandWBase").Select("VOID_FLG = 1")
+                ds.Tables("DataDandWBase").Rows.Remove(drVoid)
+            Next
 
             sqltext = "SELECT *"
             sqltext = sqltext & " FROM DataExpenses"

@@ -3,7 +3,7 @@ Imports dalvaTec
 ''' <summary>
 ''' The reports as the Menu opens them on the sales of StoreDayTests (12/01, 12/02 closed; 12/15
 ''' open): 伝票検索, 売上順位表, 収支表 and 顧客履歴, each then changed by its own period
-''' or filter controls.
+''' or filter controls. A voided cash entry (入出金 取消) counts in no figure.
 ''' </summary>
 Public Class ReportTests
 
@@ -19,7 +19,7 @@ INSERT INTO DataSalesDetails (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DA
 INSERT INTO DataDetails (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, TABLE_NO, LINE_NO, CHECK_NO, MULTI_CODE, MULTI_NAME, UNNIT_PRICE, QUANTITY, AMOUNT, ACTIVATION_FLG, VOID_FLG, SET_FLG) VALUES
  (1, 1, 1, 20261215, 3, 1, 3, 102, '枝豆', 500, 1, 500, 1, 0, 0);
 INSERT INTO DataDandW (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, DW_FLG, DW_VALUE, DESCRIPTION_CODE, MEMO, VOID_FLG, LAST_UPDATE_DAY) VALUES
- (1, 1, 1, 20261202, 2, 1500, 0, '電池', 0, 20261202), (1, 1, 1, 20261105, 1, 9000, 0, '前月', 0, 20261105);
+ (1, 1, 1, 20261202, 2, 1500, 0, '電池', 0, 20261202), (1, 1, 1, 20261202, 1, 4000, 0, '取消', 1, 20261202), (1, 1, 1, 20261105, 1, 9000, 0, '前月', 0, 20261105);
 INSERT INTO DataSalesSummary (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, SUMMARY_NO, SUMMARY_FLG, SALES_AMOUNT, PAY_1, PAY_2, PAY_3, PAY_4, PAY_5, PAY_6) VALUES
  (1, 1, 1, 20261202, 1, 2, 1000, 1000, 0, 0, 0, 0, 0), (1, 1, 1, 20261105, 2, 3, 2500, 2500, 0, 0, 0, 0, 0);
 "
