@@ -10,6 +10,7 @@ Public Class ReportTests
     Private Const Details As String = "
 INSERT INTO MasterItem (CORP_CODE, SECTYPE_CODE, SECTION_CODE, ITEM_CODE, ITEM_NAME, ITEM_FLG, PRICE, SET_FLG, FB_FLG, LAST_UPDATE_DAY) VALUES
  (1, 1, 1, 101, 'ビール', 0, 1000, 0, 20, 20261215), (1, 1, 1, 102, '枝豆', 0, 500, 0, 10, 20261215);
+INSERT INTO MasterDescription VALUES (1, 1, 1, 2, '消耗品', 20261201);
 INSERT INTO MasterCustomer (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CUSTOMER_CODE, CUSTOMER_NAME, SUBSCRIPTION_CODE) VALUES (1, 1, 1, 1, '高橋', 0), (1, 1, 1, 2, '田中', 0);
 INSERT INTO DataSalesDetails (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, TABLE_NO, LINE_NO, CHECK_NO, MULTI_CODE, MULTI_NAME, START_TIME, UNNIT_PRICE, QUANTITY, AMOUNT, GUEST_CODE, GUEST_NAME, ACTIVATION_FLG, VOID_FLG, SET_FLG) VALUES
  (1, 1, 1, 20261215, 1, 1, 1, 101, 'ビール', '2026-12-15 20:00:00', 1000, 3, 3000, 1, '高橋', 1, 0, 0),
@@ -19,7 +20,7 @@ INSERT INTO DataSalesDetails (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DA
 INSERT INTO DataDetails (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, TABLE_NO, LINE_NO, CHECK_NO, MULTI_CODE, MULTI_NAME, UNNIT_PRICE, QUANTITY, AMOUNT, ACTIVATION_FLG, VOID_FLG, SET_FLG) VALUES
  (1, 1, 1, 20261215, 3, 1, 3, 102, '枝豆', 500, 1, 500, 1, 0, 0);
 INSERT INTO DataDandW (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, DW_FLG, DW_VALUE, DESCRIPTION_CODE, MEMO, VOID_FLG, LAST_UPDATE_DAY) VALUES
- (1, 1, 1, 20261202, 2, 1500, 0, '電池', 0, 20261202), (1, 1, 1, 20261202, 1, 4000, 0, '取消', 1, 20261202), (1, 1, 1, 20261105, 1, 9000, 0, '前月', 0, 20261105);
+ (1, 1, 1, 20261202, 2, 1500, 2, '電池', 0, 20261202), (1, 1, 1, 20261202, 1, 4000, 0, '取消', 1, 20261202), (1, 1, 1, 20261105, 1, 9000, 0, '前月', 0, 20261105);
 INSERT INTO DataSalesSummary (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, SUMMARY_NO, SUMMARY_FLG, SALES_AMOUNT, PAY_1, PAY_2, PAY_3, PAY_4, PAY_5, PAY_6) VALUES
  (1, 1, 1, 20261202, 1, 2, 1000, 1000, 0, 0, 0, 0, 0), (1, 1, 1, 20261105, 2, 3, 2500, 2500, 0, 0, 0, 0, 0);
 "
@@ -87,6 +88,9 @@ INSERT INTO DataSalesSummary (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DA
         TestDatabase.WhenShown(Of IncomeAndExpenses)(
             Sub(f)
                 shown.Add(Grid(f.DataGridView1) & "=" & Grid(f.DataGridView5))
+                shown.Add(Grid(f.DataGridView4))
+                f.Button2.PerformClick()
+                shown.Add(Grid(f.DataGridView4))
                 TestDatabase.WhenShown(Of EntryDateYM)(Sub(d)
                                                            d.EntryDateYMTimePicker.Value = #11/1/2026#
                                                            d.ButtonEntry.PerformClick()
@@ -97,6 +101,7 @@ INSERT INTO DataSalesSummary (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DA
             End Sub)
         MenuDriver.MenuClick(2, 8)
         Assert.Equal({"現金,￥3,600;カード,￥4,000;売掛,￥0;ポイント,￥0;未収,￥0;その他,￥0=￥7,600,￥1,500,￥6,100",
+                      "消耗品,￥1,500", "電池,￥1,500",
                       "2026/11:現金,￥2,500;カード,￥0;売掛,￥0;ポイント,￥0;未収,￥0;その他,￥0=￥11,500,￥0,￥11,500"}, shown)
     End Sub
 
