@@ -19,45 +19,37 @@ Public Class AccountCheckoutTests
         TestDatabase.LoadGlobals()
     End Sub
 
-    '　フロアで卓を押して Account を開き、act の後に閉じていなければ戻るで閉じる
-    Private Shared Sub AtTable(ByVal table As Integer, ByVal act As Action(Of Account))
+    '　open で開かれた Account で act を行い、閉じていなければ戻るで閉じる（act の失敗はここで投げ直す）
+    Private Shared Sub InAccount(ByVal open As Action, ByVal act As Action(Of Account))
         Dim failure As Exception = Nothing
-        FloorTests.ShowFloor(0, Sub(f)
-                                    TestDatabase.WhenShown(Of Account)(Sub(a)
-                                                                           Try
-                                                                               act(a)
-                                                                           Catch ex As Exception
-                                                                               failure = ex
-                                                                           End Try
-                                                                           If a.Visible Then a.Button204.PerformClick()
-                                                                       End Sub)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls(table.ToString()), "Down", 5, 5)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls(table.ToString()), "Up", 5, 5)
-                                End Sub)
+        TestDatabase.WhenShown(Of Account)(Sub(a)
+                                               Try
+                                                   act(a)
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                               If a.Visible Then a.Button204.PerformClick()
+                                           End Sub)
+        open()
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    '　フロアで卓 table を押して Account を開く
+    Private Shared Sub AtTable(ByVal table As Integer, ByVal act As Action(Of Account))
+        InAccount(Sub() FloorTests.ShowFloor(0, Sub(f)
+                                                    FloorTests.Mouse(f.PanelIndicator.Controls(table.ToString()), "Down", 5, 5)
+                                                    FloorTests.Mouse(f.PanelIndicator.Controls(table.ToString()), "Up", 5, 5)
+                                                End Sub), act)
+    End Sub
+
+    '　伝票検索（メニュー category-slot）を開き、一行目の伝票を押して Account を開く
+    Private Shared Sub FromSlipList(ByVal category As Integer, ByVal slot As Integer, ByVal act As Action(Of Account))
+        InAccount(Sub() ScreenTry.FromMenu(Of DailyCheckReportList)(category, slot, Sub(f) ScreenTry.ClickCell(f.DataGridViewDaily, 0)), act)
     End Sub
 
     Private Shared Sub Order(ByVal a As Account, ByVal position As Integer)
         a.Button1001.PerformClick()
         CType(a.Panel4.Controls("Button" & position.ToString("00")), Button).PerformClick()
-    End Sub
-
-    '　伝票検索（メニュー 1-05）を開き、row 行目を押して開いた Account で act を行う
-    Private Shared Sub FromSlipList(ByVal row As Integer, ByVal act As Action(Of Account))
-        Dim failure As Exception = Nothing
-        ScreenTry.FromMenu(Of DailyCheckReportList)(1, 5,
-            Sub(f)
-                TestDatabase.WhenShown(Of Account)(Sub(a)
-                                                       Try
-                                                           act(a)
-                                                       Catch ex As Exception
-                                                           failure = ex
-                                                       End Try
-                                                       If a.Visible Then a.Button204.PerformClick()
-                                                   End Sub)
-                ScreenTry.ClickCell(f.DataGridViewDaily, row)
-            End Sub)
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
     '　AccountPayment で method の払い方を押し、amount を入れて確定する（Nothing は入れずに確定）
@@ -191,11 +183,11 @@ Public Class AccountCheckoutTests
         CreateStore()
         Settle(1)
         Dim shown As String = Nothing, voided As String = Nothing, again As String = Nothing
-        FromSlipList(0, Sub(a)
+        FromSlipList(1, 5, Sub(a)
                             shown = a.Button201.Text & "|" & a.Button202.Text & "|" & a.Button203.Text & "|" & a.Label40.Text & "|" & a.Panel4.Enabled
                             voided = ScreenTry.MessageOf(a.Button201)
                         End Sub)
-        FromSlipList(0, Sub(a) again = ScreenTry.MessageOf(a.Button201))
+        FromSlipList(1, 5, Sub(a) again = ScreenTry.MessageOf(a.Button201))
         Assert.Equal("取消|テーブル戻し|再印字|9,900円|False", shown)
         Assert.Equal("取消ました", voided)
         Assert.Equal("取消済みです", again)
@@ -208,7 +200,7 @@ Public Class AccountCheckoutTests
         CreateStore()
         Settle(2)
         Dim message As String = Nothing, floor As String = Nothing
-        FromSlipList(0, Sub(a) message = ScreenTry.MessageOf(a.Button202))
+        FromSlipList(1, 5, Sub(a) message = ScreenTry.MessageOf(a.Button202))
         Assert.Equal("テーブルに戻しました", message)
         Assert.Equal("42|1" & vbLf & "2|0|0|0|10800|0||0" & vbLf & "1|0" & vbLf & "2|0",
                      Rows("SELECT CHECK_NO, VOID_FLG FROM DataSalesHeader;" &
@@ -224,7 +216,7 @@ Public Class AccountCheckoutTests
         Settle(1)
         Dim choices As String = Nothing
         For Each answer As Integer In {1, 2}
-            FromSlipList(0, Sub(a)
+            FromSlipList(1, 5, Sub(a)
                                 TestDatabase.WhenShown(Of EntrySelectAction)(Sub(s)
                                                                                  choices = s.LabelMessage.Text & "|" & s.Button201.Text & "|" & s.Button202.Text
                                                                                  If answer = 1 Then s.Button201.PerformClick() Else s.Button202.PerformClick()
@@ -267,24 +259,64 @@ Public Class AccountCheckoutTests
         Settle(1)
         TestDatabase.Sqlite("UPDATE DataSalesHeader SET BUSINESS_DAY = 20261213; UPDATE DataSalesDetails SET BUSINESS_DAY = 20261213;")
         Dim otherDay As New List(Of String)
-        TestDatabase.WhenShown(Of DailyCheckReportList)(
-            Sub(f)
-                TestDatabase.WhenShown(Of Account)(Sub(a)
-                                                       otherDay.Add(ScreenTry.MessageOf(a.Button201))
-                                                       otherDay.Add(ScreenTry.MessageOf(a.Button202))
-                                                       a.Button204.PerformClick()
-                                                   End Sub)
-                ScreenTry.ClickCell(f.DataGridViewDaily, 0)
-                f.Button204.PerformClick()
-            End Sub)
-        Using menu As New Menu
-            menu.Show()
-            Application.DoEvents()
-            menu.CategoryButton02.PerformClick()
-            menu.MenuButton03.PerformClick()
-        End Using
+        FromSlipList(2, 3, Sub(a)
+                               otherDay.Add(ScreenTry.MessageOf(a.Button201))
+                               otherDay.Add(ScreenTry.MessageOf(a.Button202))
+                           End Sub)
         Assert.Equal({"当日データではありませんので処理できません", "当日データではありませんので処理できません"}, otherDay)
         Assert.Equal("41|0|0|0", Rows("SELECT CHECK_NO, VOID_FLG, (SELECT COUNT(*) FROM DataHeader), (SELECT COUNT(*) FROM DataDetails) FROM DataSalesHeader;"))
+    End Sub
+
+    '　ビールとボトル（9,900 円）の卓を開き、会計で開いた AccountPayment で pay を行う
+    Private Shared Sub Paying(ByVal pay As Action(Of AccountPayment))
+        CreateStore()
+        AtTable(1, Sub(a)
+                       Order(a, 1)
+                       Order(a, 2)
+                       Checkout(a, pay)
+                   End Sub)
+    End Sub
+
+    Private Shared Function Payments() As String
+        Return Rows("SELECT PAYMENT1_NAME, PAYMENT1_AMOUNT, PAYMENT1_CHANGE, PAYMENT2_NAME, PAYMENT2_AMOUNT, PAYMENT3_NAME, PAYMENT3_AMOUNT, PAYMENT3_CHANGE FROM DataSalesHeader;")
+    End Function
+
+    <Fact>
+    Public Sub PaymentTakesThreeTendersAndNoFourth()
+        Dim refused As String = Nothing
+        Paying(Sub(p)
+                   Tender(p, 2, "1000")
+                   Tender(p, 3, "1000")
+                   Tender(p, 4, Nothing)
+                   p.ButtonPay05.PerformClick()
+                   p.ButtonPay01.PerformClick()
+                   refused = p.LabelPay.Text & "|" & p.LabelBalanceAmt.Text & "|" & p.LabelTotalPayAmt.Text
+                   p.Button1.PerformClick()
+               End Sub)
+        Assert.Equal("|0|9,900", refused)
+        Assert.Equal("カード|1000|0|売掛|1000|ポイント|7900|0", Payments())
+    End Sub
+
+    <Fact>
+    Public Sub CashMustCoverTheBalanceNothingFollowsItAndPayWaitsForZero()
+        Dim steps As New List(Of String)
+        Paying(Sub(p)
+                   Tender(p, 1, "3000")
+                   Tender(p, 2, "20000")
+                   steps.Add(p.LabelPay01.Text & "/" & p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
+                   Tender(p, 2, "5000")
+                   steps.Add(p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
+                   Tender(p, 2, "0")
+                   steps.Add(p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
+                   p.Button1.PerformClick()
+                   steps.Add(p.DialogResult.ToString())
+                   Tender(p, 1, "10000")
+                   p.ButtonPay02.PerformClick()
+                   steps.Add(p.LabelPay.Text & "/" & p.LabelBalanceAmt.Text & "/" & p.LabelChangeAmt.Text)
+                   p.Button1.PerformClick()
+               End Sub)
+        Assert.Equal({"//9,900", "5,000/4,900", "/9,900", "None", "/0/100"}, steps)
+        Assert.Equal("現金|10000|100||0||0|0", Payments())
     End Sub
 
 End Class
