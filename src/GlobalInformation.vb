@@ -137,9 +137,14 @@ Public Module GlobalInformation
         End If
     End Sub
 
+    '　Linux ではデスクトップの xdg-open で開く（Mono 6.8 の ShellExecute は文書を開くプログラムを呼ばない）
     Public Sub DisplayAssociateFile(ByVal FilePath As String)
         Try
-            Process.Start(New ProcessStartInfo(FilePath) With {.UseShellExecute = True})
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & FilePath.Replace("\", "/") & """")
+            Else
+                Process.Start(New ProcessStartInfo(FilePath) With {.UseShellExecute = True})
+            End If
         Catch ex As Exception
             ShowMessage("ファイルを開けませんでした" & vbCrLf & FilePath, 1)
         End Try
