@@ -8,13 +8,14 @@ Imports dalvaTec
 Public Class PrintTests
 
     Private Const ITEM As String = "印字焼そば"
+    Private Const SHOP As String = "印字試験店"
 
     '　開店中の店にテーブル「P卓」と、キッチンプリンタ付きの商品（カテゴリー 1 の位置 1）を置く
     Private Shared Sub Store()
         MenuDriver.NewStore()
-        TestDatabase.Sqlite("UPDATE DataControl SET PROCMODE = 1;" &
+        TestDatabase.Sqlite("UPDATE DataControl SET PROCMODE = 1; UPDATE MasterPreset SET SECTION_NAME = '" & SHOP & "';" &
             "INSERT INTO DataIndicator VALUES (1, 1, 1, 1, 1, 0, 1, 'P卓', 100, 100, 100, 100, 0);" &
-            "INSERT INTO MasterItem SELECT CORP_CODE, SECTYPE_CODE, SECTION_CODE, 5, '" & ITEM & "', '', 0, 800, 0, 0, 0, 0, 0, 0, 'dalvaTec_Kitchen', 1, 0, 0, 0, 0, 1, 'フード', 0, 10, 1, 1, 0, 1, 0, LAST_UPDATE_DAY FROM MasterItem WHERE ITEM_CODE = 0;" &
+            "INSERT INTO MasterItem SELECT CORP_CODE, SECTYPE_CODE, SECTION_CODE, 5, '" & ITEM & "', '', 0, 800, 0, 0, 0, 0, 0, 0, 'dalvaTec_Kitchen', 1, 0, 0, 3, 0, 1, 'フード', 0, 10, 1, 1, 0, 1, 0, LAST_UPDATE_DAY FROM MasterItem WHERE ITEM_CODE = 0;" &
             "INSERT INTO MasterCategoryPosition (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CATEGORY_PAGE, CATEGORY_POSITION, CATEGORY_NAME) VALUES (1, 1, 1, 1, 1001, 'フード');" &
             "INSERT INTO MasterItemPosition (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CATEGORY_PAGE, CATEGORY_POSITION, ITEM_POSITION, ITEM_CODE, ITEM_NAME) VALUES (1, 1, 1, 1, 1001, 1, 5, '" & ITEM & "');")
         TestDatabase.LoadGlobals()
@@ -60,59 +61,133 @@ Public Class PrintTests
         Return ""
     End Function
 
+    '　会計で現金 10,000 円を預かる（セット 3,000×2 名＋800 円、サービス料 10%：7,480 円）
+    Private Shared Sub Pay(ByVal a As Account)
+        TestDatabase.WhenShown(Of AccountPayment)(Sub(p)
+                                                      p.ButtonPay01.PerformClick()
+                                                      p.txtInput.Text = "10000"
+                                                      p.ButtonPay99.PerformClick()
+                                                      p.Button1.PerformClick()
+                                                  End Sub)
+        a.Button203.PerformClick()
+    End Sub
+
+    Private Shared Sub AssertLines(ByVal text As String, ParamArray ByVal lines() As String)
+        For Each line As String In lines
+            Assert.Contains(line, text)
+        Next
+    End Sub
+
     <Fact>
     Public Sub TableRegistrationPrintsTheKitchenTicket()
         Store()
         Dim started As Date = Now.AddSeconds(-1)
-        Dim d As New MenuDriver
-        d.AnswerMessages()
-        AtTable(Sub(a)
-                    Console.WriteLine("DETAILS " & TestDatabase.Sqlite("SELECT * FROM DataDetails;"))
-                    For Each r As DataGridViewRow In a.DataGridViewMenu.Rows
-                        Dim line As String = ""
-                        For Each c As DataGridViewCell In r.Cells
-                            line &= c.FormattedValue & "|"
-                        Next
-                        Console.WriteLine("ROW " & line)
-                    Next
-                    a.Button201.PerformClick()
-                End Sub)
-        Console.WriteLine(String.Join(";", d.Messages))
-        Console.WriteLine("DETAILS " & TestDatabase.Sqlite("SELECT * FROM DataDetails;"))
-        Dim text As String = Printed(started, ITEM)
-        Console.WriteLine(text)
-        Assert.Contains("P卓", text)
+        AtTable(Sub(a) a.Button201.PerformClick())
+        AssertLines(Printed(started, "□ " & ITEM), "P卓", "2名")
     End Sub
 
     <Fact>
-    Public Sub BillPrintsTheAmountDue()
+    Public Sub BillPrintsTheItemsAndTheAmountDue()
         Store()
         Dim started As Date = Now.AddSeconds(-1)
         AtTable(Sub(a) a.Button202.PerformClick())
-        Dim text As String = Printed(started, "P卓")
-        Console.WriteLine(text)
-        Assert.Contains(ITEM, text)
+        AssertLines(Printed(started, "ご請求金額" & vbLf & "7,480" & vbLf & SHOP),
+                    "TABLE:P卓", "GUEST:002", "セット 1.0 3,000", ITEM & " 1.0 800", "小 計 6,800", "サービス料 680", "合 計 7,480", "10%消費税 680")
     End Sub
 
     <Fact>
-    Public Sub PayingPrintsTheReceiptAndThenTheFormalReceipt()
+    Public Sub PayingPrintsTheReceiptAndASecondPressTheFormalReceipt()
         Store()
         Dim started As Date = Now.AddSeconds(-1)
         AtTable(Sub(a)
-                    TestDatabase.WhenShown(Of AccountPayment)(Sub(p)
-                                                                  p.ButtonPay01.PerformClick()
-                                                                  p.txtInput.Text = "10000"
-                                                                  p.ButtonPay99.PerformClick()
-                                                                  p.Button1.PerformClick()
-                                                              End Sub)
-                    a.Button203.PerformClick()
+                    Pay(a)
+                    Assert.Equal("領収書", a.Button203.Text)
                     a.Button203.PerformClick()
                 End Sub)
-        Console.WriteLine(TestDatabase.Sqlite("SELECT * FROM DataSalesHeader;"))
-        Dim text As String = Printed(started, ITEM)
-        Console.WriteLine(text)
-        Console.WriteLine("----")
-        Console.WriteLine(Printed(started, "上記"))
+        AssertLines(Printed(started, "お待ちしております" & vbLf & SHOP),
+                    "領 収 書", "TABLE:P卓", ITEM & " 1.0 800", "合 計 7,480", "現金 10,000", "つり銭 2,520")
+        AssertLines(Printed(started, "上記正に領収いたしました" & vbLf & "入金日 年 月 日"), "7,480", "但し、ご飲食代として", SHOP)
+    End Sub
+
+    <Fact>
+    Public Sub InspectionPrintsTheXReport()
+        Store()
+        AtTable(AddressOf Pay)
+        Dim started As Date = Now.AddSeconds(-1)
+        TestDatabase.WhenShown(Of SectionInspection)(Sub(f) f.Button90.PerformClick())
+        MenuDriver.MenuClick(1, 7)
+        AssertLines(Printed(started, "店舗名：" & SHOP), "点検レポート", "売 上 7,480", "税抜売上 6,800", "消費税 680", "現金 1 7,480", "客 数 2")
+    End Sub
+
+    <Fact>
+    Public Sub ClosingPrintsTheZReportAndMailsTheClosingReport()
+        Store()
+        AtTable(AddressOf Pay)
+        Dim started As Date = Now.AddSeconds(-1)
+        Dim received As New Text.StringBuilder
+        Dim info As New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:18725") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using sink As Process = Process.Start(info)
+            AddHandler sink.OutputDataReceived, Sub(s, e)
+                                                    SyncLock received
+                                                        received.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            sink.BeginOutputReadLine()
+            Try
+                Threading.Thread.Sleep(1000)
+                TestDatabase.WhenShown(Of SectionClose)(Sub(f) f.Button90.PerformClick())
+                MenuDriver.MenuClick(1, 13)
+                AssertLines(Printed(started, "店舗名：" & SHOP), "精算レポート", "売 上 7,480", "税抜売上 6,800", "消費税 680", "現金 1 7,480", "客 数 2")
+                Dim deadline As Date = Now.AddSeconds(10)
+                Do Until received.ToString.Contains("To: system@mail.example") OrElse Now > deadline
+                    Threading.Thread.Sleep(100)
+                Loop
+                AssertLines(received.ToString, "From: report@mail.example", "To: system@mail.example")
+            Finally
+                sink.Kill()
+            End Try
+        End Using
+    End Sub
+
+    '　操作マニュアル（Menu）と利用規約の「表示されない場合はこちら」（SystemAgree）は、exe の横の文書を
+    '　デスクトップの xdg-open に渡す（ここでは渡された引数を書き留めるだけの xdg-open を PATH の先頭に置く）
+    <Fact>
+    Public Sub ManualAndTermsOpenTheirDocumentsBesideTheExe()
+        MenuDriver.NewStore()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "print-tests-opener")
+        Dim opened As String = IO.Path.Combine(folder, "opened")
+        IO.Directory.CreateDirectory(folder)
+        If IO.File.Exists(opened) Then IO.File.Delete(opened)
+        IO.File.WriteAllText(IO.Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & opened & """" & vbLf)
+        Process.Start("chmod", "+x """ & IO.Path.Combine(folder, "xdg-open") & """").WaitForExit()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", folder & ":" & path)
+        Dim answers As New MenuDriver
+        answers.AnswerMessages()
+        Try
+            MenuDriver.MenuClick(18, 12)
+            Using f As New SystemAgree
+                f.Show()
+                f.Button1.PerformClick()
+            End Using
+            For waited As Integer = 0 To 20
+                If IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2 Then Exit For
+                Threading.Thread.Sleep(250)
+            Next
+        Finally
+            Environment.SetEnvironmentVariable("PATH", path)
+            answers.Dispose()
+        End Try
+        Assert.Empty(answers.Messages)
+        Dim documents() As String = {IO.Path.Combine(TestDatabase.AppDirectory, "dalvaTecwinマニュアル.pdf"), IO.Path.Combine(TestDatabase.AppDirectory, "dalvaTecサービス利用規約.pdf")}
+        Assert.Equal(documents, IO.File.ReadAllLines(opened))
+        For Each document As String In documents
+            Dim info As New ProcessStartInfo("pdftotext", """" & document & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Using p As Process = Process.Start(info)
+                Assert.Contains("Placeholder", p.StandardOutput.ReadToEnd())
+            End Using
+        Next
     End Sub
 
 End Class
