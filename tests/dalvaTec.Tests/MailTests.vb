@@ -1,4 +1,3 @@
-Imports System.Text
 Imports dalvaTec
 
 ''' <summary>
@@ -10,38 +9,12 @@ Public Class MailTests
     <Fact>
     Public Sub StoreOpeningMailsTheOpeningReport()
         MenuDriver.NewStore()
-        Dim received As New StringBuilder
-        Dim info As New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:18725") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True}
-        Using sink As Process = Process.Start(info)
-            AddHandler sink.OutputDataReceived, Sub(s, e)
-                                                    SyncLock received
-                                                        received.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            sink.BeginOutputReadLine()
-            Try
-                For i As Integer = 1 To 50
-                    Try
-                        Using client As New Net.Sockets.TcpClient("127.0.0.1", 18725)
-                        End Using
-                        Exit For
-                    Catch ex As Net.Sockets.SocketException
-                        Threading.Thread.Sleep(100)
-                    End Try
-                Next
-                TestDatabase.WhenShown(Of SectionOpen)(Sub(f) f.Button90.PerformClick())
-                MenuDriver.MenuClick(1, 1)
-                Dim deadline As Date = Now.AddSeconds(10)
-                Do Until received.ToString.Contains("To: system@pos-mail.example") OrElse Now > deadline
-                    Threading.Thread.Sleep(100)
-                Loop
-                Assert.Contains("From: report@pos-mail.example", received.ToString)
-                Assert.Contains("To: system@pos-mail.example", received.ToString)
-            Finally
-                sink.Kill()
-            End Try
-        End Using
+        Dim received As String = PrintTests.MailSink(Sub()
+                                                         TestDatabase.WhenShown(Of SectionOpen)(Sub(f) f.Button90.PerformClick())
+                                                         MenuDriver.MenuClick(1, 1)
+                                                     End Sub, "system@pos-mail.example")
+        Assert.Contains("From: report@pos-mail.example", received)
+        Assert.Contains("To: system@pos-mail.example", received)
     End Sub
 
 End Class

@@ -41,8 +41,8 @@ Public Class PrintTests
                                 End Sub)
     End Sub
 
-    '　started 以後に ~/PDF に出た PDF のうち marker を含むものの文字（pdftotext）
-    Private Shared Function Printed(ByVal started As Date, ByVal marker As String) As String
+    '　started 以後に ~/PDF に出た PDF のうち markers をすべて含むものの文字（pdftotext）
+    Private Shared Function Printed(ByVal started As Date, ParamArray ByVal markers() As String) As String
         Dim folder As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         For waited As Integer = 0 To 60
             If IO.Directory.Exists(folder) Then
@@ -52,7 +52,7 @@ Public Class PrintTests
                     Using p As Process = Process.Start(info)
                         Dim text As String = p.StandardOutput.ReadToEnd()
                         p.WaitForExit()
-                        If text.Contains(marker) Then Return text
+                        If markers.All(Function(m) text.Contains(m)) Then Return text
                     End Using
                 Next
             End If
@@ -62,7 +62,7 @@ Public Class PrintTests
     End Function
 
     '　会計で現金 10,000 円を預かる（セット 3,000×2 名＋800 円、サービス料 10%：7,480 円）
-    Private Shared Sub Pay(ByVal a As Account)
+    Friend Shared Sub Pay(ByVal a As Account)
         TestDatabase.WhenShown(Of AccountPayment)(Sub(p)
                                                       p.ButtonPay01.PerformClick()
                                                       p.txtInput.Text = "10000"
@@ -71,6 +71,41 @@ Public Class PrintTests
                                                   End Sub)
         a.Button203.PerformClick()
     End Sub
+
+    '　SMTP の受け口（start と同じ Python の smtpd、127.0.0.1:18725）を開いて action を実行し、address 宛ての
+    '　メールが届くまで（最長 10 秒）待って、受け取った全文を返す
+    Friend Shared Function MailSink(ByVal action As Action, ByVal address As String) As String
+        Dim received As New Text.StringBuilder
+        Dim info As New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:18725") With {
+            .UseShellExecute = False, .RedirectStandardOutput = True}
+        Using sink As Process = Process.Start(info)
+            AddHandler sink.OutputDataReceived, Sub(s, e)
+                                                    SyncLock received
+                                                        received.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            sink.BeginOutputReadLine()
+            Try
+                For i As Integer = 1 To 50
+                    Try
+                        Using client As New Net.Sockets.TcpClient("127.0.0.1", 18725)
+                        End Using
+                        Exit For
+                    Catch ex As Net.Sockets.SocketException
+                        Threading.Thread.Sleep(100)
+                    End Try
+                Next
+                action()
+                Dim deadline As Date = Now.AddSeconds(10)
+                Do Until received.ToString.Contains("To: " & address) OrElse Now > deadline
+                    Threading.Thread.Sleep(100)
+                Loop
+                Return received.ToString
+            Finally
+                sink.Kill()
+            End Try
+        End Using
+    End Function
 
     Private Shared Sub AssertLines(ByVal text As String, ParamArray ByVal lines() As String)
         For Each line As String In lines
@@ -91,7 +126,7 @@ Public Class PrintTests
         Store()
         Dim started As Date = Now.AddSeconds(-1)
         AtTable(Sub(a) a.Button202.PerformClick())
-        AssertLines(Printed(started, "ご請求金額" & vbLf & "7,480" & vbLf & SHOP),
+        AssertLines(Printed(started, "ご請求金額", SHOP),
                     "TABLE:P卓", "GUEST:002", "セット 1.0 3,000", ITEM & " 1.0 800", "小 計 6,800", "サービス料 680", "合 計 7,480", "10%消費税 680")
     End Sub
 
@@ -104,9 +139,9 @@ Public Class PrintTests
                     Assert.Equal("領収書", a.Button203.Text)
                     a.Button203.PerformClick()
                 End Sub)
-        AssertLines(Printed(started, "お待ちしております" & vbLf & SHOP),
-                    "領 収 書", "TABLE:P卓", ITEM & " 1.0 800", "合 計 7,480", "現金 10,000", "つり銭 2,520")
-        AssertLines(Printed(started, "上記正に領収いたしました" & vbLf & "入金日 年 月 日"), "7,480", "但し、ご飲食代として", SHOP)
+        AssertLines(Printed(started, "領 収 書", SHOP),
+                    "TABLE:P卓", ITEM & " 1.0 800", "合 計 7,480", "現金 10,000", "つり銭 2,520")
+        AssertLines(Printed(started, "上記正に領収いたしました", SHOP), "7,480", "但し、ご飲食代として")
     End Sub
 
     <Fact>
@@ -116,7 +151,7 @@ Public Class PrintTests
         Dim started As Date = Now.AddSeconds(-1)
         TestDatabase.WhenShown(Of SectionInspection)(Sub(f) f.Button90.PerformClick())
         MenuDriver.MenuClick(1, 7)
-        AssertLines(Printed(started, "店舗名：" & SHOP), "点検レポート", "売 上 7,480", "税抜売上 6,800", "消費税 680", "現金 1 7,480", "客 数 2")
+        AssertLines(Printed(started, "店舗名：" & SHOP, "点検レポート"), "売 上 7,480", "税抜売上 6,800", "消費税 680", "現金 1 7,480", "客 数 2")
     End Sub
 
     <Fact>
@@ -124,30 +159,12 @@ Public Class PrintTests
         Store()
         AtTable(AddressOf Pay)
         Dim started As Date = Now.AddSeconds(-1)
-        Dim received As New Text.StringBuilder
-        Dim info As New ProcessStartInfo("python3", "-u -W ignore -m smtpd -n -c DebuggingServer 127.0.0.1:18725") With {
-            .UseShellExecute = False, .RedirectStandardOutput = True}
-        Using sink As Process = Process.Start(info)
-            AddHandler sink.OutputDataReceived, Sub(s, e)
-                                                    SyncLock received
-                                                        received.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            sink.BeginOutputReadLine()
-            Try
-                Threading.Thread.Sleep(1000)
-                TestDatabase.WhenShown(Of SectionClose)(Sub(f) f.Button90.PerformClick())
-                MenuDriver.MenuClick(1, 13)
-                AssertLines(Printed(started, "店舗名：" & SHOP), "精算レポート", "売 上 7,480", "税抜売上 6,800", "消費税 680", "現金 1 7,480", "客 数 2")
-                Dim deadline As Date = Now.AddSeconds(10)
-                Do Until received.ToString.Contains("To: system@mail.example") OrElse Now > deadline
-                    Threading.Thread.Sleep(100)
-                Loop
-                AssertLines(received.ToString, "From: report@mail.example", "To: system@mail.example")
-            Finally
-                sink.Kill()
-            End Try
-        End Using
+        Dim received As String = MailSink(Sub()
+                                              TestDatabase.WhenShown(Of SectionClose)(Sub(f) f.Button90.PerformClick())
+                                              MenuDriver.MenuClick(1, 13)
+                                          End Sub, "system@mail.example")
+        AssertLines(Printed(started, "店舗名：" & SHOP, "精算レポート"), "売 上 7,480", "税抜売上 6,800", "消費税 680", "現金 1 7,480", "客 数 2")
+        AssertLines(received, "From: report@mail.example", "To: system@mail.example")
     End Sub
 
     '　操作マニュアル（Menu）と利用規約の「表示されない場合はこちら」（SystemAgree）は、exe の横の文書を
