@@ -267,7 +267,7 @@ Partial Public Class ReceiptPrint
             Me.prContext = e.Graphics
             Dim intPrintedLines As Double = 1
 
-            Dim logoPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & "\Logo.bmp"
+            Dim logoPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyPictures), "Logo.bmp")
             Dim logoWidth As Integer = 0
             Dim logoHeight As Integer = 0
             ' Without Logo.bmp in the user's Pictures folder, no logo is drawn and text starts at
@@ -386,7 +386,7 @@ Partial Public Class ReceiptPrint
             Me.prContext = e.Graphics
             Dim intPrintedLines As Double = 1
 
-            Dim logoPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures) & "\Logo.bmp"
+            Dim logoPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyPictures), "Logo.bmp")
             Dim logoWidth As Integer = 0
             Dim logoHeight As Integer = 0
             If IO.File.Exists(logoPath) Then
