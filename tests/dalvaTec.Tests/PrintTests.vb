@@ -48,7 +48,7 @@ Public Class PrintTests
             If IO.Directory.Exists(folder) Then
                 For Each pdf As String In IO.Directory.GetFiles(folder, "*.pdf")
                     If IO.File.GetLastWriteTime(pdf) < started Then Continue For
-                    Dim info As New ProcessStartInfo("pdftotext", "-raw """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+                    Dim info As New ProcessStartInfo("pdftotext", "-q -raw """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
                     Using p As Process = Process.Start(info)
                         Dim text As String = p.StandardOutput.ReadToEnd()
                         p.WaitForExit()
