@@ -239,7 +239,7 @@ Public Class DiscountSelectList
                 MessageFormBoxWin.ShowDialog()
                 MessageFormBoxWin.Close()
                 MessageFormBoxWin.Dispose()
-                Exit Try
+                Exit Sub
             End If
 
             For Each dgrow As DataGridViewRow In DataGridView1.SelectedRows
@@ -285,8 +285,8 @@ Public Class DiscountSelectList
         Catch ex As Exception
         End Try
 
-        ' Also reached after the "not selected" message and after any exception, so Select always
-        ' closes the dialog with OK. After the message the fields are left as they were.
+        ' Also reached after any exception, so Select closes the dialog with OK. After the "not
+        ' selected" message the dialog stays open.
         DialogResult = DialogResult.OK
     End Sub
 
