@@ -76,7 +76,7 @@ Partial Public Class Account
 
                 '　■□データグリッド☆彡
 
-                .CurrentCell = Nothing
+                .DataSource = Nothing
                 .Columns.Clear()
                 ' Must be False before DataSource is set, or the grid adds a column for every
                 ' column in dt alongside the ones defined here.

@@ -167,7 +167,7 @@ Public Class DetailsSelectList
             With DGV
                 ' With AutoGenerateColumns off, only the columns added below appear. Columns are
                 ' cleared first so repeated calls don't stack duplicates.
-                .CurrentCell = Nothing
+                .DataSource = Nothing
                 .Columns.Clear()
                 .AutoGenerateColumns = False
                 .DataSource = dt
