@@ -182,6 +182,23 @@ Public Class AccountOrderTests
     End Sub
 
     <Fact>
+    Public Sub SplitRegistrationSharesTheBackOverTheChosenCastUnderOneLine()
+        Store()
+        AtTable(Sub(a)
+                    TestDatabase.WhenShown(Of StaffSelectList)(Sub(s)
+                                                                   ScreenTry.ClickCell(s.DataGridView1, 0)
+                                                                   ScreenTry.ClickCell(s.DataGridView1, 1)
+                                                                   s.Button2.PerformClick()
+                                                               End Sub)
+                    Order(a, 1, 2)
+                    Assert.Equal("1|1|按分|2000" & vbLf & "0|1|あおい|0" & vbLf & "0|1|さくら|0", Lines("PARENTS_FLG, GROUP_NO, STAFF_NAME, AMOUNT"))
+                    Assert.Equal("250|250", String.Join("|", Lines("INCENTIVE_AMOUNT").Split(CChar(vbLf)).Skip(1)))
+                    Assert.Equal(1, a.DataGridViewMenu.Rows.Count)
+                    Assert.Equal("2000", Header("SUBTOTAL_AMOUNT"))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DetailsServeVoidAndRestoreALineAndTheTotalsFollow()
         Store()
         AtTable(Sub(a)
@@ -424,11 +441,11 @@ Public Class AccountOrderTests
                                       Entering(Of EntryTime)(Sub(n) n.EntryDateTimePicker.Value = #12/14/2026 8:00:00 PM#)
                                       ScreenTry.ClickCell(d.DataGridViewMenu, 0, 6)
                                   End Sub)
+                    Dim before() As Date = Lines("START_TIME").Split(CChar(vbLf)).Select(Function(t) CDate(t)).ToArray()
                     Entering(Of EntryTime)(Sub(n) n.EntryDateTimePicker.Value = #12/14/2026 7:30:00 PM#)
                     a.Button10001.PerformClick()
-                    Dim times() As String = Lines("START_TIME").Split(CChar(vbLf))
-                    Assert.Equal("2026/12/14 19:30:00", times(0))
-                    Assert.Equal(CDate(times(1)), CDate(times(2)).AddMinutes(0).AddMinutes(CDate(times(1)).Subtract(CDate(times(2))).TotalMinutes))
+                    Dim after() As Date = Lines("START_TIME").Split(CChar(vbLf)).Select(Function(t) CDate(t)).ToArray()
+                    Assert.Equal("-30|-30|0", String.Join("|", after.Select(Function(t, i) t.Subtract(before(i)).TotalMinutes)))
                     Assert.Equal("2026/12/14 19:30:00", Header("START_TIME"))
                     Assert.Equal("19時30分", a.Label3.Text)
                 End Sub)
