@@ -76,6 +76,7 @@ Partial Public Class Account
 
                 '　■□データグリッド☆彡
 
+                '　列を消す前に表を外す（Mono では、セルを押した後に列だけ消すと消えた列のセルが描かれて画面が落ちる）
                 .DataSource = Nothing
                 .Columns.Clear()
                 ' Must be False before DataSource is set, or the grid adds a column for every

@@ -167,6 +167,7 @@ Public Class DetailsSelectList
             With DGV
                 ' With AutoGenerateColumns off, only the columns added below appear. Columns are
                 ' cleared first so repeated calls don't stack duplicates.
+                '　列を消す前に表を外す（Mono では、セルを押した後に列だけ消すと消えた列のセルが描かれて画面が落ちる）
                 .DataSource = Nothing
                 .Columns.Clear()
                 .AutoGenerateColumns = False
