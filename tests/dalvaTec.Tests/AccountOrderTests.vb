@@ -478,6 +478,22 @@ Public Class AccountOrderTests
                 End Sub)
     End Sub
 
+    '　サブスク会員が卓にいると、サブスク品目は会員の最上位のサブスクの割引率で全行が値引きされる
+    <Fact>
+    Public Sub SubscriptionMemberOnTheCheckDiscountsEveryLineOfASubscriptionItem()
+        Store()
+        TestDatabase.Sqlite("INSERT INTO MasterSubscription VALUES (1, 1, 1, 1, 'ライト', 10, 20261214), (1, 1, 1, 2, 'プレミアム', 20, 20261214);" &
+                            "UPDATE MasterCustomer SET SUBSCRIPTION_CODE = 2 WHERE CUSTOMER_CODE = 1; UPDATE MasterItem SET SUBSCRIPTION_CODE = 1 WHERE ITEM_CODE = 20;")
+        AtTable(Sub(a)
+                    Order(a, 1, 1)
+                    Assert.Equal("1000", Lines("AMOUNT"))
+                    Guests(a, 0, {"山田"}, 0)
+                    Order(a, 1, 1)
+                    Assert.Equal("800|5000|800", Lines("AMOUNT").Replace(vbLf, "|"))
+                    Assert.Equal("6600", Header("SUBTOTAL_AMOUNT"))
+                End Sub)
+    End Sub
+
     '　自動調整（AUTO_ADJUST_MODE）：2〜4 は千・百・十円単位へ切上げ、5〜7 は切捨て、それ以外はなし
     <Fact>
     Public Sub AutoAdjustRoundsTheGrandTotalToTheModesUnit()
