@@ -849,7 +849,7 @@ Partial Class Menu
                                 If DialogResult = DialogResult.Yes Then
                                     DialogMessageBox.Close()
                                     DialogMessageBox.Dispose()
-                                    System.Diagnostics.Process.Start("https://www.pos-service.example/System/dalvatecSignup.aspx")
+                                    DisplayAssociateFile("https://www.pos-service.example/System/dalvatecSignup.aspx")
                                     Close()
                                 Else
                                     DialogMessageBox.Close()
@@ -859,7 +859,7 @@ Partial Class Menu
                                 ' The ID, mail and password are each encrypted with PASS_CODE and
                                 ' then URL-encoded, so that reserved characters in the encrypted
                                 ' text survive the query string.
-                                System.Diagnostics.Process.Start("https://www.pos-service.example/Paypal/dalvatecPayPalRequest.aspx" & "?uecid=" & _
+                                DisplayAssociateFile("https://www.pos-service.example/Paypal/dalvatecPayPalRequest.aspx" & "?uecid=" & _
                                                                  HttpUtility.UrlEncode(EncryptString(ds.Tables("DataUser").Rows(0)("USER_ID"), PASS_CODE)) & "&uecm=" & _
                                                                  HttpUtility.UrlEncode(EncryptString(ds.Tables("DataUser").Rows(0)("MAIL_TEXT"), PASS_CODE)) & "&uecps=" & _
                                                                  HttpUtility.UrlEncode(EncryptString(ds.Tables("DataUser").Rows(0)("PASSWORD_TEXT"), PASS_CODE)))
@@ -883,13 +883,13 @@ Partial Class Menu
                                     ' than the running assembly's, tested from Major down to
                                     ' Revision. It opens at most once per click.
                                     If ds.Tables("VersionTable").Rows(0)("Major") > availableVersion.Major Then
-                                        System.Diagnostics.Process.Start("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
+                                        DisplayAssociateFile("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
                                     ElseIf ds.Tables("VersionTable").Rows(0)("Minor") > availableVersion.Minor Then
-                                        System.Diagnostics.Process.Start("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
+                                        DisplayAssociateFile("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
                                     ElseIf ds.Tables("VersionTable").Rows(0)("Build") > availableVersion.Build Then
-                                        System.Diagnostics.Process.Start("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
+                                        DisplayAssociateFile("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
                                     ElseIf ds.Tables("VersionTable").Rows(0)("Revision") > availableVersion.Revision Then
-                                        System.Diagnostics.Process.Start("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
+                                        DisplayAssociateFile("https://www.pos-vendor.example/DownloadFiles/dalvaTecwin.zip")
                                     End If
                                 End If
                             End If

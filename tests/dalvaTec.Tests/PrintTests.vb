@@ -167,8 +167,8 @@ Public Class PrintTests
         AssertLines(received, "From: report@mail.example", "To: system@mail.example")
     End Sub
 
-    '　操作マニュアル（Menu）と利用規約の「表示されない場合はこちら」（SystemAgree）は、exe の横の文書を
-    '　デスクトップの xdg-open に渡す（ここでは渡された引数を書き留めるだけの xdg-open を PATH の先頭に置く）
+    '　操作マニュアル（Menu）と利用規約の「表示されない場合はこちら」（SystemAgree）は、exe の横の文書を、
+    '　製品版（Menu）は購入のページを、デスクトップの xdg-open に渡す（ここでは渡された引数を書き留めるだけの xdg-open を PATH の先頭に置く）
     <Fact>
     Public Sub ManualAndTermsOpenTheirDocumentsBesideTheExe()
         MenuDriver.NewStore()
@@ -184,12 +184,13 @@ Public Class PrintTests
         answers.AnswerMessages()
         Try
             MenuDriver.MenuClick(18, 12)
+            MenuDriver.MenuClick(18, 7)
             Using f As New SystemAgree
                 f.Show()
                 f.Button1.PerformClick()
             End Using
             For waited As Integer = 0 To 20
-                If IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2 Then Exit For
+                If IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 3 Then Exit For
                 Threading.Thread.Sleep(250)
             Next
         Finally
@@ -198,7 +199,9 @@ Public Class PrintTests
         End Try
         Assert.Empty(answers.Messages)
         Dim documents() As String = {IO.Path.Combine(TestDatabase.AppDirectory, "dalvaTecwinマニュアル.pdf"), IO.Path.Combine(TestDatabase.AppDirectory, "dalvaTecサービス利用規約.pdf")}
-        Assert.Equal(documents, IO.File.ReadAllLines(opened))
+        Dim lines() As String = IO.File.ReadAllLines(opened)
+        Assert.Equal(documents, {lines(0), lines(2)})
+        Assert.StartsWith("https://www.pos-service.example/Paypal/dalvatecPayPalRequest.aspx?uecid=", lines(1))
         For Each document As String In documents
             Dim info As New ProcessStartInfo("pdftotext", """" & document & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
             Using p As Process = Process.Start(info)
