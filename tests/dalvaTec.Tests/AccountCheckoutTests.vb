@@ -35,7 +35,7 @@ Public Class AccountCheckoutTests
     End Sub
 
     '　フロアで卓 table を押して Account を開く
-    Private Shared Sub AtTable(ByVal table As Integer, ByVal act As Action(Of Account))
+    Friend Shared Sub AtTable(ByVal table As Integer, ByVal act As Action(Of Account))
         InAccount(Sub() FloorTests.ShowFloor(0, Sub(f)
                                                     FloorTests.Mouse(f.PanelIndicator.Controls(table.ToString()), "Down", 5, 5)
                                                     FloorTests.Mouse(f.PanelIndicator.Controls(table.ToString()), "Up", 5, 5)

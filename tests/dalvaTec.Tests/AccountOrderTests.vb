@@ -29,21 +29,7 @@ Public Class AccountOrderTests
 
     '　フロアで卓 7 を押して Account を開き、act の後に戻る（act の失敗はここで投げ直す）
     Private Shared Sub AtTable(ByVal act As Action(Of Account))
-        Dim failure As Exception = Nothing
-        FloorTests.ShowFloor(0, Sub(f)
-                                    TestDatabase.WhenShown(Of Account)(Sub(a)
-                                                                           Try
-                                                                               act(a)
-                                                                           Catch ex As Exception
-                                                                               failure = ex
-                                                                           Finally
-                                                                               If a.Visible Then a.Button204.PerformClick()
-                                                                           End Try
-                                                                       End Sub)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls("7"), "Down", 5, 5)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls("7"), "Up", 5, 5)
-                                End Sub)
-        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        AccountCheckoutTests.AtTable(7, act)
     End Sub
 
     '　人数入力：set 行（-1 はセットなし）・顧客 members を選び、ビジター visitors 人で登録

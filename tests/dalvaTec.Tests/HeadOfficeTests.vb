@@ -226,20 +226,10 @@ Friend Class MenuDriver
     Friend Shared Sub PayAtTable(ByVal folder As String)
         TestDatabase.Sqlite("UPDATE DataControl SET PROCMODE = 1; INSERT INTO DataIndicator VALUES (1, 1, 1, 1, 1, 0, 1, 'A', 100, 100, 100, 100, 0);", folder)
         TestDatabase.LoadGlobals()
-        FloorTests.ShowFloor(0, Sub(f)
-                                    TestDatabase.WhenShown(Of Account)(
-                                        Sub(a)
-                                            TestDatabase.WhenShown(Of CustomerSelectList)(Sub(c)
-                                                                                            c.txtGuestNum.Text = "2"
-                                                                                            c.Button1.PerformClick()
-                                                                                        End Sub)
-                                            a.Button111.PerformClick()
+        AccountCheckoutTests.AtTable(1, Sub(a)
+                                            PrintTests.TwoGuests(a)
                                             PrintTests.Pay(a)
-                                            a.Button204.PerformClick()
                                         End Sub)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Down", 5, 5)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Up", 5, 5)
-                                End Sub)
     End Sub
 
     Friend Shared Sub MenuClick(ByVal category As Integer, ByVal button As Integer)

@@ -23,22 +23,21 @@ Public Class PrintTests
 
     '　フロアから P卓 を開き、2 名を入れて商品を 1 つ注文してから action
     Private Shared Sub AtTable(ByVal action As Action(Of Account))
-        FloorTests.ShowFloor(0, Sub(f)
-                                    TestDatabase.WhenShown(Of Account)(
-                                        Sub(a)
-                                            TestDatabase.WhenShown(Of CustomerSelectList)(Sub(c)
-                                                                                            c.txtGuestNum.Text = "2"
-                                                                                            c.Button1.PerformClick()
-                                                                                        End Sub)
-                                            a.Button111.PerformClick()
+        AccountCheckoutTests.AtTable(1, Sub(a)
+                                            TwoGuests(a)
                                             DirectCast(a.Panel6.Controls("Button1001"), Button).PerformClick()
                                             DirectCast(a.Panel4.Controls("Button01"), Button).PerformClick()
                                             action(a)
-                                            If a.Visible Then a.Button204.PerformClick()
                                         End Sub)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Down", 5, 5)
-                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Up", 5, 5)
-                                End Sub)
+    End Sub
+
+    '　人数入力で 2 名を入れる
+    Friend Shared Sub TwoGuests(ByVal a As Account)
+        TestDatabase.WhenShown(Of CustomerSelectList)(Sub(c)
+                                                          c.txtGuestNum.Text = "2"
+                                                          c.Button1.PerformClick()
+                                                      End Sub)
+        a.Button111.PerformClick()
     End Sub
 
     '　started 以後に ~/PDF に出た PDF のうち markers をすべて含むものの文字（pdftotext）
