@@ -31,6 +31,8 @@ Public Class MasterMaintenance
     Protected CodeLimit As Integer = 0
     '　会社単位の表（CORP_CODE だけで絞る）
     Protected CorpOnly As Boolean = False
+    '　追加の行で この列にも新しい番号を入れる
+    Protected SameCodeColumn As String
     Protected ReadOnly Fields As New List(Of MasterField)
     Protected ReadOnly NewRowValues As New Dictionary(Of String, Object)
 
@@ -301,6 +303,7 @@ Public Class MasterMaintenance
                 Dim maxCode As Object = DBNull.Value
                 If dsCode.Tables.Contains(MasterTable) Then maxCode = dsCode.Tables(MasterTable).Compute("MAX(" & CodeColumn & ")", If(CodeLimit > 0, CodeColumn & " < " & CodeLimit, ""))
                 dr(CodeColumn) = If(IsDBNull(maxCode), 0, CInt(maxCode)) + 1
+                If SameCodeColumn IsNot Nothing Then dr(SameCodeColumn) = dr(CodeColumn)
                 For Each col As String In {"CORP_CODE", "SECTYPE_CODE", "SECTION_CODE"}
                     dr(col) = ds.Tables("DataUser").Rows(0)(col)
                 Next

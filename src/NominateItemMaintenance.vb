@@ -13,6 +13,8 @@ Public Class NominateItemMaintenance
         AddField("EXTENSION_PRICE", "延長料金", FieldKind.Number)
         AddField("POINT_RATE", "ポイント", FieldKind.Number)
         AddTargets()
+        '　延長は同じ指名の延長料金で
+        SameCodeColumn = "NEXT_CODE"
     End Sub
 
 End Class

@@ -103,9 +103,14 @@ Public Class MasterTests
     Public Sub MenuItemIsListedByPositionAndSoldInAccount()
         OpenStore()
         Run(New MenuItemMaintenance, Sub(m)
-                                         AddTwoChangeOneDeleteOne(m, "ビール", "焼酎", "生ビール", Sub(c) Num(c, 1, 800))
+                                         AddTwoChangeOneDeleteOne(m, "ビール", "焼酎", "生ビール", Sub(c)
+                                                                                                Num(c, 1, 800)
+                                                                                                Choose(c, 12, 2)
+                                                                                                Choose(c, 13, 20)
+                                                                                            End Sub)
                                      End Sub)
-        Assert.Equal("1|生ビール|800|0|3|1|0|20261214", TestDatabase.Sqlite("SELECT ITEM_CODE, ITEM_NAME, PRICE, SET_FLG, DISPLAY_KBN, CTAX_TARGET, RTAX_TARGET, LAST_UPDATE_DAY FROM MasterItem WHERE ITEM_CODE > 0;"))
+        '　ドリンク（ITEM_FLG 2）・BEV（FB_FLG 20）、延長は同じ品目（NEXT_CODE）
+        Assert.Equal("1|生ビール|800|0|3|1|0|20261214|2|20|1", TestDatabase.Sqlite("SELECT ITEM_CODE, ITEM_NAME, PRICE, SET_FLG, DISPLAY_KBN, CTAX_TARGET, RTAX_TARGET, LAST_UPDATE_DAY, ITEM_FLG, FB_FLG, NEXT_CODE FROM MasterItem WHERE ITEM_CODE > 0;"))
 
         Dim position As New MasterPosition
         ShowAndClose(position)
@@ -146,7 +151,8 @@ Public Class MasterTests
                                                                                                Num(c, 3, 1500)
                                                                                            End Sub)
                                          End Sub)
-        Assert.Equal("場内指名|13|2|1500", TestDatabase.Sqlite("SELECT ITEM_NAME, SET_FLG, DISPLAY_KBN, BACK_PRICE FROM MasterItem WHERE ITEM_CODE > 0;"))
+        '　延長は同じ指名で（NEXT_CODE が自分の番号）
+        Assert.Equal("場内指名|13|2|1500|1", TestDatabase.Sqlite("SELECT ITEM_NAME, SET_FLG, DISPLAY_KBN, BACK_PRICE, NEXT_CODE = ITEM_CODE FROM MasterItem WHERE ITEM_CODE > 0;"))
     End Sub
 
     <Fact>
