@@ -301,13 +301,6 @@ Partial Public Class Account
             '品名表示
             For Each drw As Object In GlobalInformation.ds.Tables("DataDetailsDisplay").Rows
 
-                If drw("RTAX_TARGET") = 1 Or drw("TO_TARGET") = 1 Then
-                    ' The asterisk is written back into the row's MULTI_NAME, not just into s1, so
-                    ' each call over the same rows adds one more "*". Or evaluates both flags, so
-                    ' a null in either one throws even when the other is 1.
-                    drw("MULTI_NAME") = "*" & drw("MULTI_NAME")
-                End If
-
                 ' The staff name is appended only when STAFF_NAME is non-null and non-empty, and
                 ' SET_FLG is non-null and above 0. Every other case prints the name alone. The
                 ' order of the tests matters: each null check must come before the comparison it
@@ -333,6 +326,13 @@ Partial Public Class Account
                 Else
                     s1 = CStr(drw("MULTI_NAME"))
                     s1 = fncCharacterResultSE(s1, 1, 21)
+                    sX = fncByteCheck(s1)
+                End If
+                ' The "*" goes into the printed name only, so the row keeps its name for the next
+                ' print. Or evaluates both flags, so a null in either one throws even when the
+                ' other is 1.
+                If drw("RTAX_TARGET") = 1 Or drw("TO_TARGET") = 1 Then
+                    s1 = fncCharacterResultSE("*" & s1, 1, 21)
                     sX = fncByteCheck(s1)
                 End If
 

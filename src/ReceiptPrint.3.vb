@@ -329,14 +329,6 @@ Partial Public Class ReceiptPrint
             ' totals still follow.
             For Each objRow As Object In ds.Tables("DataDetailsDisplay").Rows
                 With objRow
-                    'レートで消費税の場合"*"を付ける
-                    If .Item("RTAX_TARGET") = 1 Or .Item("TO_TARGET") = 1 Then
-                        ' The "*" is written back into the DataTable row, not into a copy. Running
-                        ' this method twice over the same DataSet gives "**Name" on the second
-                        ' pass. The "*" is what the footnote "*は軽減税率対象商品です" refers to, but that
-                        ' footnote is printed only when SUBTOTAL_RTAX_AMOUNT is non-zero.
-                        .Item("MULTI_NAME") = "*" & .Item("MULTI_NAME")
-                    End If
                     '担当者コードNULL
                     If IsDBNull(.Item("STAFF_NAME")) Then
                         ' IsDBNull must be tested before comparing STAFF_NAME with "". A
@@ -362,6 +354,15 @@ Partial Public Class ReceiptPrint
                             strItemName = fncCharacterResultSE(CStr(.Item("MULTI_NAME")), 1, 21)
                             lngItemNameByte = fncByteCheck(strItemName)
                         End If
+                    End If
+                    'レートで消費税の場合"*"を付ける
+                    If .Item("RTAX_TARGET") = 1 Or .Item("TO_TARGET") = 1 Then
+                        ' The "*" goes into the printed name only, not into the DataTable row, so a
+                        ' second print of the same DataSet shows it once. It is what the footnote
+                        ' "*は軽減税率対象商品です" refers to, but that footnote is printed only when
+                        ' SUBTOTAL_RTAX_AMOUNT is non-zero.
+                        strItemName = fncCharacterResultSE("*" & strItemName, 1, 21)
+                        lngItemNameByte = fncByteCheck(strItemName)
                     End If
 
                     ' The quantity always shows one decimal, so 2 prints as "2.0" and 1.25 as

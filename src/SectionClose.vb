@@ -787,11 +787,11 @@ Public Class SectionClose
                     sqlCmd += " AND BUSINESS_DAY = " & ds.Tables("DataControl").Rows(0)("BUSINESS_DAY")
                     sqlCmd += " AND STAFF_CODE = " & dsCast.Tables("DataStaffGrade").Rows(0)("STAFF_CODE")
 
-                    Result = Il.DataBaseUpdate(sqlCmd, ds, "DataStaffGrade", 2, -1, False, 0)
+                    Result = Il.DataBaseUpdate(sqlCmd, dsCast, "DataStaffGrade", 2, -1, False, 0)
                     If Not Result Then
                         Exit Sub
                     End If
-                    Call ServerUp(sqlCmd, ds, "DataStaffGrade", 2)
+                    Call ServerUp(sqlCmd, dsCast, "DataStaffGrade", 2)
                 Next
             End If
 
