@@ -584,7 +584,8 @@ Partial Public Class ReservationEntry
                 ' first, and any column added to dtCalendar ahead of the day groups, or a fourth
                 ' column per day, shifts this mapping. The row and column come from the grid as it
                 ' was before rebinding but are looked up in the table just built, so the same
-                ' position points to whatever date now sits there.
+                ' position points to whatever date now sits there; the period and date buttons,
+                ' which change the range, clear the choice first.
                 cMySql += " AND BUSINESS_DAY = " & CDate(ds.Tables("CalendarList").Rows(iRow).Item(iCol * 3 + 2)).ToString("yyyyMMdd")
             Else
                 ' With no selected cell the day filter is 0 rather than a yyyyMMdd value, so the

@@ -37,6 +37,8 @@ Partial Public Class ReservationEntry
     Private Sub ButtonPeriod_Click(sender As Object, e As EventArgs) Handles ButtonPeriod0.Click, ButtonPeriod1.Click, ButtonPeriod2.Click, ButtonPeriod3.Click
         Try
             PeriodSelect(sender, ButtonFrom, ButtonTo, ButtonPeriod0, ButtonPeriod1, ButtonPeriod2, ButtonPeriod3)
+            '　期間が変わるので 選んだ日は外す（開いたときと同じく 日の選択なし）
+            DataGridViewDaily.ClearSelection()
             ListDisplay()
         Catch ex As Exception
 
@@ -49,6 +51,7 @@ Partial Public Class ReservationEntry
             Dim value As Date = CDate(CType(sender, Control).Text)
             If EntryDateValue(If(sender Is ButtonFrom, "開始日", "終了日"), value) AndAlso value <> Nothing Then
                 CType(sender, Control).Text = value.ToString("yyyy/MM/dd")
+                DataGridViewDaily.ClearSelection()
                 ListDisplay()
             End If
         Catch ex As Exception

@@ -127,8 +127,8 @@ Partial Public Class TableIndicator
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         Try
             If fncDataPut() Then
-                CONTROLCHANGED = 0
                 Call subControlDisplay()
+                CONTROLCHANGED = 0
                 Call ShowMessage("登録しました", 1)
             End If
         Catch ex As Exception

@@ -73,6 +73,8 @@ Public Class FloorTests
                          f.Button9.PerformClick()
                          Answer(Of MessageFormBox)(Sub(m) m.Button101.PerformClick())
                          f.Button7.PerformClick()
+                         '　保存のあとは フロアを替えても 変更取り消しの警告が出ない
+                         Assert.Equal(0, GetType(TableIndicator).GetField("CONTROLCHANGED", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
                      End Sub)
         Assert.Equal("1|0|A|200|300|90|90|10" & vbLf & "2|0|B|110|110|160|100|20", Shapes())
         ShowFloor(1, Sub(f)

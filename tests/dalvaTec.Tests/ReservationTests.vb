@@ -108,6 +108,9 @@ Public Class ReservationTests
                 Assert.Equal("予約日が指定されていません", ScreenTry.MessageOf(f.Button201))
                 ChooseDay(f, #12/18/2026#)
                 Assert.Equal("予約テーブルが指定されていません", ScreenTry.MessageOf(f.Button201))
+                '　後期に変えると 選んだ日は外れる
+                f.ButtonPeriod3.PerformClick()
+                Assert.Equal("予約日が指定されていません", ScreenTry.MessageOf(f.Button201))
             End Sub)
         Assert.Equal("0", TestDatabase.Sqlite("SELECT COUNT(*) FROM DataReservation;"))
     End Sub
