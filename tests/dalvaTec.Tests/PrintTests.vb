@@ -132,15 +132,18 @@ Public Class PrintTests
     <Fact>
     Public Sub PayingPrintsTheReceiptAndASecondPressTheFormalReceipt()
         Store()
+        '　軽減税率の品目（品名に * が 1 つ付く）
+        TestDatabase.Sqlite("UPDATE MasterItem SET RTAX_TARGET = 1 WHERE ITEM_CODE = 5;")
         Dim started As Date = Now.AddSeconds(-1)
         AtTable(Sub(a)
                     Pay(a)
                     Assert.Equal("領収書", a.Button203.Text)
                     a.Button203.PerformClick()
                 End Sub)
-        AssertLines(Printed(started, "領 収 書", SHOP),
-                    "TABLE:P卓", ITEM & " 1.0 800", "合 計 7,480", "現金 10,000", "つり銭 2,520")
-        AssertLines(Printed(started, "上記正に領収いたしました", SHOP), "7,480", "但し、ご飲食代として")
+        Dim receipt As String = Printed(started, "領 収 書", "TABLE:P卓", SHOP)
+        AssertLines(receipt, "*" & ITEM & " 1.0 800", "合 計 7,480", "現金 10,000", "つり銭 2,520")
+        Assert.DoesNotContain("**", receipt)
+        AssertLines(Printed(started, "上記正に領収いたしました", SHOP), "領 収 書", "￥7,480円", "但し、ご飲食代として")
     End Sub
 
     <Fact>
