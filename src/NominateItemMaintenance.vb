@@ -11,6 +11,7 @@ Public Class NominateItemMaintenance
         AddField("BACK_PRICE", "バック", FieldKind.Number, InGrid:=True)
         AddField("TIME_UNIT", "時間(分)", FieldKind.Number)
         AddField("EXTENSION_PRICE", "延長料金", FieldKind.Number)
+        AddField("EXTENSION_PRICE_HALF", "ハーフ料金", FieldKind.Number)
         AddField("POINT_RATE", "ポイント", FieldKind.Number)
         AddTargets()
         '　延長は同じ指名の延長料金で

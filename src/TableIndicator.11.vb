@@ -27,8 +27,7 @@ Partial Public Class TableIndicator
                 Exit Sub
             End If
 
-            '　フロア選択は図形のあるフロア（無ければ 1F）。保存は他のフロアのテーブルも消して
-            '　書き直すので、新しいフロアは選ばせない。初回だけ結び付け、以後は今のフロアを選び直す
+            '　フロア選択は図形のあるフロア（無ければ 1F）。初回だけ結び付け、以後は今のフロアを選び直す
             If IsNothing(ComboBox0.DataSource) Then
                 Dim dtFloor As DataTable = New DataView(GlobalInformation.ds.Tables("DataIndicator"), "", "FLOOR_NO", DataViewRowState.CurrentRows).ToTable(True, "FLOOR_NO")
                 If dtFloor.Rows.Count = 0 Then

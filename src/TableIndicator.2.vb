@@ -75,8 +75,8 @@ ERR_PROC:
     End Function
 
     ''' <summary>
-    ''' Rebuilds DataIndicator from the controls of one flag, writes it back, then reloads the rows
-    ''' of this floor. True only when both update calls succeed and the reload does not return -1.
+    ''' Rebuilds DataIndicator from the controls of one flag, writes this floor's rows back, then
+    ''' reloads the rows of every floor. True only when both update calls succeed and the reload does not return -1.
     ''' </summary>
     Private Function fncDataPut() As Boolean
 
@@ -124,8 +124,8 @@ ERR_PROC:
                         drwNEW.Item("CONTROL_HEIGHT") = typIndicatorLabel(intLOOP).objControl.Height
                         drwNEW.Item("CONTROL_LABEL") = typIndicatorLabel(intLOOP).objControl.Tag.Rows(0).Item("CONTROL_LABEL")
                         drwNEW.Item("CONTROL_KIND") = typIndicatorLabel(intLOOP).objControl.Tag.Rows(0).Item("CONTROL_KIND")
-                        ' Every row gets the current FLOOR_NO, but the update query below selects
-                        ' by CONTROL_FLG, not by floor.
+                        ' Every row gets the current FLOOR_NO; the update query below selects
+                        ' by CONTROL_FLG and this floor.
                         drwNEW.Item("FLOOR_NO") = FLOOR_NO
                         drwNEW.Item("SERVICE_RATE") = typIndicatorLabel(intLOOP).objControl.Tag.Rows(0).Item("SERVICE_RATE")
                         GlobalInformation.ds.Tables(strTABLE_NAME).Rows.Add(drwNEW)
@@ -136,6 +136,7 @@ ERR_PROC:
                 strSQL += " AND SECTYPE_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE")
                 strSQL += " AND SECTION_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTION_CODE")
                 strSQL += " AND CONTROL_FLG = 0"
+                strSQL += " AND FLOOR_NO = " & FLOOR_NO
                 Dim dsUP As New DataSet
                 dtbSOURCE = GlobalInformation.ds.Tables(strTABLE_NAME).Clone
                 dtbSOURCE.TableName = strTABLE_NAME
@@ -155,9 +156,7 @@ ERR_PROC:
                 strSQL += " WHERE CORP_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("CORP_CODE")
                 strSQL += " AND SECTYPE_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE")
                 strSQL += " AND SECTION_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTION_CODE")
-                strSQL += " AND FLOOR_NO = " & FLOOR_NO
-                ' This reload filters by floor and not by flag, so afterwards the table holds both
-                ' kinds of control for this floor.
+                ' This reload reads every floor and both kinds of control, as the form's Load does.
                 intRtn = conMulti.DataBaseRead(strSQL, GlobalInformation.ds, strTABLE_NAME)
                 Select Case intRtn
                     'Error
@@ -201,6 +200,7 @@ ERR_PROC:
                 strSQL += " AND SECTYPE_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE")
                 strSQL += " AND SECTION_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTION_CODE")
                 strSQL += " AND CONTROL_FLG = 1"
+                strSQL += " AND FLOOR_NO = " & FLOOR_NO
                 Dim dsUP As New DataSet
                 dtbSOURCE = GlobalInformation.ds.Tables(strTABLE_NAME).Clone
                 dtbSOURCE.TableName = strTABLE_NAME
@@ -218,7 +218,6 @@ ERR_PROC:
                 strSQL += " WHERE CORP_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("CORP_CODE")
                 strSQL += " AND SECTYPE_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTYPE_CODE")
                 strSQL += " AND SECTION_CODE = " & GlobalInformation.ds.Tables("DataUser").Rows(0).Item("SECTION_CODE")
-                strSQL += " AND FLOOR_NO = " & FLOOR_NO
                 intRtn = conMulti.DataBaseRead(strSQL, GlobalInformation.ds, strTABLE_NAME)
                 Select Case intRtn
                     'Error

@@ -149,10 +149,11 @@ Public Class MasterTests
                                              AddTwoChangeOneDeleteOne(m, "本指名", "同伴", "場内指名", Sub(c)
                                                                                                Choose(c, 2, 13)
                                                                                                Num(c, 3, 1500)
+                                                                                               Num(c, 6, 1200)
                                                                                            End Sub)
                                          End Sub)
-        '　延長は同じ指名で（NEXT_CODE が自分の番号）
-        Assert.Equal("場内指名|13|2|1500|1", TestDatabase.Sqlite("SELECT ITEM_NAME, SET_FLG, DISPLAY_KBN, BACK_PRICE, NEXT_CODE = ITEM_CODE FROM MasterItem WHERE ITEM_CODE > 0;"))
+        '　延長は同じ指名で（NEXT_CODE が自分の番号）、半延長はハーフ料金で
+        Assert.Equal("場内指名|13|2|1500|1|1200", TestDatabase.Sqlite("SELECT ITEM_NAME, SET_FLG, DISPLAY_KBN, BACK_PRICE, NEXT_CODE = ITEM_CODE, EXTENSION_PRICE_HALF FROM MasterItem WHERE ITEM_CODE > 0;"))
     End Sub
 
     <Fact>
