@@ -27,7 +27,7 @@ Partial Public Class TableIndicator
                 Exit Sub
             End If
 
-            '　フロア選択は図形のあるフロア（無ければ 1F）。初回だけ結び付け、以後は今のフロアを選び直す
+            '　フロア選択は図形のあるフロア（無ければ 1F）、編集ではその次のフロアも。初回だけ結び付け、以後は今のフロアを選び直す
             If IsNothing(ComboBox0.DataSource) Then
                 Dim dtFloor As DataTable = New DataView(GlobalInformation.ds.Tables("DataIndicator"), "", "FLOOR_NO", DataViewRowState.CurrentRows).ToTable(True, "FLOOR_NO")
                 If dtFloor.Rows.Count = 0 Then
@@ -39,6 +39,8 @@ Partial Public Class TableIndicator
                     objCombo.ValueMember = "FLOOR_NO"
                     objCombo.DataSource = dtFloor.Copy
                 Next
+                Dim dtEdit As DataTable = CType(ComboBox1.DataSource, DataTable)
+                dtEdit.Rows.Add(CInt(dtEdit.Compute("MAX(FLOOR_NO)", "")) + 1)
             End If
             ComboBox0.SelectedValue = FLOOR_NO
             ComboBox1.SelectedValue = FLOOR_NO

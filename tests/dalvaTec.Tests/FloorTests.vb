@@ -77,15 +77,23 @@ Public Class FloorTests
                          Assert.Equal(0, GetType(TableIndicator).GetField("CONTROLCHANGED", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
                      End Sub)
         Assert.Equal("1|0|A|200|300|90|90|10" & vbLf & "2|0|B|110|110|160|100|20", Shapes())
-        '　2F のテーブルは 1F の保存で消えない
-        TestDatabase.Sqlite("INSERT INTO DataIndicator VALUES (1, 1, 1, 2, 9, 0, 1, 'C', 100, 100, 100, 100, 0);")
+        '　1 フロアの店でも編集は 2F を選べ、2F に置いたテーブルは 1F の保存で消えない
         ShowFloor(1, Sub(f)
                          Dim b As Control = f.PanelIndicator.Controls("2")
                          Assert.Equal(New Rectangle(110, 110, 160, 100), b.Bounds)
-                         Answer(Of MessageFormBox)(Sub(m) m.Button101.PerformClick())
-                         f.Button7.PerformClick()
                          f.ComboBox1.SelectedValue = 2
-                         Assert.Equal("C", f.PanelIndicator.Controls("9").Tag.Rows(0).Item("CONTROL_LABEL"))
+                         Answer(Of TableInfoEntry)(Sub(d)
+                                                       d.txtInput.Text = "C"
+                                                       d.ButtonEntry.PerformClick()
+                                                   End Sub)
+                         f.Button6.PerformClick()
+                         For Each floor As Integer In {2, 1}
+                             f.ComboBox1.SelectedValue = floor
+                             Answer(Of MessageFormBox)(Sub(m) m.Button101.PerformClick())
+                             f.Button7.PerformClick()
+                         Next
+                         f.ComboBox1.SelectedValue = 2
+                         Assert.Equal("C", f.PanelIndicator.Controls("3").Tag.Rows(0).Item("CONTROL_LABEL"))
                      End Sub)
         Assert.Equal("C", TestDatabase.Sqlite("SELECT CONTROL_LABEL FROM DataIndicator WHERE FLOOR_NO = 2;"))
     End Sub
