@@ -37,6 +37,7 @@ Partial Public Class Account
 
                 RESULTin = DATAin.DataBaseUpdate(QRYin, ds, "DataHeader", 2, -1, False, 0)
                 If RESULTin = False Then
+                    ds.Tables("DataHeader").Rows(0).Item("VOID_FLG") = 0
                     Return False
                 Else
                     ' The server is updated only after the local save succeeds, with the same mode
@@ -60,6 +61,7 @@ Partial Public Class Account
 
                 RESULTin = DATAin.DataBaseUpdate(QRYin, ds, "DataDetails", 2, -1, False, 0)
                 If RESULTin = False Then
+                    ds.Tables("DataHeader").Rows(0).Item("VOID_FLG") = 0
                     Return False
                 Else
                     ServerUp(QRYin, ds, "DataDetails", 2)
@@ -149,6 +151,7 @@ Partial Public Class Account
 
                 Dim RESULTin As Boolean = DATAin.DataBaseUpdate(QRYin, ds, "DataHeader", 2, -1, False, 0)
                 If RESULTin = False Then
+                    ds.Tables("DataHeader").Rows(0).Item("VOID_FLG") = 0
                     Return False
                 Else
                     ServerUp(QRYin, ds, "DataHeader", 2)
@@ -168,6 +171,7 @@ Partial Public Class Account
 
                 RESULTin = DATAin.DataBaseUpdate(QRYin, ds, "DataDetails", 2, -1, False, 0)
                 If RESULTin = False Then
+                    ds.Tables("DataHeader").Rows(0).Item("VOID_FLG") = 0
                     Return False
                 Else
                     ServerUp(QRYin, ds, "DataDetails", 2)
