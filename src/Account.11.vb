@@ -232,6 +232,7 @@ Partial Public Class Account
                     End If
             End Select
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
