@@ -203,7 +203,7 @@ Partial Public Class Account
         '
     End Function
     ''' <summary>
-    ''' Any exception is swallowed, leaving the screen unchanged with no message.
+    ''' Any exception is reported with a message box.
     ''' </summary>
     Private Sub Button10001_Click(sender As Object, e As EventArgs) Handles Button10001.Click
         '
@@ -219,10 +219,12 @@ Partial Public Class Account
                         Dim ts As TimeSpan
                         '
                         ts = frmE.ENTRY_DATE.Subtract(CDate(ds.Tables("DataHeader").Rows(0)("START_TIME")))
+                        frmE.Close()
+                        frmE.Dispose()
                         '
                         For Each dr In ds.Tables("DataDetails").Rows
                             '
-                            If dr("SET_FLG") <> 0 Then
+                            If dr("SET_FLG") <> 0 AndAlso Not IsDBNull(dr("START_TIME")) Then
                                 ' Only rows with SET_FLG set are moved, each by the same offset as
                                 ' the arrival time. For example, moving arrival from 18:00 to
                                 ' 18:15 gives 15 minutes, so an 18:30 start becomes 18:45.
@@ -231,8 +233,6 @@ Partial Public Class Account
                             '
                         Next
                         '
-                        frmE.Close()
-                        frmE.Dispose()
                         ' Called after the detail times are shifted, so it works from the updated
                         ' values.
                         subDataTableCreate()
@@ -271,6 +271,13 @@ Partial Public Class Account
             End If
             '
         Catch ex As Exception
+            '
+            Dim msgfErr As New MessageFormBox
+            msgfErr.MessageText = ex.Message
+            msgfErr.MessageMode = 1
+            msgfErr.ShowDialog()
+            msgfErr.Close()
+            msgfErr.Dispose()
             '
         End Try
         '
