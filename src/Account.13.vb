@@ -477,11 +477,11 @@ Partial Public Class Account
 
                 Else
 
-                    ' Outside the ADJUST_AMOUNT > 0 branch, a service line appears only when
-                    ' SUBTOTAL_SERVICE_AMOUNT is non-zero, so AUTO_ADJUST_AMOUNT alone never
-                    ' prints one here.
+                    ' Outside the ADJUST_AMOUNT > 0 branch, a service line appears when
+                    ' SUBTOTAL_SERVICE_AMOUNT is non-zero or AUTO_ADJUST_AMOUNT is positive, so a
+                    ' positive AUTO_ADJUST_AMOUNT alone still prints one here.
                     If GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT") > 0 Then
-                        If CLng(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Then
+                        If CLng(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Or CLng(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT")) <> 0 Then
                             s1 = "サービス料"
                             i1 = fncByteCheck(s1)
                             i2 = GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT") +
