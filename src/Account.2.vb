@@ -40,7 +40,7 @@ Partial Public Class Account
             Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625
                 aspectRatio = "16 : 10"
             Case Else
@@ -288,6 +288,7 @@ Skip:
             Me.Text = BUSINESS_OPEN_CLOSE(Me.Text)
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
