@@ -64,11 +64,11 @@ Partial Public Class Account
 
                 Dim strMultiFlg As String = String.Format("MULTI_FLG = {0}", drRow("MULTI_FLG"))
                 Dim strMultiCode As String = String.Format("MULTI_CODE = {0}", drRow("MULTI_CODE"))
-                Dim strMultiName As String = String.Format("MULTI_NAME = '{0}'", drRow("MULTI_NAME"))
+                Dim strMultiName As String = String.Format("MULTI_NAME = '{0}'", drRow("MULTI_NAME").ToString().Replace("'", "''"))
                 Dim strGuestCode As String = String.Format("GUEST_CODE = {0}", drRow("GUEST_CODE"))
-                Dim strGuestName As String = String.Format("GUEST_NAME = '{0}'", drRow("GUEST_NAME"))
+                Dim strGuestName As String = String.Format("GUEST_NAME = '{0}'", drRow("GUEST_NAME").ToString().Replace("'", "''"))
                 Dim strStaffCode As String = String.Format("STAFF_CODE = {0}", drRow("STAFF_CODE"))
-                Dim strStaffName As String = String.Format("STAFF_NAME = '{0}'", drRow("STAFF_NAME"))
+                Dim strStaffName As String = String.Format("STAFF_NAME = '{0}'", drRow("STAFF_NAME").ToString().Replace("'", "''"))
 
                 Dim strDisplayKbn As String = String.Format("DISPLAY_KBN = {0}", drRow("DISPLAY_KBN"))
                 Dim strGroupNo As String = String.Format("GROUP_NO = {0}", drRow("GROUP_NO"))
@@ -160,7 +160,7 @@ Partial Public Class Account
                         ' Allotted minus elapsed minutes, with seconds of the span dropped. For
                         ' example, 120 allotted and 75 elapsed leave 45; the result goes negative
                         ' once the time runs over.
-                        drRow("TIME_LEFT") = (drRow("DEFAULT_MINUTE") * drRow("LAST_QUANTITY")) - (60 * endts.Hours + endts.Minutes)
+                        drRow("TIME_LEFT") = (drRow("DEFAULT_MINUTE") * drRow("LAST_QUANTITY")) - (1440 * endts.Days + 60 * endts.Hours + endts.Minutes)
                     End If
                 Else
                     drRow("END_TIME") = DBNull.Value
@@ -248,7 +248,7 @@ Partial Public Class Account
             Call subDataGridViewMenu(DataGridViewMenu, ds.Tables("DataDetailsDisplay"))
 
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
 
     End Sub
