@@ -191,9 +191,9 @@ Partial Public Class Account
                 '総合計の再計算
                 '========================================
                 Dim WariInTargetAmount As Integer
-                ' When no active row has DISCOUNT_TARGET = 1, the stored DISCOUNT_PERCENT_AMOUNT
-                ' is left as it was, not set to 0.
+                ' When no active row has DISCOUNT_TARGET = 1, DISCOUNT_PERCENT_AMOUNT is set to 0.
                 If IsDBNull(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
+                    ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = 0
                 Else
                     WariInTargetAmount = ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")
 
@@ -204,7 +204,7 @@ Partial Public Class Account
 
                 ' W combines the percentage and fixed discounts, and every base below is reduced
                 ' by W times its share of SUBTOTAL_AMOUNT.
-                Dim WariAmount As Integer = ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") + ds.Tables("DataHeader").Rows(0)("DISCOUNT_AMOUNT")
+                Dim WariAmount As Long = ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") + ds.Tables("DataHeader").Rows(0)("DISCOUNT_AMOUNT")
 
                 'サービス料対象額の再計算
                 '========================================
@@ -214,7 +214,7 @@ Partial Public Class Account
                 Else
                     ' The service base is zeroed when its sum is below the whole discount W, not
                     ' when it is below its prorated share of W.
-                    If CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < WariAmount Then
+                    If ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < WariAmount Then
                         ds.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_TARGET_AMOUNT") = 0
                         ds.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_AMOUNT") = 0
                     Else
@@ -235,7 +235,7 @@ Partial Public Class Account
                     ctaxInAmount = 0
                 Else
                     'サービス料込み消費税額を、消費税対象額の時で計算
-                    If CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * ds.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) < CInt((CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * ds.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) * WariAmount) / ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
+                    If ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * ds.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) < CInt((CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * ds.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) * WariAmount) / ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
                         ctaxInAmount = 0
                     Else
                         ' This is the consumption tax contained in the service charge on items
@@ -256,7 +256,7 @@ Partial Public Class Account
                 Else
                     ' The base is zeroed when the prorated discount exceeds the sum, which for a
                     ' positive sum means W is larger than SUBTOTAL_AMOUNT.
-                    If CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt((CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * WariAmount) / ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
+                    If ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt((CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * WariAmount) / ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
                         ds.Tables("DataHeader").Rows(0)("SUBTOTAL_CTAX_TARGET_AMOUNT") = 0
                         ds.Tables("DataHeader").Rows(0)("SUBTOTAL_CTAX_AMOUNT") = 0
                     Else
@@ -276,7 +276,7 @@ Partial Public Class Account
                     ds.Tables("DataHeader").Rows(0)("SUBTOTAL_RTAX_TARGET_AMOUNT") = 0
                     ds.Tables("DataHeader").Rows(0)("SUBTOTAL_RTAX_AMOUNT") = 0
                 Else
-                    If CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt((CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * WariAmount) / ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
+                    If ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt((CInt(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * WariAmount) / ds.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
                         ds.Tables("DataHeader").Rows(0)("SUBTOTAL_RTAX_TARGET_AMOUNT") = 0
                         ds.Tables("DataHeader").Rows(0)("SUBTOTAL_RTAX_AMOUNT") = 0
                     Else
@@ -341,9 +341,8 @@ Partial Public Class Account
 
             Else
                 ' This repeats the computation of the branch above. With no detail rows every SUM
-                ' is DBNull, so the subtotal, bases and taxes become 0, while the stored
-                ' DISCOUNT_PERCENT_AMOUNT and DISCOUNT_AMOUNT are still subtracted in
-                ' TOTAL_AMOUNT.
+                ' is DBNull, so the subtotal, bases, taxes and DISCOUNT_PERCENT_AMOUNT become 0,
+                ' while the stored DISCOUNT_AMOUNT is still subtracted in TOTAL_AMOUNT.
                 ds.Tables("DataHeader").Rows(0)("GUEST_NUMBER") = 0
                 ds.Tables("DataHeader").Rows(0)("START_TIME") = DBNull.Value
 
@@ -359,13 +358,14 @@ Partial Public Class Account
                 '========================================
                 Dim WariInTargetAmount As Integer
                 If IsDBNull(ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
+                    ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = 0
                 Else
                     WariInTargetAmount = ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")
 
                     ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = CInt(ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT") * WariInTargetAmount / 100)
                 End If
 
-                Dim WariAmount As Integer = ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") + ds.Tables("DataHeader").Rows(0)("DISCOUNT_AMOUNT")
+                Dim WariAmount As Long = ds.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") + ds.Tables("DataHeader").Rows(0)("DISCOUNT_AMOUNT")
 
                 'サービス料対象額の再計算
                 '========================================
