@@ -47,10 +47,10 @@ Partial Public Class Account
                 End If
 
                 Dim discountTotal As Integer
-                ' With no active discount-target rows, DISCOUNT_PERCENT_AMOUNT is not written and
-                ' keeps the value already in the header. That value still feeds ratio and the
-                ' total.
+                ' With no active discount-target rows, DISCOUNT_PERCENT_AMOUNT is set to 0, so it
+                ' adds nothing to ratio or the total.
                 If IsDBNull(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
+                    GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_PERCENT_AMOUNT") = 0
                 Else
                     discountTotal = GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")
                     ' CInt rounds halves to the even number. 10 percent of 3,455 is 345.5 and
@@ -59,14 +59,14 @@ Partial Public Class Account
                 End If
 
                 ' サービス対象額を求める
-                Dim ratio As Integer = GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_PERCENT_AMOUNT") + GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_AMOUNT")
+                Dim ratio As Long = GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_PERCENT_AMOUNT") + GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_AMOUNT")
                 ' ratio holds a discount amount, not a fraction: the percentage discount plus
                 ' DISCOUNT_AMOUNT. The service, consumption tax and food-and-drink bases below
                 ' each scale it by base / SUBTOTAL_AMOUNT.
                 If IsDBNull(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_TARGET_AMOUNT") = 0
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT") = 0
-                ElseIf CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < ratio Then
+                ElseIf GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT") = 0 OrElse CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < ratio Then
                     ' The base is compared with the whole of ratio, not with its proportional
                     ' share. So any service base smaller than the total discount gets no service
                     ' charge at all.
@@ -89,7 +89,7 @@ Partial Public Class Account
                 ' share, times rate / (100 + rate).
                 If IsDBNull(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
                     wkAmount = 0
-                ElseIf CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_RATE") / 100) < CInt(CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_RATE") / 100) * ratio / GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT")) Then
+                ElseIf GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT") = 0 OrElse CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_RATE") / 100) < CInt(CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_RATE") / 100) * ratio / GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT")) Then
                     ' The service on this base is smaller than its discount share, so no tax from
                     ' the service charge is added.
                     wkAmount = 0
@@ -104,7 +104,7 @@ Partial Public Class Account
                 If IsDBNull(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_CTAX_TARGET_AMOUNT") = 0
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_CTAX_AMOUNT") = 0
-                ElseIf CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * ratio / GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT")) Then
+                ElseIf GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT") = 0 OrElse CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * ratio / GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT")) Then
                     ' As with the service base, a base below its discount share gives no target
                     ' and no tax.
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_CTAX_TARGET_AMOUNT") = 0
@@ -123,7 +123,7 @@ Partial Public Class Account
                 If IsDBNull(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_RTAX_TARGET_AMOUNT") = 0
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_RTAX_AMOUNT") = 0
-                ElseIf CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * ratio / GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT")) Then
+                ElseIf GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT") = 0 OrElse CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * ratio / GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT")) Then
                     ' As with the service base, a base below its discount share gives no target
                     ' and no food-and-drink tax.
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_RTAX_TARGET_AMOUNT") = 0
@@ -215,8 +215,7 @@ Partial Public Class Account
             Else
                 ' With no detail rows there are no guests and no start time. The steps below
                 ' repeat the branch above, but every sum is DBNull, so every target and charge
-                ' becomes 0. DISCOUNT_PERCENT_AMOUNT keeps its header value and still reduces the
-                ' total.
+                ' becomes 0, DISCOUNT_PERCENT_AMOUNT included.
                 GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("GUEST_NUMBER") = 0
                 GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("START_TIME") = DBNull.Value
 
@@ -227,9 +226,10 @@ Partial Public Class Account
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_AMOUNT") = CLng(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1"))
                 End If
 
-                Dim ratio As Integer
+                Dim ratio As Long
                 Dim discountTotal As Integer
                 If IsDBNull(GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
+                    GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_PERCENT_AMOUNT") = 0
                 Else
                     discountTotal = GlobalInformation.ds.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")
                     GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_PERCENT_AMOUNT") = CInt(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("DISCOUNT_PERCENT") * discountTotal / 100)
