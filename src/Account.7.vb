@@ -4,8 +4,8 @@ Partial Public Class Account
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The clicked column picks the action on the clicked row. Any exception is caught and dropped
-    ''' without a message.
+    ''' The clicked column picks the action on the clicked row. Any exception is caught and shown
+    ''' in a message box.
     ''' </summary>
     Private Sub DataGridViewMenu_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewMenu.CellClick
 
@@ -123,8 +123,8 @@ Partial Public Class Account
 
                             ' Filtering on GUEST_CODE and sorting by START_TIME descending makes
                             ' Rows(0) this guest's latest entry, so DEFAULT_MINUTE and QUANTITY
-                            ' come from it. With no matching row, Rows(0) throws, the empty Catch
-                            ' takes it, and the dialog never opens.
+                            ' come from it. With no matching row, Rows(0) throws, the Catch
+                            ' shows the message, and the dialog never opens.
                             Dim Rows() As DataRow = ds.Tables("DataDetails").Select("GUEST_CODE = " & ds.Tables("DataDetailsDisplay").Rows(e.RowIndex).Item("GUEST_CODE"), "START_TIME DESC")
                             NominateSelectList.DEFAULT_MINUTE = Rows(0).Item("DEFAULT_MINUTE")
                             NominateSelectList.QUANTITY = Rows(0).Item("QUANTITY")
@@ -214,6 +214,12 @@ Partial Public Class Account
             End Select
 
         Catch ex As Exception
+            Dim ERR_MessageFormBox As New MessageFormBox
+            ERR_MessageFormBox.MessageText = ex.Message
+            ERR_MessageFormBox.MessageMode = 0 ' // 確認情報 // 1:エラー情報 // 2:警告情報 // 3:スタッフ呼び出し // 4: 確認削除
+            ERR_MessageFormBox.ShowDialog()
+            ERR_MessageFormBox.Close()  '/* フォームクローズ */
+            ERR_MessageFormBox.Dispose()
         End Try
 
     End Sub
@@ -356,6 +362,9 @@ Partial Public Class Account
             SqlA &= " ORDER BY CATEGORY_PAGE, CATEGORY_POSITION"
 
             ReturnCode = InterfaceMulti.DataBaseRead(SqlA, ds, "MasterCategoryPosition", -1, False, 0)
+            If ReturnCode = -1 Then
+                Exit Sub
+            End If
 
             '/* マスタアイテム位置からアイテム名を取得 */
             Dim SqlB As String = "SELECT *"
