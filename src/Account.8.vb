@@ -60,7 +60,7 @@ Partial Public Class Account
         Try
             Dim btn As Button = sender
             ' The last two characters of the name give the item position, e.g. Button0107 gives 7.
-            ' A non-numeric suffix throws and is ignored silently.
+            ' A non-numeric suffix throws, and the error is shown in the message box.
             Dim num As Integer = Strings.Right(btn.Name, 2)
             If num >= 1 AndAlso num <= 25 Then
                 Dim drs() As DataRow = ds.Tables("MasterItemPosition").Select("CATEGORY_PAGE = " & CategoryPage & " AND CATEGORY_POSITION = " & CategoryPosition & " AND ITEM_POSITION = " & CInt(Strings.Right(btn.Name, 2)))
@@ -117,6 +117,12 @@ Partial Public Class Account
                 End If
             End If
         Catch ex As Exception
+            Dim MessageForm As New MessageFormBox()
+            MessageForm.MessageText = ex.Message
+            MessageForm.MessageMode = 0
+            MessageForm.ShowDialog()
+            MessageForm.Close()
+            MessageForm.Dispose()
 
         End Try
     End Sub
