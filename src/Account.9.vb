@@ -9,7 +9,7 @@ Partial Public Class Account
     ''' </summary>
     Private Sub ButtonXXX_Click(sender As Object, e As EventArgs)
 
-        ' Any exception ends the click at the outer Catch, which shows nothing. Case 112 catches
+        ' Any exception ends the click at the outer Catch, which shows its message. Case 112 catches
         ' its own errors so that staff see a message.
         Try
 
@@ -543,7 +543,7 @@ Partial Public Class Account
 
                                     ' Kitchen printing starts only if at least one detail row has
                                     ' PRINT_FLG 0 and ACTIVATION_FLG 0 or 1. The query below then
-                                    ' selects rows by PRINT_FLG = 0 alone.
+                                    ' selects rows by the same two flags.
                                     If Not ds.Tables("DataDetails").Select("PRINT_FLG = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)").Length = 0 Then
 
                                         Dim objInterface As New InterfaceMulti
@@ -567,6 +567,7 @@ Partial Public Class Account
                                         targetSql &= " AND DataHeader.BUSINESS_DAY = " & ds.Tables("DataControl").Rows(0)("BUSINESS_DAY")
                                         targetSql &= " AND DataHeader.TABLE_NO = " & TABLE_NO
                                         targetSql &= " AND DataDetails.PRINT_FLG = 0"
+                                        targetSql &= " AND (DataDetails.ACTIVATION_FLG = 0 OR DataDetails.ACTIVATION_FLG = 1)"
 
                                         ' The rows are loaded into the "KITCHEN" table of ds. A
                                         ' result of -1 or 0 sends nothing; any other result
@@ -847,6 +848,12 @@ Partial Public Class Account
             End Select
 
         Catch ex As Exception
+            Dim messageForm As New MessageFormBox
+            messageForm.MessageText = ex.Message
+            messageForm.MessageMode = 0
+            messageForm.ShowDialog()
+            messageForm.Close()
+            messageForm.Dispose()
 
         End Try
 
