@@ -39,7 +39,7 @@ Public Class AccountPayment
             Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625F
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625F
                 aspectRatio = "16 : 10"
             Case Else
@@ -149,6 +149,7 @@ Public Class AccountPayment
             ' リサイズ終了時の比較ができるようにサイズを保持
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -355,10 +356,10 @@ Public Class AccountPayment
                             End If
 
                         Case PAYMENT.カード.ToString
-                            ' Non-cash amounts are capped at the current balance, so only the cash
-                            ' slot can overpay. The balance already excludes everything entered so
-                            ' far.
-                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) Then
+                            ' Non-cash amounts are capped at the current balance plus the slot's own
+                            ' earlier amount, so only the cash slot can overpay. The balance already
+                            ' excludes everything entered so far.
+                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) + If(LabelPay02.Text <> "", CInt(LabelPay02.Text), 0) Then
                                 Exit Sub
                             Else
                                 If LabelPay01.Text <> "" Then
@@ -372,7 +373,7 @@ Public Class AccountPayment
                             End If
 
                         Case PAYMENT.売掛.ToString
-                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) Then
+                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) + If(LabelPay03.Text <> "", CInt(LabelPay03.Text), 0) Then
                                 Exit Sub
                             Else
                                 If LabelPay01.Text <> "" Then
@@ -386,7 +387,7 @@ Public Class AccountPayment
                             End If
 
                         Case PAYMENT.ポイント.ToString
-                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) Then
+                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) + If(LabelPay04.Text <> "", CInt(LabelPay04.Text), 0) Then
                                 Exit Sub
                             Else
                                 If LabelPay01.Text <> "" Then
@@ -400,7 +401,7 @@ Public Class AccountPayment
                             End If
 
                         Case PAYMENT.未収.ToString
-                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) Then
+                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) + If(LabelPay05.Text <> "", CInt(LabelPay05.Text), 0) Then
                                 Exit Sub
                             Else
                                 If LabelPay01.Text <> "" Then
@@ -414,7 +415,7 @@ Public Class AccountPayment
                             End If
 
                         Case PAYMENT.その他.ToString
-                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) Then
+                            If CInt(txtInput.Text) > CInt(LabelBalanceAmt.Text) + If(LabelPay06.Text <> "", CInt(LabelPay06.Text), 0) Then
                                 Exit Sub
                             Else
                                 If LabelPay01.Text <> "" Then
@@ -488,13 +489,8 @@ Public Class AccountPayment
 
                     Else
 
-                        ' When three methods are in use, the totals are only recalculated once
-                        ' they cover the claim. Otherwise the click ends with the new amount in
-                        ' its slot, and the total, balance and change still show their earlier
-                        ' values.
-                        If CInt(LabelClaimAmt.Text) - lpTotalAmt > 0 Then
-                            Exit Sub
-                        End If
+                        ' When three methods are in use, the totals are recalculated the same way,
+                        ' even when they do not yet cover the claim.
 
                         If LabelPay01.Text <> "" Then
                             If CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text))) > 0 Then
