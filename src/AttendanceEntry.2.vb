@@ -154,6 +154,8 @@ Partial Public Class AttendanceEntry
         Try
             TextBoxRun.Visible = True
             TextBoxRun2.Visible = True
+            ' The overlay is painted now, because the wait below holds the screen until the data is made.
+            Me.Refresh()
 
             Dim staff_code As Integer = -1
             ' -1 stands for all staff, the same value ListDisplay receives when nothing is
@@ -173,11 +175,17 @@ Partial Public Class AttendanceEntry
             GlobalInformation.ServerAttendanceCreate(GlobalInformation.ds, CInt(Replace(ButtonFrom.Text, "/", "")), CInt(Replace(ButtonTo.Text, "/", "")), staff_code)
 
             ' On success the list is reloaded for all staff, whatever the combo box holds.
-            If t.Result = True Then ListDisplay(-1)
+            If t.Result = True Then
+                ListDisplay(-1)
+            Else
+                MessageBox.Show("データ作成に失敗しました。")
+            End If
             TextBoxRun.Visible = False
             TextBoxRun2.Visible = False
         Catch ex As Exception
-
+            TextBoxRun.Visible = False
+            TextBoxRun2.Visible = False
+            MessageBox.Show("データ作成に失敗しました。")
         End Try
     End Sub
 
