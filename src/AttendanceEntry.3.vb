@@ -4,8 +4,8 @@ Partial Public Class AttendanceEntry
     Inherits System.Windows.Forms.Form
 
     Private Sub SelectDataDisplay(ByVal Row As Integer)
-        ' Any exception ends the fill without a message. Fields after the one that failed keep
-        ' whatever they showed before.
+        ' Any exception ends the fill, clears every field and shows the error message, so no
+        ' field keeps a value from the previous selection.
         Try
             ' A DataSet refuses two tables with the same name, so the previous single-row copy is
             ' removed before the new one is added.
@@ -64,7 +64,7 @@ Partial Public Class AttendanceEntry
                 If Not IsDBNull(ds.Tables("DataStaffGradeTable").Rows(0).Item("END_TIME")) Then
                     Label1.Text = WK_HOUR.ToString("#0") + ":" + WK_MIN.ToString("00")
                 Else
-                    Label1.Text = WK_HOUR.ToString("#0") + ":" + WK_MIN.ToString("00")
+                    Label1.Text = ""
                 End If
             End If
 
@@ -100,6 +100,8 @@ Partial Public Class AttendanceEntry
             ComboBox1.SelectedValue = ds.Tables("DataStaffGradeTable").Rows(0).Item("RECALCULATION")
 
         Catch ex As Exception
+            SelectClearDisplay()
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
