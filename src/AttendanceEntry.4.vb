@@ -149,7 +149,7 @@ Partial Public Class AttendanceEntry
                     inputForm.Dispose()
             End Select
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -305,7 +305,7 @@ Partial Public Class AttendanceEntry
                         If Not IsDBNull(ds.Tables("DataStaffGradeTable").Rows(0).Item("END_TIME")) Then
                             Label1.Text = Hour.ToString("#0") + ":" + Min.ToString("00")
                         Else
-                            Label1.Text = Hour.ToString("#0") + ":" + Min.ToString("00")
+                            Label1.Text = ""
                         End If
                     End If
                 Case System.Windows.Forms.DialogResult.Cancel
