@@ -15,8 +15,8 @@ Partial Public Class AttendanceEntry
             End If
             Dim dlgEntryNum As New EntryNum
             dlgEntryNum.ENTRY_LABEL = "同伴"
-            ' CDbl throws on a DBNull column. The empty Catch then ends the handler silently, so
-            ' the dialog never opens for an unset value.
+            ' CDbl throws on a DBNull column. The Catch then reports the error and ends the handler,
+            ' so the dialog never opens for an unset value.
             dlgEntryNum.ENTRY_NUM = CDbl(ds.Tables("DataStaffGradeTable").Rows(0)("COMPANION"))
             ' Only OK writes back. Cancel, Abort and any other result leave the row unchanged.
             Select Case dlgEntryNum.ShowDialog
@@ -42,7 +42,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -74,7 +74,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -106,7 +106,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -138,7 +138,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -170,7 +170,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -202,7 +202,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -234,7 +234,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -267,7 +267,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -299,7 +299,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -333,7 +333,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -365,7 +365,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -397,7 +397,7 @@ Partial Public Class AttendanceEntry
                     dlgEntryNum.Dispose()
             End Select
         Catch ex As Exception
-
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -411,8 +411,8 @@ Partial Public Class AttendanceEntry
             Dim SQL As String
 
             ' These fields are written into the in-memory row before any save. If the update fails
-            ' or throws, the row keeps the new memo, condition and date, and nothing tells the
-            ' user.
+            ' or throws, the row keeps the new memo, condition and date; only a thrown error is
+            ' reported to the user.
             ds.Tables("DataStaffGradeTable").Rows(0)("MEMO") = TextBox2.Text
             ds.Tables("DataStaffGradeTable").Rows(0)("WORK_CONDITION") = ComboBox01.SelectedValue
             ds.Tables("DataStaffGradeTable").Rows(0)("RECALCULATION") = ComboBox1.SelectedValue
@@ -445,6 +445,7 @@ Partial Public Class AttendanceEntry
             End If
 
         Catch ex As Exception
+            Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
     ''' <summary>
