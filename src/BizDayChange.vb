@@ -49,7 +49,7 @@ Public Class BizDayChange
             Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625F
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625F
                 aspectRatio = "16 : 10"
             Case Else
@@ -189,6 +189,7 @@ Public Class BizDayChange
             ' not again from the design size.
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
 
     End Sub
     Private Sub BizDayChange_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -828,7 +829,13 @@ Public Class BizDayChange
                 Me.DialogResult = DialogResult.OK
             End If
         Catch ex As Exception
-
+            Dim msgBox As New MessageFormBox With {
+                .MessageText = ex.Message.ToString(),
+                .MessageMode = 0
+            }
+            msgBox.ShowDialog()
+            msgBox.Close()
+            msgBox.Dispose()
         End Try
     End Sub
 
@@ -874,7 +881,7 @@ Public Class BizDayChange
             End If
 
         Catch ex As Exception
-            Exit Sub
+            Throw
         End Try
     End Sub
 
