@@ -54,7 +54,7 @@ Public Class CalendarEntry
             Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625F
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625F
                 aspectRatio = "16 : 10"
             Case Else
@@ -144,7 +144,12 @@ Public Class CalendarEntry
             Me.Text = BUSINESS_OPEN_CLOSE(Me.Text)
 
         Catch ex As Exception
-
+            Dim msgbox As New MessageFormBox()
+            msgbox.MessageText = ex.Message.ToString()
+            msgbox.MessageMode = 0
+            msgbox.ShowDialog()
+            msgbox.Close()
+            msgbox.Dispose()
         End Try
 
     End Sub
@@ -216,6 +221,7 @@ Public Class CalendarEntry
 
         End If
 
+        Me.ResumeLayout()
     End Sub
 
 
