@@ -27,25 +27,26 @@ Public Class ClassMail
             If strToAdress = "" Then
                 Return False
             End If
-            Dim mail As New MailMessage()
-            mail.From = New MailAddress(strFromAdress)
-            mail.To.Add(New MailAddress(strToAdress))
-            ' The system address always gets the message, as a blind copy or as the direct
-            ' recipient, so it is never added twice.
-            If strToAdress <> "pos-system@mailhost.example" Then
-                mail.Bcc.Add(New MailAddress("pos-system@mailhost.example"))
-            End If
-            mail.Subject = strSubject
-            mail.IsBodyHtml = ByHTML
-            mail.Body = strBody
-            Dim smtp As SmtpClient = New SmtpClient()
-            smtp.Host = My.MySettings.Default.SmtpHost
-            smtp.Port = My.MySettings.Default.SmtpPort
-            smtp.Credentials = New Net.NetworkCredential("YOUR_SMTP_USER", "YOUR_SMTP_PASSWORD")
-            ' Timeout is in milliseconds: 100000 gives Send 100 seconds before it fails.
-            smtp.Timeout = 100000
-            smtp.Send(mail)
-            mail.Dispose()
+            Using mail As New MailMessage()
+                mail.From = New MailAddress(strFromAdress)
+                mail.To.Add(New MailAddress(strToAdress))
+                ' The system address always gets the message, as a blind copy or as the direct
+                ' recipient, so it is never added twice.
+                If strToAdress <> "pos-system@mailhost.example" Then
+                    mail.Bcc.Add(New MailAddress("pos-system@mailhost.example"))
+                End If
+                mail.Subject = strSubject
+                mail.IsBodyHtml = ByHTML
+                mail.Body = strBody
+                Using smtp As SmtpClient = New SmtpClient()
+                    smtp.Host = My.MySettings.Default.SmtpHost
+                    smtp.Port = My.MySettings.Default.SmtpPort
+                    smtp.Credentials = New Net.NetworkCredential("YOUR_SMTP_USER", "YOUR_SMTP_PASSWORD")
+                    ' Timeout is in milliseconds: 100000 gives Send 100 seconds before it fails.
+                    smtp.Timeout = 100000
+                    smtp.Send(mail)
+                End Using
+            End Using
             Return True
         Catch ex As Exception
             Return False
