@@ -58,7 +58,7 @@ Public Class CustomerHistoryList
             Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625F
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625F
                 aspectRatio = "16 : 10"
             Case Else
@@ -225,6 +225,7 @@ Public Class CustomerHistoryList
         If Me.WindowState = System.Windows.Forms.FormWindowState.Minimized Then
             ' A minimized form has a zero client size, which would give a factor of 0 and shrink
             ' every control to nothing.
+            Me.ResumeLayout()
             Exit Sub
         End If
 
@@ -253,6 +254,7 @@ Public Class CustomerHistoryList
 
         ' 現在の画面サイズを保持する
         Me.originalSize = Me.ClientSize
+        Me.ResumeLayout()
 
     End Sub
 
@@ -422,7 +424,13 @@ Public Class CustomerHistoryList
             End Select
 
         Catch ex As Exception
-
+            Dim MsgBox As New MessageFormBox With {
+                .MessageText = ex.Message,
+                .MessageMode = 0
+            }
+            MsgBox.ShowDialog()
+            MsgBox.Close()
+            MsgBox.Dispose()
         End Try
     End Sub
 
@@ -456,6 +464,21 @@ Public Class CustomerHistoryList
                 Case Else
             End Select
 
+            ' Plan names are merged again from the plan table read at load.
+            If GlobalInformation.fncDataSetCheck(dsCustomerHistory, "MasterSubscription") Then
+                Try
+                    dsCustomerHistory.Tables("MasterCustomerVisitBase").Columns.Add("SUBSCRIPTION_NAME", GetType(String)).DefaultValue = ""
+                Catch ex As Exception
+
+                End Try
+                For Each dr As Object In dsCustomerHistory.Tables("MasterCustomerVisitBase").Rows
+                    If Not IsDBNull(dr("SUBSCRIPTION_CODE")) AndAlso dsCustomerHistory.Tables("MasterSubscription").Select("SUBSCRIPTION_CODE = " & dr("SUBSCRIPTION_CODE")).Length > 0 Then
+                        Dim dtDr As Data.DataRow() = dsCustomerHistory.Tables("MasterSubscription").Select("SUBSCRIPTION_CODE = " & dr("SUBSCRIPTION_CODE"))
+                        dr("SUBSCRIPTION_NAME") = dtDr(0)("SUBSCRIPTION_NAME")
+                    End If
+                Next
+            End If
+
             ' An empty search box shows the full list again.
             If Me.txtSearch.Text = "" Then
                 Dim dts As DataTable = dsCustomerHistory.Tables("MasterCustomerVisitBase").Copy()
@@ -467,7 +490,7 @@ Public Class CustomerHistoryList
             Else
                 ' Single quotes are doubled for the DataTable expression literal. O'Neil becomes
                 ' 'O''Neil', and the * on both sides makes this a contains match.
-                Dim searchText As String = txtSearch.Text.Replace("'", "''")
+                Dim searchText As String = fncEscapeLikeText(txtSearch.Text)
                 Dim dts As DataTable = dsCustomerHistory.Tables("MasterCustomerVisitBase").Copy()
                 dts.TableName = "MasterCustomerVisit"
                 If GlobalInformation.fncDataSetCheck(dsCustomerHistory, "MasterCustomerVisit") Then
@@ -493,4 +516,22 @@ Public Class CustomerHistoryList
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Doubles single quotes and wraps LIKE wildcard and bracket characters in brackets so they match literally.
+    ''' </summary>
+    Private Function fncEscapeLikeText(ByVal value As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In value
+            Select Case c
+                Case "'"c
+                    sb.Append("''")
+                Case "["c, "]"c, "*"c, "%"c
+                    sb.Append("[").Append(c).Append("]")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
+    End Function
 End Class
