@@ -60,7 +60,7 @@ Public Class CustomerSelectList
         Select Case ratioTemp
             Case 0.75F : aspectRatio = "4 : 3"
             Case 0.8F : aspectRatio = "5 : 4"
-            Case 0.5625F : aspectRatio = "10 : 9"
+            Case 0.5625F : aspectRatio = "16 : 9"
             Case 0.625F : aspectRatio = "16 : 10"
             Case Else : aspectRatio = ratioTemp.ToString
         End Select
@@ -270,7 +270,11 @@ Public Class CustomerSelectList
             subDataGridViewCustomerBottleList(Me.DataGridView3, GlobalInformation.ds.Tables("DataCustomerBottle"))
 
         Catch ex As Exception
-
+            Dim frm As New MessageFormBox With {.MessageText = ex.Message,
+            .MessageMode = 0}
+            frm.ShowDialog()
+            frm.Close()
+            frm.Dispose()
         End Try
 
     End Sub
@@ -333,6 +337,7 @@ Public Class CustomerSelectList
         If Me.WindowState = FormWindowState.Minimized Then
             ' A minimized form has a client size of 0 x 0. Scaling by a ratio of 0 would collapse
             ' every control, and storing 0 would make the next ratio a division by zero.
+            Me.ResumeLayout()
             Exit Sub
         End If
 
@@ -372,6 +377,8 @@ Public Class CustomerSelectList
 
         ' ⇒最新のフォームのサイズを取得します
         originalSize = Me.ClientSize
+
+        Me.ResumeLayout()
 
     End Sub
 
@@ -923,7 +930,11 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
-
+            Dim frm As New MessageFormBox With {.MessageText = ex.Message,
+            .MessageMode = 0}
+            frm.ShowDialog()
+            frm.Close()
+            frm.Dispose()
         End Try
     End Sub
 
@@ -1005,7 +1016,11 @@ Public Class CustomerSelectList
             subDataGridViewCustomerList(Me.DataGridView2, GlobalInformation.ds.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
-
+            Dim frm As New MessageFormBox With {.MessageText = ex.Message,
+            .MessageMode = 0}
+            frm.ShowDialog()
+            frm.Close()
+            frm.Dispose()
         End Try
 
 
