@@ -75,7 +75,7 @@ Public Class DailyCheckReportList
             Case CSng(4 / 5)
                 aspectRatio = "5 : 4"
             Case CSng(9 / 16)
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case CSng(10 / 16)
                 aspectRatio = "16 : 10"
             Case Else
@@ -144,6 +144,16 @@ Public Class DailyCheckReportList
             Me.Text = BUSINESS_OPEN_CLOSE(Me.Text)
 
         Catch ex As Exception
+
+            Dim ErrMsg As String = ex.Message.ToString()
+
+            ' エラーメッセージ表示
+            Dim frm As New MessageFormBox
+            frm.MessageText = ErrMsg
+            frm.MessageMode = MessageFormBox.ModeType.Err
+            frm.ShowDialog()
+            frm.Close()
+            frm.Dispose()
 
         End Try
 
@@ -220,6 +230,8 @@ Public Class DailyCheckReportList
             '比率を更新しておく
             originalSize = Me.ClientSize
         End If
+
+        Me.ResumeLayout()
 
     End Sub
 
@@ -805,7 +817,7 @@ Public Class DailyCheckReportList
             ' The grid row index is used straight as an index into the DataSalesHeader table, so
             ' this only picks the right check while grid rows keep the table's order; that is why
             ' every column is NotSortable and the query sorts by day and check number.
-            Dim result As System.Windows.Forms.DialogResult = New Account With {
+            Using frmAccount As New Account With {
                     .RESERVATION_NO = 0,
                     .ACT_MODE = 0,
                     .BUSINESS_DAY = CInt(ds.Tables("DataSalesHeader").Rows(e.RowIndex)("BUSINESS_DAY")),
@@ -813,7 +825,9 @@ Public Class DailyCheckReportList
                     .TABLE_NO = 0,
                     .TABLE_NAME = "",
                     .SERVICE_RATE = 0
-                    }.ShowDialog()
+                    }
+                Dim result As System.Windows.Forms.DialogResult = frmAccount.ShowDialog()
+            End Using
 
             Panel1.Enabled = True
             DataGridViewDaily.Enabled = True
@@ -823,6 +837,10 @@ Public Class DailyCheckReportList
             ListDisplay()
 
         Catch ex As Exception
+
+            Panel1.Enabled = True
+            DataGridViewDaily.Enabled = True
+            Panel5.Enabled = True
 
             Dim ErrMsg As String = ex.Message.ToString()
 
