@@ -95,6 +95,13 @@ Public Class DailyItemReportList
             Me.Text = BUSINESS_OPEN_CLOSE(Me.Text)
 
         Catch ex As Exception
+            Dim MessageForm As New MessageFormBox
+            MessageForm.MessageText = ex.Message.ToString
+            MessageForm.MessageMode = 0
+            MessageForm.ShowDialog()
+            MessageForm.Close()
+            MessageForm.Dispose()
+            MessageForm = Nothing
         End Try
 
     End Sub
@@ -153,6 +160,7 @@ Public Class DailyItemReportList
             Next ctrl
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
     Private Sub DailyItemReportList_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
     End Sub
@@ -376,6 +384,13 @@ Public Class DailyItemReportList
             subDataGridViewAmt(DataGridViewAmtTotal, ds.Tables("DataSalesSummaryTotalQA"), False)
 
         Catch ex As Exception
+            Dim MessageForm As New MessageFormBox
+            MessageForm.MessageText = ex.Message.ToString
+            MessageForm.MessageMode = 0
+            MessageForm.ShowDialog()
+            MessageForm.Close()
+            MessageForm.Dispose()
+            MessageForm = Nothing
         End Try
 
     End Sub
