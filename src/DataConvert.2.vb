@@ -299,6 +299,9 @@ NextMaster13:
 
             ' This must stay after the MasterLineChannel read because it keys on the CHANNEL_ID
             ' that read loaded into DsData. It is not filtered by corporation, section or day.
+            If DsData.Tables("MasterLineChannel") Is Nothing OrElse DsData.Tables("MasterLineChannel").Rows.Count = 0 Then
+                GoTo NextMaster14
+            End If
             TableName = "MasterLineCustomer"
             Sql = "SELECT *"
             Sql = Sql & " FROM " & TableName
