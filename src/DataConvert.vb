@@ -271,33 +271,35 @@ Partial Public Class DataConvert
                 Case Else
                     strSQL = "SELECT *"
                     strSQL += " FROM " & PrefixTable
-                    ' Only the first channel row's CHANNEL_ID is used. If the read returned
-                    ' several channels, the stored query names just that one. The value is quoted
-                    ' because CHANNEL_ID is compared as text.
-                    strSQL += " WHERE CHANNEL_ID = '" & dsLocal.Tables("MasterLineChannel").Rows(0)("CHANNEL_ID") & "'"
+                    ' Every channel row's CHANNEL_ID is listed, so the stored query names all
+                    ' channels that were read. The values are quoted because CHANNEL_ID is
+                    ' compared as text.
+                    strSQL += " WHERE CHANNEL_ID IN (" & ChannelIdList(dsLocal.Tables("MasterLineChannel")) & ")"
                     Dim myRowCTRL As DataRow = dsLocal.Tables("CTRL").NewRow
                     myRowCTRL("TABLE_NAME") = PrefixTable
                     myRowCTRL("SQL") = strSQL
                     dsLocal.Tables("CTRL").Rows.Add(myRowCTRL)
             End Select
 
-            ' This block needs MasterLineChannel to have been read into dsLocal with at least one
-            ' row, so it must stay after the channel block. It is scoped by that single
-            ' CHANNEL_ID, not by company and branch.
-            PrefixTable = "MasterLineCustomer"
-            strSQL = "SELECT *"
-            strSQL += " FROM " & PrefixTable
-            strSQL += " WHERE CHANNEL_ID = '" & dsLocal.Tables("MasterLineChannel").Rows(0)("CHANNEL_ID") & "'"
-            Select Case ObjInterface.DataBaseRead(strSQL, dsLocal, PrefixTable, 0, False, 0)
-                Case -1
-                    Return 0
-                Case 0
-                Case Else
-                    Dim myRowCTRL As DataRow = dsLocal.Tables("CTRL").NewRow
-                    myRowCTRL("TABLE_NAME") = PrefixTable
-                    myRowCTRL("SQL") = strSQL
-                    dsLocal.Tables("CTRL").Rows.Add(myRowCTRL)
-            End Select
+            ' This block uses the MasterLineChannel rows read into dsLocal, so it must stay after
+            ' the channel block, and it is skipped when no channel rows were read. It is scoped by
+            ' those CHANNEL_IDs, not by company and branch.
+            If dsLocal.Tables.Contains("MasterLineChannel") AndAlso dsLocal.Tables("MasterLineChannel").Rows.Count > 0 Then
+                PrefixTable = "MasterLineCustomer"
+                strSQL = "SELECT *"
+                strSQL += " FROM " & PrefixTable
+                strSQL += " WHERE CHANNEL_ID IN (" & ChannelIdList(dsLocal.Tables("MasterLineChannel")) & ")"
+                Select Case ObjInterface.DataBaseRead(strSQL, dsLocal, PrefixTable, 0, False, 0)
+                    Case -1
+                        Return 0
+                    Case 0
+                    Case Else
+                        Dim myRowCTRL As DataRow = dsLocal.Tables("CTRL").NewRow
+                        myRowCTRL("TABLE_NAME") = PrefixTable
+                        myRowCTRL("SQL") = strSQL
+                        dsLocal.Tables("CTRL").Rows.Add(myRowCTRL)
+                End Select
+            End If
 
             ' The remaining blocks return to the company, section-type and section filter. Their
             ' position after the channel blocks does not affect their own queries.
@@ -351,6 +353,15 @@ Partial Public Class DataConvert
                 Return 0
             End If
         End Try
+    End Function
+
+    Private Function ChannelIdList(ByVal dt As DataTable) As String
+        Dim ids As String = ""
+        For Each r As DataRow In dt.Rows
+            If ids <> "" Then ids &= ","
+            ids &= "'" & r("CHANNEL_ID") & "'"
+        Next
+        Return ids
     End Function
 
 End Class
