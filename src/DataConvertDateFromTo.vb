@@ -126,11 +126,15 @@ Public Class DataConvertDateFromTo
                     CType(ic, ComboBox).IntegralHeight = False
                 End If
                 Dim wkSingle As Single = ic.Font.Size * wkScale.Height
-                ic.Font = New Font(ic.Font.FontFamily, wkSingle, ic.Font.Style, ic.Font.Unit)
+                Dim oldFont As Font = ic.Font
+                ic.Font = New Font(oldFont.FontFamily, wkSingle, oldFont.Style, oldFont.Unit)
+                ' 親から継承したフォントは破棄しない
+                If oldFont IsNot Me.Font Then oldFont.Dispose()
                 ic.Scale(wkScale)
             Next
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As System.Object, e As System.EventArgs) Handles MyBase.ResizeEnd
@@ -164,6 +168,7 @@ Public Class DataConvertDateFromTo
                     dialog.Dispose()
                     TextBoxRun.Visible = True
                     TextBoxRun2.Visible = True
+                    Me.Refresh()
 
                     ' Both dates are passed as yyyyMMdd integers.
                     Dim task1 = Task.Run(
@@ -214,7 +219,14 @@ Public Class DataConvertDateFromTo
             End Select
 
         Catch ex As Exception
-
+            TextBoxRun.Visible = False
+            TextBoxRun2.Visible = False
+            Dim msgF As New MessageFormBox
+            msgF.MessageText = "エラーが発生しました" & vbCrLf & ex.Message
+            msgF.MessageMode = 1
+            msgF.ShowDialog()
+            msgF.Close()
+            msgF.Dispose()
         End Try
     End Sub
 
@@ -241,6 +253,7 @@ Public Class DataConvertDateFromTo
                     dialog.Dispose()
                     TextBoxRun.Visible = True
                     TextBoxRun2.Visible = True
+                    Me.Refresh()
 
                     Dim task1 = Task.Run(
                         Function()
@@ -325,7 +338,14 @@ Public Class DataConvertDateFromTo
             End Select
 
         Catch ex As Exception
-
+            TextBoxRun.Visible = False
+            TextBoxRun2.Visible = False
+            Dim msgF As New MessageFormBox
+            msgF.MessageText = "エラーが発生しました" & vbCrLf & ex.Message
+            msgF.MessageMode = 1
+            msgF.ShowDialog()
+            msgF.Close()
+            msgF.Dispose()
         End Try
     End Sub
 
