@@ -36,10 +36,10 @@ Public Class DetailsSelectList
         Select Case ratio
             Case 3 / 4
                 aspectRatio = "4 : 3"
-            Case 4 / 5
+            Case CSng(4 / 5)
                 aspectRatio = "5 : 4"
             Case 9 / 16
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 10 / 16
                 aspectRatio = "16 : 10"
             Case Else
