@@ -41,7 +41,7 @@ Public Class EntryDate
         Select Case aspect
             Case 0.75
                 aspectRatio = "4 : 3"
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625
                 aspectRatio = "16 : 9"
@@ -131,6 +131,8 @@ Public Class EntryDate
             'フォームが現在の大きさを記憶しておく
             originalSize = Me.ClientSize
         End If
+
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
