@@ -108,13 +108,18 @@ Public Class EntryDateYM
                     CType(item, ComboBox).IntegralHeight = False
                 End If
                 Dim newSize As Single = item.Font.Size * magnitudeFirst.Height
-                item.Font = New Font(item.Font.FontFamily, newSize, item.Font.Style, item.Font.Unit)
+                Dim oldFont As Font = item.Font
+                item.Font = New Font(oldFont.FontFamily, newSize, oldFont.Style, oldFont.Unit)
+                If oldFont IsNot Me.Font Then
+                    oldFont.Dispose()
+                End If
                 item.Scale(magnitudeFirst)
             Next
             ' The ratios are relative to the previous size, so the base is reset here to stop
             ' successive resizes from compounding.
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
