@@ -40,7 +40,7 @@ Public Class EntryNum
         Select Case aspect
             Case 0.75
                 aspectRatio = "4 : 3"
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625
                 aspectRatio = "16 : 9"
@@ -101,7 +101,7 @@ Public Class EntryNum
 
         ' A minimized window is skipped so that its tiny client size never becomes the base for
         ' later ratios.
-        If Me.WindowState <> FormWindowState.Minimized Then
+        If Me.WindowState <> FormWindowState.Minimized AndAlso Me.ClientSize.Width > 0 AndAlso Me.ClientSize.Height > 0 Then
             'リサイズ事のフォームサイズを求める
             resizedX = CType(Me.ClientSize.Width / originalSize.Width, Single)
             ' Ratios are relative to the previous size: 103 to 206 high gives 2.0.
@@ -126,6 +126,8 @@ Public Class EntryNum
             'フォームが現在の大きさを記憶しておく
             originalSize = Me.ClientSize
         End If
+
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -135,6 +137,9 @@ Public Class EntryNum
 
     Private Sub ButtonEntry_Click(sender As Object, e As EventArgs) Handles ButtonEntry.Click
         ' The text is converted to Double by Visual Basic rules, so it must hold a number.
+        If Not IsNumeric(txtInput.Text) Then
+            Exit Sub
+        End If
         ENTRY_NUM = txtInput.Text
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
