@@ -137,6 +137,8 @@ Public Class EntrySelectAction
 
         End If
 
+        Me.ResumeLayout()
+
     End Sub
 
     Private Sub EntrySelectAction_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
