@@ -159,6 +159,8 @@ Public Class EntryString
             originalSize = Me.ClientSize
 
         End If
+
+        Me.ResumeLayout()
     End Sub
 
     '--------------------------------------------''
