@@ -95,6 +95,7 @@ Public Class EntryTime
             Next
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
