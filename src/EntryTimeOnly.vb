@@ -148,7 +148,9 @@ Public Class EntryTimeOnly
                 ' Font size follows the height ratio only, so 12 pt becomes 18 pt when the height
                 ' goes from 131 to about 196.
                 Dim fontSize As Single = ctrl.Font.Size * scale.Height
-                ctrl.Font = New System.Drawing.Font(ctrl.Font.FontFamily, fontSize, ctrl.Font.Style, ctrl.Font.Unit)
+                Dim oldFont As System.Drawing.Font = ctrl.Font
+                ctrl.Font = New System.Drawing.Font(oldFont.FontFamily, fontSize, oldFont.Style, oldFont.Unit)
+                If oldFont IsNot Me.Font Then oldFont.Dispose()
                 ' Only the form's direct children are visited here. Scale also moves and resizes
                 ' the controls inside them.
                 ctrl.Scale(scale)
@@ -158,6 +160,8 @@ Public Class EntryTimeOnly
             originalSize = Me.ClientSize
 
         End If
+
+        Me.ResumeLayout()
     End Sub
 
     '--------------------------------------------''
