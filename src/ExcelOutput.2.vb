@@ -95,8 +95,8 @@ Partial Public Class ExcelOutput
                         '日付
                         ws.Cell("C" & CInt(Mid(dRow("BUSINESS_DAY"), 7, 2)) + 22).Value = "出勤"
                         '開始
-                        Dim d As Integer = CDate(dRow("END_TIME")).Day - CDate(dRow("START_TIME")).Day
-                        ' The end time's hour gets 24 added for each day of month it lies past the
+                        Dim d As Integer = (CDate(dRow("END_TIME")).Date - CDate(dRow("START_TIME")).Date).Days
+                        ' The end time's hour gets 24 added for each day it lies past the
                         ' start, so a shift from 22:00 to 02:30 the next day is written as 26:30.
                         ws.Cell("D" & CInt(Mid(dRow("BUSINESS_DAY"), 7, 2)) + 22).Value = CDate(dRow("START_TIME")).Hour.ToString("00") & ":" & CDate(dRow("START_TIME")).Minute.ToString("00")
                         '終了
@@ -107,11 +107,15 @@ Partial Public Class ExcelOutput
                 '表SheetをDelete
                 Try
                     ' The template sheet is removed only after every copy has been made from it. A
-                    ' failure here or in the save is swallowed and leaves Ret True.
+                    ' failure here or in the save is shown in a message and leaves Ret True.
                     wb.Worksheet("勤怠").Delete()
                     wb.SaveAs(output)
                     Ret = False
                 Catch ex As Exception
+                    Dim msgSave As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
+                    msgSave.ShowDialog()
+                    msgSave.Close()
+                    msgSave.Dispose()
                 End Try
 
             End Using
@@ -172,8 +176,8 @@ Partial Public Class ExcelOutput
 
             Select Case iMulti.DataBaseRead(ssql, GlobalInformation.ds, "MasterStaff", -1, False, 0)
                 Case -1
-                    ' A failed read returns True, the same value as a finished export.
-                    Return True
+                    ' A failed read returns False, like the other failures.
+                    Return False
             End Select
 
             Using wb As New XLWorkbook(filename)
