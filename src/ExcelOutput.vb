@@ -11,9 +11,15 @@ Partial Public Class ExcelOutput
         Try
             Dim dt As DataTable = New DataTable(sheetname)
 
+            Dim icol As Integer = 0
+
             For Each col In grd1.Columns
-                If col.HeaderText = "" Then Continue For
-                dt.Columns.Add(col.HeaderText)
+                If col.HeaderText = "" Then
+                    icol += 1
+                    dt.Columns.Add(Space(icol))
+                Else
+                    dt.Columns.Add(col.HeaderText)
+                End If
             Next
 
             For Each row In grd1.Rows
