@@ -42,10 +42,10 @@ Public Class HostessRewardEntry
         Select Case AspectChk
             Case 0.75
                 aspectRatio = "4 : 3"
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625
                 aspectRatio = "16 : 10"
             Case Else
@@ -110,7 +110,12 @@ Public Class HostessRewardEntry
             End If
             ListDisplay()
         Catch ex As Exception
-
+            Dim MsgFrm As New MessageFormBox
+            MsgFrm.MessageText = ex.Message.ToString
+            MsgFrm.MessageMode = 0
+            MsgFrm.ShowDialog()
+            MsgFrm.Close()
+            MsgFrm.Dispose()
         End Try
     End Sub
     Private isIgnoreEvent As Boolean = False
@@ -163,6 +168,7 @@ Public Class HostessRewardEntry
             'フォームの現在のサイズを保存する
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
     Private Sub HostessRewardEntry_ResizeEnd(sender As Object, e As EventArgs) Handles MyBase.ResizeEnd
     End Sub
@@ -256,7 +262,12 @@ Public Class HostessRewardEntry
             ServerUp(strSQL, ds2, "DataHostessReward", 2)
 
         Catch ex As Exception
-
+            Dim MsgFrm As New MessageFormBox
+            MsgFrm.MessageText = ex.Message.ToString
+            MsgFrm.MessageMode = 0
+            MsgFrm.ShowDialog()
+            MsgFrm.Close()
+            MsgFrm.Dispose()
         End Try
 
     End Sub
@@ -481,8 +492,8 @@ Public Class HostessRewardEntry
                 ' Single quotes are doubled for the DataTable expression, and the * on both sides
                 ' makes a contains-match. The count is checked first because CopyToDataTable
                 ' throws on an empty set of rows.
-                If GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & Replace(txtSearch.Text, "'", "''") & "*'").Count > 0 Then
-                    Dim dt_ As DataTable = GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & Replace(txtSearch.Text, "'", "''") & "*'").CopyToDataTable
+                If GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").Count > 0 Then
+                    Dim dt_ As DataTable = GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").CopyToDataTable
                     dt_.TableName = "DataHostessReward"
                     If GlobalInformation.fncDataSetCheck(GlobalInformation.ds, "DataHostessReward") = True Then
                         GlobalInformation.ds.Tables.Remove("DataHostessReward")
@@ -500,6 +511,21 @@ Public Class HostessRewardEntry
 
         End Try
     End Sub
+
+    Private Function EscapeLikeValue(ByVal value As String) As String
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In value
+            Select Case c
+                Case "["c, "]"c, "*"c, "%"c
+                    sb.Append("[").Append(c).Append("]")
+                Case "'"c
+                    sb.Append("''")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
+    End Function
 
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Try
@@ -558,7 +584,12 @@ Public Class HostessRewardEntry
 
 
         Catch ex As Exception
-
+            Dim MsgFrm As New MessageFormBox
+            MsgFrm.MessageText = ex.Message.ToString
+            MsgFrm.MessageMode = 0
+            MsgFrm.ShowDialog()
+            MsgFrm.Close()
+            MsgFrm.Dispose()
         End Try
     End Sub
 
