@@ -40,7 +40,7 @@ Public Class HostessRewardMaster
                 aspectRatio = "5 : 4"
 
             Case 0.5625F
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
 
             Case 0.625F
                 aspectRatio = "16 : 10"
@@ -122,7 +122,13 @@ Public Class HostessRewardMaster
             ListDisplay()
 
         Catch ex As Exception
-
+            Dim msgfrm As New MessageFormBox With {
+                    .MessageText = ex.Message,
+                    .MessageMode = 0
+                }
+            msgfrm.ShowDialog()
+            msgfrm.Close()
+            msgfrm.Dispose()
         End Try
     End Sub
     Private Sub HostessRewardMaster_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
@@ -151,9 +157,9 @@ Public Class HostessRewardMaster
     End Sub
 
     Private Sub HostessRewardMaster_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
-        SuspendLayout()
         '最小化ならリターン
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        SuspendLayout()
 
         '縦横比を計算する
         Dim wr As Single = CType(ClientSize.Width / originalSize.Width, Single)
@@ -173,12 +179,15 @@ Public Class HostessRewardMaster
             ' Fonts follow the height ratio only. For example, a height change from 449 to 898
             ' gives a ratio of 2, so a 12 pt font becomes 24 pt.
             Dim fontSize As Single = ctrl.Font.Size * raito.Height
+            Dim oldFont As System.Drawing.Font = ctrl.Font
             ctrl.Font = New System.Drawing.Font(ctrl.Font.FontFamily, fontSize, ctrl.Font.Style, ctrl.Font.Unit)
+            If ctrl.Font IsNot oldFont AndAlso oldFont IsNot Me.Font Then oldFont.Dispose()
             ctrl.Scale(raito)
         Next ctrl
         ' The new size becomes the base, so each later ratio is relative to the previous size, not
         ' the designer size.
         originalSize = Me.ClientSize
+        ResumeLayout()
     End Sub
     Private Sub HostessRewardMaster_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
 
@@ -239,7 +248,14 @@ Public Class HostessRewardMaster
 
             ServerUp(strWhere, dsT, "MasterHostessReward", 2)
         Catch ex As Exception
-
+            Dim msgfrm As New MessageFormBox With {
+                    .MessageText = ex.Message,
+                    .MessageMode = 0
+                }
+            msgfrm.ShowDialog()
+            msgfrm.Close()
+            msgfrm.Dispose()
+            Throw
         End Try
 
     End Sub
