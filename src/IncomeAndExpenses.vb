@@ -97,7 +97,13 @@ Public Class IncomeAndExpenses
             Me.Text = GlobalInformation.BUSINESS_OPEN_CLOSE(Me.Text)
 
         Catch ex As Exception
-
+            Dim ConfirmForm As New MessageFormBox With {
+                .MessageText = ex.Message.ToString,
+                .MessageMode = 0
+                }
+            ConfirmForm.ShowDialog()
+            ConfirmForm.Close()
+            ConfirmForm.Dispose()
         End Try
     End Sub
 
@@ -162,6 +168,7 @@ Public Class IncomeAndExpenses
             'サイズを記録する
             Me.originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub IncomeAndExpenses_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -604,7 +611,13 @@ Public Class IncomeAndExpenses
             subDataGridViewBalance(Me.DataGridView5, dtDandWTotal, True)
 
         Catch ex As Exception
-
+            Dim ConfirmForm As New MessageFormBox With {
+                .MessageText = ex.Message.ToString,
+                .MessageMode = 0
+                }
+            ConfirmForm.ShowDialog()
+            ConfirmForm.Close()
+            ConfirmForm.Dispose()
         End Try
     End Sub
 
