@@ -35,10 +35,15 @@ Public Class MasterPosition
     ''' <summary>
     ''' Index into the MasterItemPositionNotExist table, set by DataGridViewItem_CellClick.
     ''' btnITEM_Click reads Rows(SelectrdItemRow), so an item must be picked in the grid first.
-    ''' While it is -1 that read throws and the empty Catch drops the click. Rebinding the grid does
-    ''' not reset it.
+    ''' While it is -1 that read throws and the empty Catch drops the click. Rebinding the grid
+    ''' resets it to -1.
     ''' </summary>
     Private SelectrdItemRow As Integer = -1
+
+    ''' <summary>
+    ''' True only when PositionUpdate ran every step without stopping early.
+    ''' </summary>
+    Private PositionUpdateSucceeded As Boolean = False
     Private Sub prc_Get_MonitorResolution()
         ' PCのモニターサイズ(幅)の値を取得
         Me.monitorWidth = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
@@ -191,6 +196,7 @@ Public Class MasterPosition
             ' 元となるサイズを更新
             Me.originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
 
     End Sub
     Private Sub MasterPosition_ResizeEnd(sender As Object, e As EventArgs) Handles MyBase.ResizeEnd
@@ -467,6 +473,7 @@ Public Class MasterPosition
         Dim clsIF As New InterfaceMulti
         Dim dsUp As New DataSet
         Dim dtUp As DataTable
+        PositionUpdateSucceeded = False
 
         '-------------------------------------------------------------------------------
         '　キーの設定が収まっているデーターセットのExcuteSQLを作成する
@@ -543,6 +550,7 @@ Public Class MasterPosition
             End If
             'サーバー更新
             GlobalInformation.ServerUp(strSQL, ds, "MasterItemPosition", 1)
+            PositionUpdateSucceeded = True
 
         Catch ex As Exception
             Dim msgfrm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
@@ -706,10 +714,10 @@ Public Class MasterPosition
                         End If
                     Next
                 End If
-                ' No row appears picked after rebinding, but SelectrdItemRow keeps its previous
-                ' value.
+                ' No row appears picked after rebinding, and SelectrdItemRow is reset to match.
                 .ClearSelection()
                 .CurrentCell = Nothing
+                SelectrdItemRow = -1
             End With
 
         Catch ex As Exception
@@ -765,6 +773,9 @@ Public Class MasterPosition
         Try
 
             PositionUpdate()
+            If Not PositionUpdateSucceeded Then
+                Exit Sub
+            End If
             Dim msgfrm As New MessageFormBox With {.MessageText = "登録しました", .MessageMode = 1}
             msgfrm.ShowDialog()
             msgfrm.Close()
