@@ -45,7 +45,7 @@ Partial Public Class Menu
             Case CType(4 / 5, Single)
                 aspectRatio = "5 : 4"
             Case CType(9 / 16, Single)
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case CType(10 / 16, Single)
                 aspectRatio = "16 : 10"
             ' Unlisted shapes keep the number itself, e.g. 1366 x 768 gives about 0.5622. ToString
