@@ -74,8 +74,8 @@ Partial Public Class Menu
                     ' If the trial notice already fills LabelSysMess3, the update notice goes to
                     ' LabelSysMess2 instead, so neither message overwrites the other.
                     If LabelSysMess3.Text = "" Then
-                        ' The update notice appears when a VersionTable field is greater than the
-                        ' matching field of the running assembly, checked from Major through
+                        ' The update notice appears when the VersionTable version is newer than the
+                        ' running assembly, compared field by field from Major through
                         ' Revision. The Item values are Objects, so the comparison is late-bound,
                         ' and a DBNull or non-numeric value throws into the Catch below.
                         If ds.Tables("VersionTable").Rows(0).Item("Major") > insVersion.Major Then
@@ -83,17 +83,17 @@ Partial Public Class Menu
                             LabelSysMess3.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess3.Text += vbCrLf & "システムを終了後にインストールしてください"
 
-                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Minor") > insVersion.Minor Then
+                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") > insVersion.Minor Then
                             LabelSysMess3.Text = "更新プログラムが利用できます"
                             LabelSysMess3.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess3.Text += vbCrLf & "システムを終了後にインストールしてください"
 
-                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Build") > insVersion.Build Then
+                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") = insVersion.Minor AndAlso ds.Tables("VersionTable").Rows(0).Item("Build") > insVersion.Build Then
                             LabelSysMess3.Text = "更新プログラムが利用できます"
                             LabelSysMess3.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess3.Text += vbCrLf & "システムを終了後にインストールしてください"
 
-                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Revision") > insVersion.Revision Then
+                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") = insVersion.Minor AndAlso ds.Tables("VersionTable").Rows(0).Item("Build") = insVersion.Build AndAlso ds.Tables("VersionTable").Rows(0).Item("Revision") > insVersion.Revision Then
                             LabelSysMess3.Text = "更新プログラムが利用できます"
                             LabelSysMess3.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess3.Text += vbCrLf & "システムを終了後にインストールしてください"
@@ -105,17 +105,17 @@ Partial Public Class Menu
                             LabelSysMess2.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess2.Text += vbCrLf & "システムを終了後にインストールしてください"
 
-                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Minor") > insVersion.Minor Then
+                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") > insVersion.Minor Then
                             LabelSysMess2.Text = "更新プログラムが利用できます"
                             LabelSysMess2.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess2.Text += vbCrLf & "システムを終了後にインストールしてください"
 
-                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Build") > insVersion.Build Then
+                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") = insVersion.Minor AndAlso ds.Tables("VersionTable").Rows(0).Item("Build") > insVersion.Build Then
                             LabelSysMess2.Text = "更新プログラムが利用できます"
                             LabelSysMess2.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess2.Text += vbCrLf & "システムを終了後にインストールしてください"
 
-                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Revision") > insVersion.Revision Then
+                        ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") = insVersion.Minor AndAlso ds.Tables("VersionTable").Rows(0).Item("Build") = insVersion.Build AndAlso ds.Tables("VersionTable").Rows(0).Item("Revision") > insVersion.Revision Then
                             LabelSysMess2.Text = "更新プログラムが利用できます"
                             LabelSysMess2.Text += vbCrLf & "管理より システムアップデート 選択して"
                             LabelSysMess2.Text += vbCrLf & "システムを終了後にインストールしてください"
@@ -133,21 +133,31 @@ Partial Public Class Menu
             ' in Meiryo UI, and the region clips nothing beyond the box's own bounds.
             TextBoxRun.Region = New Region()
             Dim pathtext As New GraphicsPath
-            pathtext.AddString("処理中です", New FontFamily("Meiryo UI"), CInt(FontStyle.Bold), 72, New Point(0, 0), StringFormat.GenericDefault)
+            Dim fonttext As New FontFamily("Meiryo UI")
+            pathtext.AddString("処理中です", fonttext, CInt(FontStyle.Bold), 72, New Point(0, 0), StringFormat.GenericDefault)
+            Dim oldRegion As Region = TextBoxRun.Region
             TextBoxRun.Region = New Region(pathtext)
+            oldRegion.Dispose()
+            fonttext.Dispose()
+            pathtext.Dispose()
 
             TextBoxRun2.Region = New Region()
             Dim pathtext2 As New GraphicsPath
-            pathtext2.AddString("しばらくお待ちください", New FontFamily("Meiryo UI"), CInt(FontStyle.Bold), 36, New Point(0, 0), StringFormat.GenericDefault)
+            Dim fonttext2 As New FontFamily("Meiryo UI")
+            pathtext2.AddString("しばらくお待ちください", fonttext2, CInt(FontStyle.Bold), 36, New Point(0, 0), StringFormat.GenericDefault)
+            Dim oldRegion2 As Region = TextBoxRun2.Region
             TextBoxRun2.Region = New Region(pathtext2)
+            oldRegion2.Dispose()
+            fonttext2.Dispose()
+            pathtext2.Dispose()
 
 
             'ボタン別
             For index = 1 To 18
                 ' Buttons are found by the names CategoryButton01 to CategoryButton18 directly
                 ' inside CategoryPanel. If a name is absent, Controls returns Nothing and the next
-                ' member access throws. The empty Catch then silently skips every later step of
-                ' the load, including the menu buttons and the title.
+                ' member access throws. The Catch then reports the error, and every later step of
+                ' the load is skipped, including the menu buttons and the title.
                 AddHandler CategoryPanel.Controls("CategoryButton" & index.ToString("00")).Click,
                     AddressOf CategoryButton_Click
 
@@ -444,13 +454,13 @@ Partial Public Class Menu
                                     If ds.Tables("VersionTable").Rows(0).Item("Major") > insVersion.Major Then
                                         MenuPanel.Controls("MenuButton" & index6.ToString("00")).Text = "システムアップデート"
 
-                                    ElseIf ds.Tables("VersionTable").Rows(0).Item("Minor") > insVersion.Minor Then
+                                    ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") > insVersion.Minor Then
                                         MenuPanel.Controls("MenuButton" & index6.ToString("00")).Text = "システムアップデート"
 
-                                    ElseIf ds.Tables("VersionTable").Rows(0).Item("Build") > insVersion.Build Then
+                                    ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") = insVersion.Minor AndAlso ds.Tables("VersionTable").Rows(0).Item("Build") > insVersion.Build Then
                                         MenuPanel.Controls("MenuButton" & index6.ToString("00")).Text = "システムアップデート"
 
-                                    ElseIf ds.Tables("VersionTable").Rows(0).Item("Revision") > insVersion.Revision Then
+                                    ElseIf ds.Tables("VersionTable").Rows(0).Item("Major") = insVersion.Major AndAlso ds.Tables("VersionTable").Rows(0).Item("Minor") = insVersion.Minor AndAlso ds.Tables("VersionTable").Rows(0).Item("Build") = insVersion.Build AndAlso ds.Tables("VersionTable").Rows(0).Item("Revision") > insVersion.Revision Then
                                         MenuPanel.Controls("MenuButton" & index6.ToString("00")).Text = "システムアップデート"
 
                                     End If
@@ -475,6 +485,7 @@ Partial Public Class Menu
             Text = BUSINESS_OPEN_CLOSE(Text)
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
