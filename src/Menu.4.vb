@@ -30,7 +30,12 @@ Partial Public Class Menu
 
                 ' Fonts follow the vertical ratio only.
                 Dim originalFontSize As Single = Ctrl.Font.Size * ratio.Height
-                Ctrl.Font = New Font(Ctrl.Font.FontFamily, originalFontSize, Ctrl.Font.Style, Ctrl.Font.Unit)
+                Dim oldFont As Font = Ctrl.Font
+                Ctrl.Font = New Font(oldFont.FontFamily, originalFontSize, oldFont.Style, oldFont.Unit)
+                ' An inherited font still belongs to the form, so only a control's own font is released.
+                If oldFont IsNot Me.Font AndAlso oldFont IsNot Control.DefaultFont Then
+                    oldFont.Dispose()
+                End If
 
                 Ctrl.Scale(ratio)
             Next
@@ -39,6 +44,7 @@ Partial Public Class Menu
             ' last resize. For example, 800 to 1000 wide gives 1.25, then 1000 to 1200 gives 1.2.
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
 
     End Sub
 
