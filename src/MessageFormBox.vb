@@ -136,6 +136,8 @@ Public Class MessageFormBox
             originalSize = Me.ClientSize
         End If
 
+        Me.ResumeLayout()
+
 
     End Sub
 
