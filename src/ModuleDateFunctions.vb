@@ -198,6 +198,13 @@ Module ModuleDateFunctions
             End Select
         End If
         
+        '国民の休日（前日と翌日が祝日の日）
+        If Len(strSaijituName) = 0 And doyou >= 0 Then
+            If Len(GetSaijituName(theDate.AddDays(-1), -1)) > 0 And Len(GetSaijituName(theDate.AddDays(1), -1)) > 0 Then
+                strSaijituName = "国民の休日"
+            End If
+        End If
+
         '土曜日
         If Len(strSaijituName) = 0 And Weekday(theDate, FirstDayOfWeek.Sunday) = vbSaturday Then
             Select Case doyou
