@@ -804,7 +804,7 @@ Module ModuleGlobalAccount
                 NEW_DATA("DEFAULT_MINUTE") = DEFAULT_MINUTE
                 NEW_DATA("UNNIT_PRICE") = ds.Tables("MasterItem").Rows(MENU_ROW).Item("EXTENSION_PRICE")
             Else
-                NEW_DATA("DEFAULT_MINUTE") = DEFAULT_MINUTE * 2
+                NEW_DATA("DEFAULT_MINUTE") = DEFAULT_MINUTE
                 NEW_DATA("UNNIT_PRICE") = ds.Tables("MasterItem").Rows(MENU_ROW).Item("EXTENSION_PRICE_HALF") * 2
             End If
             NEW_DATA("QUANTITY") = QTY
