@@ -5,7 +5,7 @@ Partial Module ModuleGlobalAttendance
     ''' Rebuilds one DataStaffSalary record per staff member of the store named by the first
     ''' DataUser row in ds, for the month and period given. FROM_DATE and TO_DATE are yyyymmdd
     ''' integers. All writes share one transaction, committed only after every staff member has been
-    ''' processed. An exception closes the connection without reaching the commit.
+    ''' processed. An exception rolls back, closes the connection and is passed on to the caller.
     ''' </summary>
     Public Sub StaffSalaryReCalculation(ByVal DataPeriod As Integer, ByVal FROM_DATE As Integer, ByVal TO_DATE As Integer)
 
@@ -13,7 +13,7 @@ Partial Module ModuleGlobalAttendance
 
         Dim cn As New SqlCeConnection
 
-        Dim tn As SqlCeTransaction
+        Dim tn As SqlCeTransaction = Nothing
         Dim cm As SqlCeCommand
         Dim SQL As String
 
@@ -722,8 +722,25 @@ Partial Module ModuleGlobalAttendance
 
         Catch ex As Exception
 
+            ' ロールバック
+            If tn IsNot Nothing AndAlso cn.State <> System.Data.ConnectionState.Closed Then
+                tn.Rollback()
+            End If
+
             ' クローズ
             MsSqlCeDataBase.MsSqlCeDataBaseClose(cn, False, 0)
+
+            Throw
+
+        Finally
+
+            ' 途中終了時はロールバックしてクローズ
+            If cn.State <> System.Data.ConnectionState.Closed Then
+                If tn IsNot Nothing Then
+                    tn.Rollback()
+                End If
+                MsSqlCeDataBase.MsSqlCeDataBaseClose(cn, False, 0)
+            End If
 
         End Try
 

@@ -76,6 +76,12 @@ Namespace System.Data.SqlServerCe
             End Try
         End Sub
 
+        Public ReadOnly Property State As ConnectionState
+            Get
+                Return Inner.State
+            End Get
+        End Property
+
         Public Sub Close()
             Try
                 Inner.Close()
