@@ -92,9 +92,13 @@ Partial Module ModuleGlobalAttendance
             ' before anything is written.
             ret = MsSqlCe.MsSqlCeDataBaseRead(cn, cm, SQL, ds, "MasterHostessReward", False, 0)
             If ret = -1 Then
+                tr.Rollback()
+                MsSqlCe.MsSqlCeDataBaseClose(cn, False, 0)
                 Exit Sub
             End If
             If ret = 0 Then
+                tr.Rollback()
+                MsSqlCe.MsSqlCeDataBaseClose(cn, False, 0)
                 Exit Sub
             End If
 
@@ -111,6 +115,8 @@ Partial Module ModuleGlobalAttendance
             ' only means no earlier rates to carry over.
             Stack = MsSqlCe.MsSqlCeDataBaseRead(cn, cm, SQL, ds, "DataHostessRewardBase", False, 0)
             If Stack = -1 Then
+                tr.Rollback()
+                MsSqlCe.MsSqlCeDataBaseClose(cn, False, 0)
                 Exit Sub
             End If
             ' Rows are declared As Object, so every Item access is late bound.
