@@ -128,9 +128,12 @@ Partial Module ModuleGlobalAttendance
                 strSQL &= " AND VOID_FLG = 0"
                 statusDB = TransactionDB.MsSqlCeDataBaseRead(ConKJ, cmdKJ, strSQL, ds, "DataSalesDetails", False, 0)
                 If statusDB = -1 Then GoTo ExitPartition
-                ' With no sales lines the save below is skipped too. A newly built record is then
-                ' not written, and an existing one keeps its stored totals.
-                If statusDB = 0 Then Continue For
+                ' With no sales lines a newly built record is not written, and an existing one is
+                ' saved with its sales totals cleared.
+                If statusDB = 0 Then
+                    If statusStaffGrade = 0 Then Continue For
+                    GoTo SaveStaffGrade
+                End If
                 ' Compute yields DBNull when no line matches the filter, and the field then keeps
                 ' its zero.
                 If Not IsDBNull(ds.Tables("DataSalesDetails").Compute("SUM(POINT_RATE)", Nothing)) Then ds.Tables("DataStaffGrade").Rows(0).Item("POINT") = ds.Tables("DataSalesDetails").Compute("SUM(POINT_RATE)", Nothing)
@@ -252,6 +255,7 @@ Partial Module ModuleGlobalAttendance
                         End If
                     End If
                 Next
+SaveStaffGrade:
                 strSQL = "SELECT *"
                 strSQL &= " FROM DataStaffGrade"
                 strSQL &= " WHERE CORP_CODE = " & ds.Tables("DataStaffGrade").Rows(0).Item("CORP_CODE")
@@ -273,10 +277,13 @@ Partial Module ModuleGlobalAttendance
             ' Close TransactionDB
             TransactionDB.MsSqlCeDataBaseClose(ConKJ, False, 0)
             AttendanceUpdate = True
+            Exit Function
+ExitPartition:
+            If traKJ IsNot Nothing Then traKJ.Rollback()
+            TransactionDB.MsSqlCeDataBaseClose(ConKJ, False, 0)
         Catch ex As Exception
             ' Any exception closes the connection and returns False.
             TransactionDB.MsSqlCeDataBaseClose(ConKJ, False, 0)
         End Try
-ExitPartition:
     End Function
 End Module
