@@ -154,20 +154,20 @@ Public Class MsSqlCeDataBase
         Catch ex As SqlCeException
             If SqlExceptionCheck Then
                 SqlExceptionNumber = ex.ErrorCode
-                tx.Rollback()
+                If Not IsNothing(tx) Then tx.Rollback()
                 If Not IsNothing(con) Then
                     con.Close()
                 End If
                 Return False
             Else
-                tx.Rollback()
+                If Not IsNothing(tx) Then tx.Rollback()
                 If Not IsNothing(con) Then
                     con.Close()
                 End If
                 Return False
             End If
         Catch ex As Exception
-            tx.Rollback()
+            If Not IsNothing(tx) Then tx.Rollback()
             If Not IsNothing(con) Then
                 con.Close()
             End If
@@ -347,6 +347,10 @@ Public Class MsSqlCeDataBase
                 SqlExceptionNumber = ex.ErrorCode
                 Select Case SqlExceptionNumber
                     Case SQL_EXCEPTION_NUMBER.DUPLICATE_KEY
+                        tx.Rollback()
+                        If Not IsNothing(con) Then
+                            con.Close()
+                        End If
                         Return False
                     Case Else
                         tx.Rollback()
