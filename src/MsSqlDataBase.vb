@@ -516,8 +516,12 @@ Public Class MsSqlDataBase
 
                 Select Case SqlExceptionNumber
                     ' Only when SqlExceptionCheck is True, a duplicate-key error (2627) returns
-                    ' here without the rollback and close that follow.
+                    ' here after its own rollback and close.
                     Case SQL_EXCEPTION_NUMBER.DUPLICATE_KEY
+                        tx.Rollback()
+                        If IsNothing(con) = False Then
+                            con.Close()
+                        End If
                         Return False
                 End Select
 
@@ -770,7 +774,7 @@ Public Class MsSqlDataBase
 
             ' tx stays Nothing when the failure happens at ConnectionString or Open, before
             ' BeginTransaction. In that case only the connection is closed.
-            If tx IsNot Nothing Then
+            If tx IsNot Nothing AndAlso tx.Connection IsNot Nothing Then
                 tx.Rollback()
             End If
 
