@@ -55,7 +55,7 @@ Public Class NominateSelectList
             Case 0.75
                 aspectRatio = "4 : 3"
 
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
 
             Case 0.5625
@@ -85,7 +85,7 @@ Public Class NominateSelectList
         Dim WHR As String = ""
         Dim RetCode As Integer
 
-        ' Any exception here is swallowed, leaving the dialog open with whatever grids were
+        ' Any exception here is shown to staff, leaving the dialog open with whatever grids were
         ' already bound.
         Try
             SQL = "SELECT *"
@@ -176,6 +176,14 @@ Public Class NominateSelectList
 
         Catch ex As Exception
 
+            With New MessageFormBox
+                .MessageText = ex.Message
+                .MessageMode = 0
+
+                .ShowDialog()
+                .Close()
+                .Dispose()
+            End With
         End Try
     End Sub
     Private Sub NominateSelectList_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
@@ -278,6 +286,8 @@ Public Class NominateSelectList
             ' The new size becomes the baseline for the next step.
             Me.originalSize = Me.ClientSize
         End If
+
+        Me.ResumeLayout()
     End Sub
 
     Private Sub NominateSelectList_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -483,6 +493,15 @@ Public Class NominateSelectList
             Next
         Catch ex As Exception
 
+            With New MessageFormBox
+                .MessageText = ex.Message
+                .MessageMode = 0
+
+                .ShowDialog()
+                .Close()
+                .Dispose()
+            End With
+            Exit Sub
         End Try
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
