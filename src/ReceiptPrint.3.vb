@@ -26,9 +26,9 @@ Partial Public Class ReceiptPrint
 
         ' Any exception raised below, such as a missing table, an empty DataHeader or
         ' MasterPreset, a DBNull passed to CStr or CDate, or a negative count given to Space, is
-        ' caught by the empty Catch and ends the method silently. The buffer then keeps only the
-        ' lines appended before the failure, so a short printout with no error is how a data
-        ' problem shows up.
+        ' caught by the Catch and thrown again to the caller. The buffer then keeps only the
+        ' lines appended before the failure, so the exception, not a short printout, is how a
+        ' data problem shows up.
         Try
             ' Mode 0 adds the title, the reprint and void marks and the shop messages. Every other
             ' mode adds the heading and the amount due instead.
@@ -529,10 +529,9 @@ Partial Public Class ReceiptPrint
 
                     If ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT") > 0 Then
 
-                        ' With no positive ADJUST_AMOUNT and no service subtotal, a positive
-                        ' AUTO_ADJUST_AMOUNT is not printed on any line, though it is still
-                        ' counted in 合計.
-                        If CLng(ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Then
+                        ' With no positive ADJUST_AMOUNT, a positive AUTO_ADJUST_AMOUNT still
+                        ' prints a service line, even with no service subtotal.
+                        If CLng(ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Or CLng(ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT")) <> 0 Then
 
                             strItemName = "サービス料"
                             lngItemNameByte = fncByteCheck(strItemName)
@@ -935,7 +934,7 @@ Partial Public Class ReceiptPrint
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
