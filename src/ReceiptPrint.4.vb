@@ -11,8 +11,8 @@ Partial Public Class ReceiptPrint
     ''' text keeps its attribute.
     ''' </summary>
     Private Sub subReceiptCheckPrints()
-        ' Any exception jumps to the empty Catch. Lines already added stay in the buffer and the
-        ' lines after the failing step are never added.
+        ' Any exception is passed on to the caller by the Catch. Lines already added stay in the
+        ' buffer and the lines after the failing step are never added.
         Try
             '************************************
             '行数＝印刷項目数に応じて設定すること
@@ -379,6 +379,7 @@ Partial Public Class ReceiptPrint
             intPrintBufferCounterAttr(intPrintBufferCounter) = &H0
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
