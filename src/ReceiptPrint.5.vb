@@ -507,9 +507,9 @@ Partial Public Class ReceiptPrint
                 ' including those hidden because their count is 0. An amount stored under a zero
                 ' count is included here without a line of its own above.
                 cnt = CInt(GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_1_CNT") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_2_CNT") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_3_CNT") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_4_CNT") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_5_CNT") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_6_CNT"))
-                ' Unlike the other counts, this one uses "#,0". A total of 1,000 prints as
-                ' "1,000", five places wide, which is more than the 4-place count column holds.
-                strZero = cnt.ToString("#,0")
+                ' Like the other counts, this one uses "#0". A total of 1,000 prints as
+                ' "1000", four places wide, which fits the 4-place count column.
+                strZero = cnt.ToString("#0")
                 lngZeroByte = fncByteCheck(strZero)
                 cnt = CInt(GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_1") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_2") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_3") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_4") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_5") + GlobalInformation.ds.Tables("DataSalesSummary").Rows(0)("PAY_6"))
                 strVal = cnt.ToString("#,0")
