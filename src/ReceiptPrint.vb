@@ -55,6 +55,13 @@ Partial Public Class ReceiptPrint
 
         Catch ex As Exception
 
+        Finally
+            RemoveHandler pd.PrintPage, AddressOf PrintRECEIPT
+            RemoveHandler pd.PrintPage, AddressOf PrintRECEIPTCHECK
+            RemoveHandler pd.PrintPage, AddressOf PrintONTABLE
+            RemoveHandler pd.PrintPage, AddressOf PrintKITCHEN
+            RemoveHandler pd.PrintPage, AddressOf PrintCLOSE
+            RemoveHandler pd.PrintPage, AddressOf PrintINSPECTION
         End Try
     End Sub
 
@@ -113,7 +120,7 @@ Partial Public Class ReceiptPrint
             End Select
 
         Catch ex As Exception
-
+            MessageBox.Show(ErrorToString)
         End Try
     End Sub
 
@@ -138,7 +145,7 @@ Partial Public Class ReceiptPrint
             pd.DefaultPageSettings.Margins = New Printing.Margins(0, 0, 0, 0)
             pd.Print()
         Catch ex As Exception
-
+            MessageBox.Show(ErrorToString)
         End Try
     End Sub
 
@@ -274,8 +281,10 @@ Partial Public Class ReceiptPrint
             ' row 1.
             If IO.File.Exists(logoPath) Then
                 Using nfs As New IO.FileStream(logoPath, IO.FileMode.Open, IO.FileAccess.Read)
-                    logoWidth = Drawing.Image.FromStream(nfs).Width
-                    logoHeight = Drawing.Image.FromStream(nfs).Height
+                    Using logoImg As Drawing.Image = Drawing.Image.FromStream(nfs)
+                        logoWidth = logoImg.Width
+                        logoHeight = logoImg.Height
+                    End Using
                     nfs.Close()
                 End Using
                 ' Caps the logo at 200 units wide and scales the height by the same ratio to keep
@@ -292,8 +301,9 @@ Partial Public Class ReceiptPrint
                 If e.PageBounds.Width > logoWidth Then
                     locationX = (e.PageBounds.Width - logoWidth) / 2
                 End If
-                Dim img As Drawing.Image = Drawing.Image.FromFile(logoPath)
-                e.Graphics.DrawImage(img, New Rectangle(locationX, 0, logoWidth, logoHeight))
+                Using img As Drawing.Image = Drawing.Image.FromFile(logoPath)
+                    e.Graphics.DrawImage(img, New Rectangle(locationX, 0, logoWidth, logoHeight))
+                End Using
                 ' Converts the logo height to 14-unit rows so text starts below it. Example: a 400
                 ' x 150 logo scales to 200 x 75, and CInt(75 / 14) + 1 = 6, so the first line is
                 ' drawn at topMargin + 70.
@@ -391,8 +401,10 @@ Partial Public Class ReceiptPrint
             Dim logoHeight As Integer = 0
             If IO.File.Exists(logoPath) Then
                 Using nfs As New IO.FileStream(logoPath, IO.FileMode.Open, IO.FileAccess.Read)
-                    logoWidth = Drawing.Image.FromStream(nfs).Width
-                    logoHeight = Drawing.Image.FromStream(nfs).Height
+                    Using logoImg As Drawing.Image = Drawing.Image.FromStream(nfs)
+                        logoWidth = logoImg.Width
+                        logoHeight = logoImg.Height
+                    End Using
                     nfs.Close()
                 End Using
                 If logoWidth > 200 Then
@@ -405,8 +417,9 @@ Partial Public Class ReceiptPrint
                 If e.PageBounds.Width > logoWidth Then
                     locationX = (e.PageBounds.Width - logoWidth) / 2
                 End If
-                Dim img As Drawing.Image = Drawing.Image.FromFile(logoPath)
-                e.Graphics.DrawImage(img, New Rectangle(locationX, 0, logoWidth, logoHeight))
+                Using img As Drawing.Image = Drawing.Image.FromFile(logoPath)
+                    e.Graphics.DrawImage(img, New Rectangle(locationX, 0, logoWidth, logoHeight))
+                End Using
                 intPrintedLines = CInt(logoHeight / 14) + 1
             End If
 
@@ -468,9 +481,11 @@ Partial Public Class ReceiptPrint
 
                     ' The staff name sits 35 below the table line; adding 25 to tableHeight pushes
                     ' the next rule and the time lines down past it.
+                    contentFont.Dispose()
                     contentFont = New Font("MS Gothic", 14)
                     PrStringKITCHEN(contentFont, tableHeight + 35, 0, $"　  ({drKITCHEN("STAFF_NAME").ToString()})")
 
+                    contentFont.Dispose()
                     contentFont = New Font("MS Gothic", 19)
                     tableHeight = tableHeight + 25
                 End If
@@ -499,6 +514,11 @@ Partial Public Class ReceiptPrint
             ' The guest count is right-aligned to 3 characters, so 5 prints as "  5名"; PadLeft
             ' does not shorten counts over 999.
             PrStringKITCHEN(guestFont, guestHeight, 0, $"{Space(1)}{start_time.ToString("HH:mm")}{Space(7)}{CStr(drKITCHEN("GUEST_NUMBER")).PadLeft(3, spaceChar)}名")
+
+            tableFont.Dispose()
+            contentFont.Dispose()
+            timeFont.Dispose()
+            guestFont.Dispose()
 
             e.HasMorePages = False
 
