@@ -28,7 +28,7 @@ Partial Public Class ReservationEntry
         Select Case aspectRatioValue
             Case 0.75F : aspectRatio = "4 : 3"
             Case 0.8F : aspectRatio = "5 : 4"
-            Case 0.5625F : aspectRatio = "10 : 9"
+            Case 0.5625F : aspectRatio = "16 : 9"
             Case 0.625F : aspectRatio = "16 : 10"
             Case Else
                 ' Single.ToString uses the current culture, so the decimal separator may be a
