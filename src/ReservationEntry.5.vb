@@ -65,6 +65,7 @@ Partial Public Class ReservationEntry
                         Label2.Text = dtNewData.Rows(0).Item("MULTI_NAME")
                     End If
                     If ds.Tables("DataDetails").Select("GUEST_CODE > 0", "GUEST_CODE ASC, START_TIME ASC").Length > 0 Then
+                        Dim guestRow As DataRow = ds.Tables("DataDetails").Select("GUEST_CODE > 0", "GUEST_CODE ASC, START_TIME ASC")(0)
 
                         Dim sql As String = "SELECT *"
                         sql &= " FROM MasterCustomer"
@@ -74,8 +75,8 @@ Partial Public Class ReservationEntry
                         ' Guest codes of 90000 and above are not looked up by their own code;
                         ' customer code 0 is read instead, and the name below comes from the
                         ' detail line.
-                        If ds.Tables("DataDetails").Rows(0).Item("GUEST_CODE") < 90000 Then
-                            sql &= " AND CUSTOMER_CODE = " & ds.Tables("DataDetails").Rows(0).Item("GUEST_CODE")
+                        If guestRow.Item("GUEST_CODE") < 90000 Then
+                            sql &= " AND CUSTOMER_CODE = " & guestRow.Item("GUEST_CODE")
                         Else
                             sql &= " AND CUSTOMER_CODE = 0"
                         End If
@@ -90,12 +91,12 @@ Partial Public Class ReservationEntry
                             Case Else
                                 dtNewData.Rows(0).Item("GUEST_CODE") = ds.Tables("ReservationMasterCustomer").Rows(0).Item("CUSTOMER_CODE")
 
-                                If ds.Tables("DataDetails").Rows(0).Item("GUEST_CODE") < 90000 Then
+                                If guestRow.Item("GUEST_CODE") < 90000 Then
                                     TextBox2.Text = ds.Tables("ReservationMasterCustomer").Rows(0).Item("CUSTOMER_NAME")
                                     dtNewData.Rows(0).Item("GUEST_NAME") = ds.Tables("ReservationMasterCustomer").Rows(0).Item("CUSTOMER_NAME")
                                 Else
-                                    TextBox2.Text = ds.Tables("DataDetails").Rows(0).Item("GUEST_NAME")
-                                    dtNewData.Rows(0).Item("GUEST_NAME") = ds.Tables("DataDetails").Rows(0).Item("GUEST_NAME")
+                                    TextBox2.Text = guestRow.Item("GUEST_NAME")
+                                    dtNewData.Rows(0).Item("GUEST_NAME") = guestRow.Item("GUEST_NAME")
                                 End If
                                 dtNewData.Rows(0).Item("ZIP") = ds.Tables("ReservationMasterCustomer").Rows(0).Item("ZIP")
                                 dtNewData.Rows(0).Item("ADDRESS") = ds.Tables("ReservationMasterCustomer").Rows(0).Item("ADDRESS1") & ds.Tables("ReservationMasterCustomer").Rows(0).Item("ADDRESS2") & ds.Tables("ReservationMasterCustomer").Rows(0).Item("ADDRESS3")
@@ -105,11 +106,11 @@ Partial Public Class ReservationEntry
                                 ' The text boxes are filled from dtNewData, and at save time they
                                 ' are copied back, so staff edits made after this lookup are what
                                 ' get stored.
-                                TextBox1.Text = dtNewData.Rows(0).Item("ZIP")
-                                TextBox3.Text = dtNewData.Rows(0).Item("ADDRESS")
-                                TextBox4.Text = dtNewData.Rows(0).Item("PHONE_NO")
-                                TextBox5.Text = dtNewData.Rows(0).Item("E_MAIL")
-                                TextBox6.Text = dtNewData.Rows(0).Item("MEMO")
+                                TextBox1.Text = dtNewData.Rows(0).Item("ZIP").ToString()
+                                TextBox3.Text = dtNewData.Rows(0).Item("ADDRESS").ToString()
+                                TextBox4.Text = dtNewData.Rows(0).Item("PHONE_NO").ToString()
+                                TextBox5.Text = dtNewData.Rows(0).Item("E_MAIL").ToString()
+                                TextBox6.Text = dtNewData.Rows(0).Item("MEMO").ToString()
                         End Select
                     End If
                     Dim deguestlist As New DataView(ds.Tables("DataDetails"))
@@ -198,7 +199,7 @@ Partial Public Class ReservationEntry
             sql &= " AND RESERVATION_NO = " & dsNewData.Tables("DataReservation").Rows(0).Item("RESERVATION_NO")
             '' InterfaceMultiを使用してデータベース処理
             If CI.DataBaseUpdate(sql, dsNewData, "DataReservation", 1, -1, False, 0) = False Then
-                Exit Sub
+                Throw New Exception("予約の保存に失敗しました")
             End If
             '' サーバーへデータを送る
             ServerUp(sql, dsNewData, "DataReservation", 1)
@@ -227,17 +228,23 @@ Partial Public Class ReservationEntry
                     ' failure in either stops before ServerUp, but the header above stays saved
                     ' and sent.
                     If CI.DataBaseUpdate(sql, ds, "DataDetails", 3, -1, False, 0) = False Then
-                        Exit Sub
+                        Throw New Exception("予約の保存に失敗しました")
                     End If
                     If CI.DataBaseUpdate(sql, ds, "DataDetails", 1, -1, False, 0) = False Then
-                        Exit Sub
+                        Throw New Exception("予約の保存に失敗しました")
                     End If
                     ServerUp(sql, ds, "DataDetails", 4)
                 End If
             End If
 
         Catch ex As Exception
-
+            Dim dg As New MessageFormBox
+            dg.MessageText = ex.Message
+            dg.MessageMode = 1
+            dg.ShowDialog()
+            dg.Close()
+            dg.Dispose()
+            Throw
         End Try
     End Sub
 
