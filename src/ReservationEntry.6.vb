@@ -60,6 +60,12 @@ Partial Public Class ReservationEntry
                 End If
             End If
         Catch ex As Exception
+            Dim Message As New MessageFormBox
+            Message.MessageText = ex.Message
+            Message.MessageMode = 1
+            Message.ShowDialog()
+            Message.Close()
+            Message.Dispose()
         End Try
     End Sub
 
@@ -103,6 +109,12 @@ Partial Public Class ReservationEntry
             ServerUp(strSQLCmd, ds, "DataReservationDetails", 3)
 EXIT_INSERT:
         Catch ex As Exception
+            Dim Message As New MessageFormBox
+            Message.MessageText = ex.Message
+            Message.MessageMode = 1
+            Message.ShowDialog()
+            Message.Close()
+            Message.Dispose()
         End Try
     End Sub
 
@@ -201,6 +213,7 @@ EXIT_INSERT:
             'Form 生成
             Dim ACC = New Account With {.RESERVATION_NO = dtNewData.Rows(0)("RESERVATION_NO"), .ACT_MODE = 0, .CHECK_NO = 0, .TABLE_NO = dtNewData.Rows(0)("TABLE_NO"), .TABLE_NAME = dtNewData.Rows(0)("TABLE_NAME"), .SERVICE_RATE = ds.Tables("MasterPreset").Rows(0)("SERVICE_RATE")}
             Dim rtCode = ACC.ShowDialog()
+            ACC.Dispose()
 
             ' The list is reloaded only on OK. On Cancel the grid is left as it was, even though
             ' the detail rows above were already changed in memory.
@@ -210,6 +223,12 @@ EXIT_INSERT:
                 Case DialogResult.Cancel
             End Select
         Catch ex As Exception
+            Dim Message As New MessageFormBox
+            Message.MessageText = ex.Message
+            Message.MessageMode = 1
+            Message.ShowDialog()
+            Message.Close()
+            Message.Dispose()
         End Try
     End Sub
 
