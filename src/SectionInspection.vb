@@ -82,8 +82,8 @@ Partial Class SectionInspection
         Select Case widthMultiplier
             '横長
             Case 0.75 : aspectRatio = "4 : 3"
-            Case 0.8 : aspectRatio = "5 : 4"
-            Case 0.5625 : aspectRatio = "10 : 9"
+            Case 0.8F : aspectRatio = "5 : 4"
+            Case 0.5625 : aspectRatio = "16 : 9"
             '横長ワイド
             Case 0.625 : aspectRatio = "16 : 10"
             Case Else : aspectRatio = widthMultiplier.ToString()
@@ -144,12 +144,15 @@ Partial Class SectionInspection
                 If TypeOf ctrl Is ListBox Then CType(ctrl, ListBox).IntegralHeight = False
                 If TypeOf ctrl Is ComboBox Then CType(ctrl, ComboBox).IntegralHeight = False
                 Dim newfont As Single = (ctrl.Font.Size * newSizeRatio.Height) ' 文字サイズ算出
+                Dim oldFont As Font = ctrl.Font
                 ctrl.Font = New Font(ctrl.Font.FontFamily, newfont, ctrl.Font.Style, ctrl.Font.Unit) ' 文字サイズをフォームに合わせて再設定
+                If oldFont IsNot Me.Font Then oldFont.Dispose()
                 ctrl.Scale(newSizeRatio)
             Next
 
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub SectionInspection_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -161,16 +164,17 @@ Partial Class SectionInspection
     End Sub
 
     Private Sub Button90_Click(sender As Object, e As EventArgs) Handles Button90.Click
-        ' The form closes with OK after InspectionUpdate returns, whatever it returned.
-        InspectionUpdate()
-        Me.DialogResult = DialogResult.OK
+        ' The form closes with OK only when InspectionUpdate returns True.
+        If InspectionUpdate() Then
+            Me.DialogResult = DialogResult.OK
+        End If
     End Sub
 
     ''' <summary>
     ''' Loads the day's sales headers, staff grades and paid-in/paid-out rows for the current
     ''' section and business day, totals them into the fields and fills the labels. Totals
-    ''' accumulate with +=, so this must run once per form instance. Any exception is swallowed,
-    ''' leaving the labels filled so far.
+    ''' accumulate with +=, so this must run once per form instance. Any exception is shown as a
+    ''' user error and disables Button90, leaving the labels filled so far.
     ''' </summary>
     Private Sub InitDisplay()
         Dim Database As New InterfaceMulti
@@ -523,7 +527,14 @@ Partial Class SectionInspection
             Label16.Text = (CInt(Replace(Label15.Text, ",", "")) _
                 - CInt(Replace(Label14.Text, ",", ""))).ToString("#,0")
         Catch ex As Exception
-
+            Button90.Enabled = False
+            Dim msgForm As New MessageFormBox With {
+                .MessageText = ex.Message,
+                .MessageMode = MessageMode.ユーザーエラー
+                }
+            msgForm.ShowDialog()
+            msgForm.Close()
+            msgForm.Dispose()
         End Try
     End Sub
 
