@@ -120,7 +120,7 @@ Public Class SectionOpen
 
         ' A minimized form has a zero client size. Scaling by 0 would collapse every control and
         ' zero out the reference size for the next division.
-        If Me.WindowState = FormWindowState.Minimized Then Exit Sub
+        If Me.WindowState = FormWindowState.Minimized Then Me.ResumeLayout() : Exit Sub
 
         ' The factors are relative to the previous size, because originalSize is reset below.
         ' Growing from 421 to 842 pixels wide gives 2.0, and returning to 421 gives 0.5.
@@ -146,6 +146,7 @@ Public Class SectionOpen
         Next
 
         originalSize = Me.ClientSize
+        Me.ResumeLayout()
 
     End Sub
 
@@ -168,7 +169,7 @@ Public Class SectionOpen
     '----------------------------------------------------
     Private Sub Button90_Click(sender As Object, e As EventArgs) Handles Button90.Click
         '店舗情報更新
-        OpenUpdate()
+        If Not OpenUpdate() Then Exit Sub
         '終了
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
@@ -177,14 +178,26 @@ Public Class SectionOpen
     '---------------------------------------------------------
     Private Function OpenUpdate() As Boolean
 
-        ' The labels hold "#,0" text, so commas are stripped before conversion. For example,
-        ' "150,000" becomes 150000.
-        Dim BUSINESS_DAY As Integer = CInt(Replace(Label1.Text, "/", ""))
-        Dim BUDGET_AMOUNT As Integer = CInt(Replace(Label2.Text, ",", ""))
-        Dim CHANGE_AMOUNT As Integer = CInt(Replace(Label3.Text, ",", ""))
-
-        Dim db As New InterfaceMulti
         Try
+            ' The labels hold "#,0" text, so commas are stripped before conversion. For example,
+            ' "150,000" becomes 150000.
+            Dim BUSINESS_DAY As Integer = CInt(Replace(Label1.Text, "/", ""))
+            Dim BUDGET_AMOUNT As Integer = CInt(Replace(Label2.Text, ",", ""))
+            Dim CHANGE_AMOUNT As Integer = CInt(Replace(Label3.Text, ",", ""))
+
+            Dim db As New InterfaceMulti
+            ' A day that already has an opened summary row is not opened again.
+            Dim dsOpened As New DataSet
+            Dim SqlOpened As String = "SELECT *"
+            SqlOpened &= " FROM DataSalesSummary"
+            SqlOpened &= " WHERE CORP_CODE = " & GlobalInformation.ds.Tables("DataControl").Rows(0).Item("CORP_CODE")
+            SqlOpened &= " AND SECTYPE_CODE = " & GlobalInformation.ds.Tables("DataControl").Rows(0).Item("SECTYPE_CODE")
+            SqlOpened &= " AND SECTION_CODE = " & GlobalInformation.ds.Tables("DataControl").Rows(0).Item("SECTION_CODE")
+            SqlOpened &= " AND BUSINESS_DAY = " & BUSINESS_DAY
+            SqlOpened &= " AND SUMMARY_NO = 1"
+            SqlOpened &= " AND SUMMARY_FLG = 1"
+            If db.DataBaseRead(SqlOpened, dsOpened, "DataSalesSummary", -1, False, 0) <> 0 Then Return False
+
             Dim dtToday As Date = Now
             ' These fields mark the control record as opened: process mode 1, summary flag 1,
             ' summary number 1, check number reset to 0 and no close time.
@@ -447,6 +460,8 @@ Public Class SectionOpen
     '営業日ボタン
     '----------------------------------------------------
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Dim prevDay As String = Label1.Text
+        Dim prevBudget As String = Label2.Text
         Try
             '入力画面オープン
             Dim f As New EntryDate
@@ -502,7 +517,8 @@ Public Class SectionOpen
                     f.Dispose()
             End Select
         Catch ex As Exception
-
+            Label1.Text = prevDay
+            Label2.Text = prevBudget
         End Try
     End Sub
     '----------------------------------------------------
