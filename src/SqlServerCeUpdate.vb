@@ -429,13 +429,13 @@ Public Class SqlServerCeUpdate
             Return True
 
         Catch ex As System.Data.SqlServerCe.SqlCeException
-            tr.Rollback()
+            If IsNothing(tr) = False Then tr.Rollback()
             If IsNothing(cn) = False Then cn.Close()
 
             Return False
 
         Catch ex As Exception
-            tr.Rollback()
+            If IsNothing(tr) = False Then tr.Rollback()
             If IsNothing(cn) = False Then cn.Close()
 
             Return False
