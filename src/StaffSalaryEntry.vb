@@ -46,11 +46,11 @@ Public Class StaffSalaryEntry
             Case 0.8!
                 aspectRatio = "5 : 4"
             Case 0.5625!
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625!
                 aspectRatio = "16 : 10"
 
-                '16:9など上記の条件に当てはらない場合、widthRatioの数値をそのまま適用する
+                '上記の条件に当てはらない場合、widthRatioの数値をそのまま適用する
             Case Else
                 aspectRatio = widthRatio.ToString
         End Select
@@ -136,7 +136,7 @@ Public Class StaffSalaryEntry
             ListDisplay()
 
         Catch ex As Exception
-
+            ShowErrorMessage(ex.Message)
         End Try
 
 
@@ -201,6 +201,7 @@ Public Class StaffSalaryEntry
             Next
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
     Private Sub StaffSalaryEntry_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
 
@@ -325,13 +326,15 @@ Public Class StaffSalaryEntry
             blnExist = objInterface.DataBaseUpdate(strSQL, udt_DataSet, "DataStaffSalary", 2, -1, False, intRowAffected)
 
             ' The server copy is sent only after the local update returns True. A failure ends the
-            ' save with no message.
+            ' save with a message.
             If blnExist = False Then
+                ShowErrorMessage("更新に失敗しました")
                 Exit Sub
             End If
             ServerUp(strSQL, udt_DataSet, "DataStaffSalary", 2)
 
         Catch ex As Exception
+            ShowErrorMessage(ex.Message)
             Exit Sub
         End Try
     End Sub
@@ -378,7 +381,7 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
-
+            ShowErrorMessage(ex.Message)
         End Try
 
     End Sub
@@ -524,6 +527,15 @@ Public Class StaffSalaryEntry
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    Private Sub ShowErrorMessage(ByVal text As String)
+        Dim frmMessage As New MessageFormBox
+        frmMessage.MessageText = text
+        frmMessage.MessageMode = 0
+        frmMessage.ShowDialog()
+        frmMessage.Close()
+        frmMessage.Dispose()
     End Sub
 
     Private Sub Button202_Click(sender As Object, e As EventArgs) Handles Button202.Click
@@ -721,7 +733,7 @@ Public Class StaffSalaryEntry
             End If
             ListDisplay()
         Catch ex As Exception
-
+            ShowErrorMessage(ex.Message)
         End Try
     End Sub
 
@@ -924,7 +936,7 @@ Public Class StaffSalaryEntry
             frmMessage.Close()
             frmMessage.Dispose()
         Catch ex As Exception
-
+            ShowErrorMessage(ex.Message)
         End Try
     End Sub
 
