@@ -57,11 +57,11 @@ Public Class StaffSalaryMaster
             Case 0.75
                 aspectRatio = "4 : 3"
 
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
 
             Case 0.5625
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
 
             Case 0.625
                 aspectRatio = "16 : 10"
@@ -261,6 +261,7 @@ Public Class StaffSalaryMaster
             ' オリジナルのウィンドウサイズを変更する.
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub StaffSalaryMaster_ResizeEnd(sender As System.Object, e As System.EventArgs) Handles MyBase.ResizeEnd
@@ -382,6 +383,12 @@ Public Class StaffSalaryMaster
             '****MasterDataUpdate終了****
         Catch ex As Exception
             '****MasterDataUpdate例外****
+            Dim msg As New MessageFormBox
+            msg.MessageText = ex.Message
+            msg.MessageMode = 0
+            msg.ShowDialog()
+            msg.Close()
+            msg.Dispose()
 
         End Try
     End Sub
