@@ -18,10 +18,10 @@ Public Class StaffSelectList
         Select Case wkAspectRatio
             Case 0.75
                 aspectRatio = "4 : 3"
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625
                 aspectRatio = "16 : 10"
             Case Else
@@ -144,6 +144,7 @@ Public Class StaffSelectList
             Next
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -297,6 +298,13 @@ Public Class StaffSelectList
                 End If
             End If
         Catch ex As Exception
+            Dim msgfrm As New MessageFormBox
+            msgfrm.MessageText = ex.Message
+            msgfrm.MessageMode = 0
+            msgfrm.ShowDialog()
+            msgfrm.Close()
+            msgfrm.Dispose()
+            Exit Sub
         End Try
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
@@ -382,6 +390,13 @@ Public Class StaffSelectList
 
             End If
         Catch ex As Exception
+            Dim msgfrm As New MessageFormBox
+            msgfrm.MessageText = ex.Message
+            msgfrm.MessageMode = 0
+            msgfrm.ShowDialog()
+            msgfrm.Close()
+            msgfrm.Dispose()
+            Exit Sub
         End Try
         Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
