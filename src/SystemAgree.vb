@@ -158,6 +158,7 @@ Public Class SystemAgree
                 Me.DialogResult = DialogResult.OK
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
