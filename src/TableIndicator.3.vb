@@ -131,12 +131,15 @@ Partial Public Class TableIndicator
     Private Sub subDaenYoko()
         Try
             objSelectControlLabelSelect.Region = New Region()
-            Dim gp As New Drawing2D.GraphicsPath()
-            ' The ellipse is 1.4 times the label height and centred on it, so it overshoots top
-            ' and bottom and the label bounds cut it into an oval with flat top and bottom. For a
-            ' 200 by 100 label: x 2, y 50 - 70 = -20, width 194, height 140.
-            gp.AddEllipse(New Rectangle(2, CInt(objSelectControlLabelSelect.Height / 2) - CInt(objSelectControlLabelSelect.Height * 1.4 / 2), objSelectControlLabelSelect.Width - 6, objSelectControlLabelSelect.Height * 1.4))
-            objSelectControlLabelSelect.Region = New Region(gp)
+            Using gp As New Drawing2D.GraphicsPath()
+                ' The ellipse is 1.4 times the label height and centred on it, so it overshoots top
+                ' and bottom and the label bounds cut it into an oval with flat top and bottom. For a
+                ' 200 by 100 label: x 2, y 50 - 70 = -20, width 194, height 140.
+                gp.AddEllipse(New Rectangle(2, CInt(objSelectControlLabelSelect.Height / 2) - CInt(objSelectControlLabelSelect.Height * 1.4 / 2), objSelectControlLabelSelect.Width - 6, objSelectControlLabelSelect.Height * 1.4))
+                Dim oldRegion As Region = objSelectControlLabelSelect.Region
+                objSelectControlLabelSelect.Region = New Region(gp)
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
+            End Using
             ' Kind 4 centres the text inside the oval.
             objSelectControlLabelSelect.Tag.Rows(0).Item("CONTROL_KIND") = 4
             Select Case objSelectControlLabelSelect.Tag.Rows(0).Item("CONTROL_KIND")
@@ -170,11 +173,14 @@ Partial Public Class TableIndicator
     Private Sub subDaenTate()
         Try
             objSelectControlLabelSelect.Region = New Region()
-            Dim gp As New Drawing2D.GraphicsPath()
-            ' The upright version of the same shape: a 100 by 200 label gives x -20, y 2, width
-            ' 140, height 194.
-            gp.AddEllipse(New Rectangle(CInt(objSelectControlLabelSelect.Width / 2) - CInt(objSelectControlLabelSelect.Width * 1.4 / 2), 2, objSelectControlLabelSelect.Width * 1.4, objSelectControlLabelSelect.Height - 6))
-            objSelectControlLabelSelect.Region = New Region(gp)
+            Using gp As New Drawing2D.GraphicsPath()
+                ' The upright version of the same shape: a 100 by 200 label gives x -20, y 2, width
+                ' 140, height 194.
+                gp.AddEllipse(New Rectangle(CInt(objSelectControlLabelSelect.Width / 2) - CInt(objSelectControlLabelSelect.Width * 1.4 / 2), 2, objSelectControlLabelSelect.Width * 1.4, objSelectControlLabelSelect.Height - 6))
+                Dim oldRegion As Region = objSelectControlLabelSelect.Region
+                objSelectControlLabelSelect.Region = New Region(gp)
+                If oldRegion IsNot Nothing Then oldRegion.Dispose()
+            End Using
             objSelectControlLabelSelect.Tag.Rows(0).Item("CONTROL_KIND") = 4
             Select Case objSelectControlLabelSelect.Tag.Rows(0).Item("CONTROL_KIND")
                 Case 1
@@ -520,7 +526,15 @@ Partial Public Class TableIndicator
         Try
             typIndicatorLabel = Nothing
             objSelectControlLabel = Nothing
+            Dim wkCtrls(PanelIndicator.Controls.Count - 1) As Control
+            PanelIndicator.Controls.CopyTo(wkCtrls, 0)
             PanelIndicator.Controls.Clear()
+            For Each wkCtrl As Control In wkCtrls
+                RemoveHandler wkCtrl.MouseDown, AddressOf Label_MouseDown
+                RemoveHandler wkCtrl.MouseMove, AddressOf Label_MouseMove
+                RemoveHandler wkCtrl.MouseUp, AddressOf Label_MouseUp
+                wkCtrl.Dispose()
+            Next
         Catch ex As Exception
             Dim objMessageFormBox As New MessageFormBox With {
                 .MessageText = ex.Message,
