@@ -9,7 +9,16 @@ Partial Public Class TableIndicator
             Me.typIndicatorLabel = Nothing
             Me.objSelectControlLabel = Nothing
 
+            Dim objOldControls(Me.PanelIndicator.Controls.Count - 1) As Control
+            Me.PanelIndicator.Controls.CopyTo(objOldControls, 0)
             Me.PanelIndicator.Controls.Clear()
+            For Each objOld As Control In objOldControls
+                Dim objOldFont As Font = objOld.Font
+                Dim objOldRegion As Region = objOld.Region
+                objOld.Dispose()
+                If objOldFont IsNot Control.DefaultFont AndAlso objOldFont IsNot Me.PanelIndicator.Font Then objOldFont.Dispose()
+                If Not IsNothing(objOldRegion) Then objOldRegion.Dispose()
+            Next
 
 
             Dim strGridName As String = "DataIndicator"
@@ -83,7 +92,10 @@ Partial Public Class TableIndicator
                         ' Ellipse inset 2 pixels. A 100 by 60 label gets a 94 by 54 ellipse at (2,
                         ' 2).
                         aPath4.AddEllipse(New Rectangle(2, 2, Me.objSelectControlLabelSelect.Width - 6, Me.objSelectControlLabelSelect.Height - 6))
+                        Dim objBlankRegion As Region = Me.objSelectControlLabelSelect.Region
                         Me.objSelectControlLabelSelect.Region = New Region(aPath4)
+                        objBlankRegion.Dispose()
+                        aPath4.Dispose()
                     Case 4
                         If Me.objSelectControlLabelSelect.Height > Me.objSelectControlLabelSelect.Width Then
                             Me.objSelectControlLabelSelect.Region = New Region
@@ -92,14 +104,20 @@ Partial Public Class TableIndicator
                             ' clipped by the label bounds, gives an oval with rounded ends. Width
                             ' 50, Height 100: x -10, width 70, height 94.
                             aPath4.AddEllipse(New Rectangle(CInt(Me.objSelectControlLabelSelect.Width / 2) - CInt((Me.objSelectControlLabelSelect.Width * 1.4) / 2), 2, (Me.objSelectControlLabelSelect.Width * 1.4), Me.objSelectControlLabelSelect.Height - 6))
+                            Dim objBlankRegion As Region = Me.objSelectControlLabelSelect.Region
                             Me.objSelectControlLabelSelect.Region = New Region(aPath4)
+                            objBlankRegion.Dispose()
+                            aPath4.Dispose()
                         Else
                             Me.objSelectControlLabelSelect.Region = New Region
                             Dim aPath4 As New System.Drawing.Drawing2D.GraphicsPath
                             ' Wide shape, same idea on the height. Width 100, Height 50: y -10,
                             ' height 70, width 94.
                             aPath4.AddEllipse(New Rectangle(2, CInt(Me.objSelectControlLabelSelect.Height / 2) - CInt((Me.objSelectControlLabelSelect.Height * 1.4) / 2), Me.objSelectControlLabelSelect.Width - 6, (Me.objSelectControlLabelSelect.Height * 1.4)))
+                            Dim objBlankRegion As Region = Me.objSelectControlLabelSelect.Region
                             Me.objSelectControlLabelSelect.Region = New Region(aPath4)
+                            objBlankRegion.Dispose()
+                            aPath4.Dispose()
                         End If
                     Case 5
                         Me.objSelectControlLabelSelect.Region = New Region
@@ -112,7 +130,10 @@ Partial Public Class TableIndicator
                         ' Tension 0 draws straight segments between the four edge midpoints, which
                         ' gives a diamond inset 2 pixels.
                         curvePath.AddClosedCurve(points, 0)
+                        Dim objBlankRegion As Region = Me.objSelectControlLabelSelect.Region
                         Me.objSelectControlLabelSelect.Region = New Region(curvePath)
+                        objBlankRegion.Dispose()
+                        curvePath.Dispose()
                 End Select
 
                 ' Handlers are attached per label. Controls.Clear above has already dropped the
