@@ -270,7 +270,9 @@ Partial Public Class TableIndicator
                 Case 1
                     ' Mode 1 clips the button to a rounded rectangle inset 3 px on every side;
                     ' mode 2 and other values leave it unchanged.
+                    Dim rgnOld As Region = conButton.Region
                     conButton.Region = New Region
+                    If rgnOld IsNot Nothing Then rgnOld.Dispose()
                     Dim Anchor As New Size(intSize, intSize)
                     Dim RC As New Drawing2D.GraphicsPath()
                     ' Corners are added clockwise from top-right; with width 100 and intSize 20
@@ -279,7 +281,10 @@ Partial Public Class TableIndicator
                     RC.AddArc(conButton.Width - (intSize + 3), conButton.Height - (intSize + 3), Anchor.Width, Anchor.Height, 0, 90)
                     RC.AddArc(3, conButton.Height - (intSize + 3), Anchor.Width, Anchor.Height, 90, 90)
                     RC.AddArc(3, 3, Anchor.Width, Anchor.Height, 180, 90)
+                    rgnOld = conButton.Region
                     conButton.Region = New Region(RC)
+                    If rgnOld IsNot Nothing Then rgnOld.Dispose()
+                    RC.Dispose()
                 Case 2
 
             End Select
@@ -494,6 +499,7 @@ Partial Public Class TableIndicator
             objMessageForm.ShowDialog()
             objMessageForm.Close()
             objMessageForm.Dispose()
+            TimerInfoInternal.Enabled = True
         End Try
     End Sub
 
@@ -514,6 +520,7 @@ Partial Public Class TableIndicator
             objMessageForm.ShowDialog()
             objMessageForm.Close()
             objMessageForm.Dispose()
+            TimerInfoInternal.Enabled = True
         End Try
     End Sub
 
