@@ -409,6 +409,9 @@ Partial Public Class TableIndicator
             For Each dr1 In drCalc
                 With TryCast(PanelIndicator.Controls(CInt(dr1("CONTROL_ID")).ToString), Label)
                     .Text = dr1("CONTROL_LABEL")
+                    ' Each pass starts from a table's own blue, so a warning colour from an earlier
+                    ' pass does not stay once the time is no longer short or overrun.
+                    .BackColor = Color.RoyalBlue
 
                     TimeCalc2 = ""
                     drsc = ds.Tables("TableList").Select("TABLE_NO = " & CInt(dr1("CONTROL_ID")))
@@ -420,7 +423,7 @@ Partial Public Class TableIndicator
                         If drsc(0).Item("SHIMEI") <> "" Then
                             TimeCalc2 = TimeCalc2 & "　" & drsc(0).Item("SHIMEI")
                         End If
-                        If drsc(0).Item("NINZU") <> "0名" Then
+                        If drsc(0).Item("NINZU") <> "0名" AndAlso drsc(0).Item("NINZU") <> "" Then
                             TimeCalc2 = TimeCalc2 & "　" & drsc(0).Item("NINZU")
                         End If
                         If drsc(0).Item("AMOUNT") <> "" Then

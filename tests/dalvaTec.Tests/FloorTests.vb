@@ -128,6 +128,7 @@ Public Class FloorTests
         ShowFloor(0, Sub(f)
                          Assert.True(f.PanelTable.Visible)
                          Assert.Equal("A", f.PanelIndicator.Controls("1").Text.Trim())
+                         Assert.Equal(Color.RoyalBlue, f.PanelIndicator.Controls("1").BackColor)
                          Assert.Equal("B" & vbCrLf & "2名　6,600円", f.PanelIndicator.Controls("2").Text)
                          Assert.Equal("12/14", f.Label2.Text)
                          Assert.True(f.TimerInfoInternal.Enabled)
