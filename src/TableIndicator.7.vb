@@ -68,7 +68,7 @@ Partial Public Class TableIndicator
                 Dim blnSearch As Boolean = True
                 ' Each filter runs only while the previous search succeeded. Nothing or False
                 ' leaves drOlds empty, and the row keeps its starting values.
-                Dim tblNewSearch As DataTable = GlobalInformation.DataSearchFirst(ds.Tables("DataDetails"), strFilter_1, Nothing)
+                Dim tblNewSearch As DataTable = GlobalInformation.DataSearchFirst(dve.Table, strFilter_1, Nothing)
                 If IsNothing(tblNewSearch) Then blnSearch = False
                 If blnSearch Then blnSearch = GlobalInformation.DataSearch(tblNewSearch, strFilter_2, Nothing)
                 If blnSearch Then blnSearch = GlobalInformation.DataSearch(tblNewSearch, strFilter_3, Nothing)
@@ -110,10 +110,10 @@ Partial Public Class TableIndicator
                 Dim dtmEndTime As DateTime = CDate(drTime("START_TIME")).AddMinutes(drTime("DEFAULT_MINUTE") * drTime("LAST_QUANTITY"))
                 drTime("END_TIME") = dtmEndTime
                 timSpan = timNow.Subtract(CDate(drTime("START_TIME")))
-                ' Only the Hours and Minutes parts of the span count. For example, 120 allowed
+                ' The Days, Hours and Minutes parts of the span count. For example, 120 allowed
                 ' minutes with 1h35 elapsed gives 25. The value goes negative once the time is
                 ' overrun.
-                drTime("TIME_LEFT") = (drTime("DEFAULT_MINUTE") * drTime("LAST_QUANTITY")) - ((60 * timSpan.Hours) + timSpan.Minutes)
+                drTime("TIME_LEFT") = (drTime("DEFAULT_MINUTE") * drTime("LAST_QUANTITY")) - ((1440 * timSpan.Days) + (60 * timSpan.Hours) + timSpan.Minutes)
             Next
 
             'Delete the If includes
