@@ -21,7 +21,7 @@ Partial Public Class TableIndicator
                 Dim intCalcRoundingServiceAmount As Integer
                 Dim intCalcCtaxAmount As Integer
                 Dim intCalcRoundingCtaxAmount As Integer
-                Dim intAmountDiscService As Integer
+                Dim intAmountDiscService As Long
 
                 ' CopyToDataTable throws on an empty row set, so the empty case is handled before
                 ' it is called.
@@ -57,6 +57,8 @@ Partial Public Class TableIndicator
                 If Not IsDBNull(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
                     intAmountDisc = dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")
                     dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = CInt(dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT") * intAmountDisc / 100)
+                Else
+                    dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = 0
                 End If
 
                 ' Whole discount (percent plus fixed) that the service and tax blocks prorate over
@@ -70,16 +72,15 @@ Partial Public Class TableIndicator
                     ' Here the service target is compared with the whole discount, not with its
                     ' prorated share as in the tax blocks. A discount above the target gives no
                     ' service charge.
-                    If CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < intAmountDiscService Then
+                    If dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < intAmountDiscService Then
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_TARGET_AMOUNT") = 0
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_AMOUNT") = 0
                     Else
                         ' Service base is the service target less its prorated share of the
                         ' discount. With a subtotal of 20000, a discount of 2000 and a target of
-                        ' 10000, this is 10000 - 1000 = 9000. CInt(...) * intAmountDiscService is
-                        ' Integer multiplication, so a product above 2147483647 throws and ends in
-                        ' the Catch. A zero SUBTOTAL_AMOUNT makes the quotient non-finite, so the
-                        ' Integer conversion throws as well.
+                        ' 10000, this is 10000 - 1000 = 9000. intAmountDiscService is a Long, so the
+                        ' product is Long and does not overflow. A zero SUBTOTAL_AMOUNT takes the branch
+                        ' above instead.
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_TARGET_AMOUNT") = CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") - CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT"))
                         ' SUBTOTAL_SERVICE_RATE is a percentage added on top of the base. CInt
                         ' rounds halves to the even number (2.5 gives 2, 3.5 gives 4).
@@ -93,7 +94,7 @@ Partial Public Class TableIndicator
                 Else
                     ' Zero when the service charge on these items is smaller than its prorated
                     ' discount share.
-                    If CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) < CInt(CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
+                    If dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) < CInt(CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "SERVICE_TARGET = 1 AND CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)") * dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_SERVICE_RATE") / 100) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
                         intCalcRoundingServiceAmount = 0
                     Else
                         ' Tax share already inside the service charge on items that are both
@@ -112,7 +113,7 @@ Partial Public Class TableIndicator
                 Else
                     ' The prorated share exceeds the target only when the discount exceeds
                     ' SUBTOTAL_AMOUNT. Target and tax are then set to 0 instead of going negative.
-                    If CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
+                    If dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "CTAX_TARGET = 1 AND TO_TARGET = 0 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_CTAX_TARGET_AMOUNT") = 0
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_CTAX_AMOUNT") = 0
                     Else
@@ -131,7 +132,7 @@ Partial Public Class TableIndicator
                 Else
                     ' Same rule as the CTAX block: a discount above the subtotal sets the RTAX
                     ' target and amount to 0.
-                    If CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
+                    If dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT") = 0 OrElse CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) < CInt(CInt(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "(RTAX_TARGET = 1 OR TO_TARGET = 1) AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) * intAmountDiscService / dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_AMOUNT")) Then
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_RTAX_TARGET_AMOUNT") = 0
                         dsExtension.Tables("DataHeader").Rows(0)("SUBTOTAL_RTAX_AMOUNT") = 0
                     Else
@@ -198,8 +199,8 @@ Partial Public Class TableIndicator
                 End Select
             Else
                 ' With no detail rows every SUM below is DBNull. Subtotal, service and taxes
-                ' therefore become 0, DISCOUNT_PERCENT_AMOUNT keeps its earlier value, and
-                ' TOTAL_AMOUNT is 0 minus the stored discounts. The rest mirrors the branch above.
+                ' therefore become 0, DISCOUNT_PERCENT_AMOUNT too, and TOTAL_AMOUNT is 0 minus
+                ' the stored DISCOUNT_AMOUNT. The rest mirrors the branch above.
                 dsExtension.Tables("DataHeader").Rows(0)("GUEST_NUMBER") = 0
                 dsExtension.Tables("DataHeader").Rows(0)("START_TIME") = System.DBNull.Value
 
@@ -214,11 +215,13 @@ Partial Public Class TableIndicator
                 Dim intCalcRoundingServiceAmount As Integer
                 Dim intCalcCtaxAmount As Integer
                 Dim intCalcRoundingCtaxAmount As Integer
-                Dim intAmountDiscService As Integer
+                Dim intAmountDiscService As Long
 
                 If Not IsDBNull(dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")) Then
                     intAmountDisc = dsExtension.Tables("DataDetails").Compute("SUM(AMOUNT)", "DISCOUNT_TARGET = 1 AND (ACTIVATION_FLG = 0 OR ACTIVATION_FLG = 1)")
                     dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = CInt(dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT") * intAmountDisc / 100)
+                Else
+                    dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") = 0
                 End If
 
                 intAmountDiscService = dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_PERCENT_AMOUNT") + dsExtension.Tables("DataHeader").Rows(0)("DISCOUNT_AMOUNT")
