@@ -20,6 +20,7 @@ Public Class TableSelectList
     Dim aspectRatio As String
     Dim aspectWidthFirst, aspectHeightFirst As Single 'float = single
     Dim isIgnoreEvent As Boolean = False
+    Dim scaledFonts As New System.Collections.Generic.HashSet(Of System.Drawing.Font)
 #End Region
 
     'モニター解像度を取得する
@@ -41,8 +42,8 @@ Public Class TableSelectList
                 aspectRatio = "4 : 3"
             Case 0.8F  'アスペクト比が5:4の場合
                 aspectRatio = "5 : 4"
-            Case 0.5625F 'アスペクト比が10:9の場合
-                aspectRatio = "10 : 9"
+            Case 0.5625F 'アスペクト比が16:9の場合
+                aspectRatio = "16 : 9"
             Case 0.625F 'アスペクト比が16:10の場合
                 aspectRatio = "16 : 10"
             Case Else
@@ -120,6 +121,13 @@ Public Class TableSelectList
             subDataGridViewTableList(DataGridView1, GlobalInformation.ds.Tables("TableSelectList"))
 
         Catch ex As Exception
+            With New MessageFormBox
+                .MessageText = ex.Message
+                .MessageMode = 0
+                .ShowDialog()
+                .Close()
+                .Dispose()
+            End With
         End Try
 
     End Sub
@@ -179,13 +187,17 @@ Public Class TableSelectList
 
                 ' Fonts follow only the height ratio. Width changes move and size controls but
                 ' leave text size alone.
+                Dim oldFont As System.Drawing.Font = ctrl.Font
                 Dim scaled As Single = ctrl.Font.Size * formScale.Height
                 ctrl.Font = New System.Drawing.Font(ctrl.Font.FontFamily, scaled, ctrl.Font.Style, ctrl.Font.Unit)
+                scaledFonts.Add(ctrl.Font)
+                If scaledFonts.Remove(oldFont) Then oldFont.Dispose()
                 ctrl.Scale(formScale)
             Next
             originalSize = Me.ClientSize
         End If
 
+        Me.ResumeLayout()
     End Sub
 
     Private Sub TemplateForm_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
@@ -274,6 +286,7 @@ Public Class TableSelectList
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+        Dim isMarked As Boolean = False
         Try
             For LoopCount As Integer = 0 To DataGridView1.Rows.Count - 1
                 ' Any row whose BackColor is not empty counts as marked. With several marked rows,
@@ -281,7 +294,7 @@ Public Class TableSelectList
                 If DataGridView1.Rows(LoopCount).DefaultCellStyle.BackColor <> Nothing Then
                     TABLE_NO = GlobalInformation.ds.Tables("TableSelectList").Rows(LoopCount)("CONTROL_ID")
                     TABLE_NAME = GlobalInformation.ds.Tables("TableSelectList").Rows(LoopCount)("CONTROL_LABEL")
-                    Me.DialogResult = System.Windows.Forms.DialogResult.OK
+                    isMarked = True
                 End If
             Next LoopCount
 
@@ -293,11 +306,12 @@ Public Class TableSelectList
                 .Close()
                 .Dispose()
             End With
+            isMarked = False
         End Try
 
-        ' The dialog closes with OK even when no row is marked. In that case TABLE_NO and
-        ' TABLE_NAME keep their earlier values.
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        ' The dialog closes with OK only when a row is marked and read without error. Otherwise
+        ' it stays open.
+        If isMarked Then Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
     End Sub
 
