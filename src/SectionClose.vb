@@ -35,10 +35,10 @@ Public Class SectionClose
         Select Case aspectHeight
             Case 0.75
                 aspectRatio = "4 : 3"
-            Case 0.8
+            Case 0.8F
                 aspectRatio = "5 : 4"
             Case 0.5625
-                aspectRatio = "10 : 9"
+                aspectRatio = "16 : 9"
             Case 0.625
                 aspectRatio = "16 : 10"
             Case Else
@@ -1213,6 +1213,7 @@ Public Class SectionClose
             Next
             originalSize = Me.ClientSize
         End If
+        ResumeLayout()
     End Sub
 
     Private Sub SectionClose_ResizeEnd(sender As Object, e As EventArgs) Handles MyBase.ResizeEnd
