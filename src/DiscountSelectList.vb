@@ -154,6 +154,7 @@ Public Class DiscountSelectList
             '新しいサイズとして保存します
             Me.originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
     Private Sub TemplateForm_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd
 
