@@ -259,6 +259,7 @@ Public Class QrReaderForm
             '元サイズ更新
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     '画面サイズ変更
