@@ -167,6 +167,7 @@ Public Class HostessRewardList
             ' one, not to the design size. Rounding from each step carries into the next.
             originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub HostessRewardList_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
