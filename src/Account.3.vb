@@ -49,6 +49,7 @@ Partial Public Class Account
             ' accumulates in positions, sizes and fonts.
             originalSize = ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub Account_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
