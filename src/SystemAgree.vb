@@ -107,6 +107,7 @@ Public Class SystemAgree
             ' 625 to 750 wide gives 1.2, then 750 to 900 gives 1.2 again.
             Me.originalSize = Me.ClientSize
         End If
+        Me.ResumeLayout()
     End Sub
 
     Private Sub SystemAgree_ResizeEnd(sender As Object, e As EventArgs) Handles Me.ResizeEnd
