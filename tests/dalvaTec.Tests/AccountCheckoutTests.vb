@@ -306,6 +306,8 @@ Public Class AccountCheckoutTests
                    steps.Add(p.LabelPay01.Text & "/" & p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
                    Tender(p, 2, "5000")
                    steps.Add(p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
+                   Tender(p, 2, "9900")
+                   steps.Add(p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
                    Tender(p, 2, "0")
                    steps.Add(p.LabelPay02.Text & "/" & p.LabelBalanceAmt.Text)
                    p.Button1.PerformClick()
@@ -315,7 +317,7 @@ Public Class AccountCheckoutTests
                    steps.Add(p.LabelPay.Text & "/" & p.LabelBalanceAmt.Text & "/" & p.LabelChangeAmt.Text)
                    p.Button1.PerformClick()
                End Sub)
-        Assert.Equal({"//9,900", "5,000/4,900", "/9,900", "None", "/0/100"}, steps)
+        Assert.Equal({"//9,900", "5,000/4,900", "9,900/0", "/9,900", "None", "/0/100"}, steps)
         Assert.Equal("現金|10000|100||0||0|0", Payments())
     End Sub
 

@@ -273,6 +273,7 @@ Public Class AccountOrderTests
                                  "4|延長|山田||4000|1|4000|1" & vbLf & "5|本指名|山田|さくら|3000|1|3000|1" & vbLf & "6|延長|ビジター1||4000|1|4000|1" & vbLf &
                                  "7|延長|山田||5000|0.5|2500|0" & vbLf & "8|本指名|山田|さくら|3000|0.5|1500|0" & vbLf & "9|延長|ビジター1||5000|0.5|2500|0", Lines())
                     Assert.Equal(start.AddMinutes(120), CDate(GlobalInformation.ds.Tables("DataDetails").Rows(6)("START_TIME")))
+                    Assert.Equal("60|60", Lines("DEFAULT_MINUTE").Split(CChar(vbLf))(6) & "|" & Lines("DEFAULT_MINUTE").Split(CChar(vbLf))(7))
                     Assert.Equal("2|30500|3050|33550|3050", Header("GUEST_NUMBER, SUBTOTAL_AMOUNT, SUBTOTAL_SERVICE_AMOUNT, TOTAL_AMOUNT, SUBTOTAL_CTAX_AMOUNT"))
                 End Sub)
     End Sub
@@ -325,10 +326,13 @@ Public Class AccountOrderTests
                             "INSERT INTO DataHeader (CORP_CODE, SECTYPE_CODE, SECTION_CODE, BUSINESS_DAY, TABLE_NO, TABLE_NAME, CHECK_NO, GUEST_NUMBER, TOTAL_AMOUNT, ADJUST_AMOUNT, AUTO_ADJUST_AMOUNT, AUTO_EXTEND_FLG) VALUES (1, 1, 1, 20261214, 9, 'C1', 0, 0, 0, 0, 0, 0);")
         Dim tables As String = ""
         Dim closed As Boolean
+        Dim unmarked As DialogResult
         AtTable(Sub(a)
                     Guests(a, 0, {}, 1)
                     TestDatabase.WhenShown(Of TableSelectList)(Sub(t)
                                                                    tables = String.Join(",", t.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("CONTROL_LABEL").Value))
+                                                                   t.Button1.PerformClick()
+                                                                   unmarked = t.DialogResult
                                                                    ScreenTry.ClickCell(t.DataGridView1, 1)
                                                                    t.Button1.PerformClick()
                                                                End Sub)
@@ -336,6 +340,7 @@ Public Class AccountOrderTests
                     closed = (a.DialogResult = DialogResult.OK)
                 End Sub)
         Assert.Equal("A1,B1", tables)
+        Assert.Equal(DialogResult.None, unmarked)
         Assert.True(closed)
         Assert.Equal("8|B1|1|5500" & vbLf & "9|C1|0|0", TestDatabase.Sqlite("SELECT TABLE_NO, TABLE_NAME, GUEST_NUMBER, TOTAL_AMOUNT FROM DataHeader ORDER BY TABLE_NO;"))
         Assert.Equal("8|1|Aセット", TestDatabase.Sqlite("SELECT TABLE_NO, LINE_NO, MULTI_NAME FROM DataDetails;"))
@@ -369,6 +374,18 @@ Public Class AccountOrderTests
                     TestDatabase.WhenShown(Of DiscountSelectList)(Sub(d) d.Button2.PerformClick())
                     a.Button107.PerformClick()
                     Assert.Equal("0|0|0|0|0|7700", Header("DISCOUNT_PERCENT_CODE, DISCOUNT_PERCENT, DISCOUNT_PERCENT_AMOUNT, DISCOUNT_AMOUNT_CODE, DISCOUNT_AMOUNT, TOTAL_AMOUNT"))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DiscountOnALargeCheckStillRecomputesTheTotals()
+        Store()
+        TestDatabase.Sqlite("UPDATE MasterItem SET PRICE = 300000 WHERE ITEM_CODE = 20;")
+        AtTable(Sub(a)
+                    Guests(a, 0, {}, 1)
+                    Order(a, 1, 1)
+                    Discount(a, 1, 10000)
+                    Assert.Equal("305000|10000|295000|29500|324500", Header("SUBTOTAL_AMOUNT, DISCOUNT_AMOUNT, SUBTOTAL_SERVICE_TARGET_AMOUNT, SUBTOTAL_SERVICE_AMOUNT, TOTAL_AMOUNT"))
                 End Sub)
     End Sub
 
