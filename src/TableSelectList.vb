@@ -20,7 +20,6 @@ Public Class TableSelectList
     Dim aspectRatio As String
     Dim aspectWidthFirst, aspectHeightFirst As Single 'float = single
     Dim isIgnoreEvent As Boolean = False
-    Dim scaledFonts As New System.Collections.Generic.HashSet(Of System.Drawing.Font)
 #End Region
 
     'モニター解像度を取得する
@@ -190,8 +189,7 @@ Public Class TableSelectList
                 Dim oldFont As System.Drawing.Font = ctrl.Font
                 Dim scaled As Single = ctrl.Font.Size * formScale.Height
                 ctrl.Font = New System.Drawing.Font(ctrl.Font.FontFamily, scaled, ctrl.Font.Style, ctrl.Font.Unit)
-                scaledFonts.Add(ctrl.Font)
-                If scaledFonts.Remove(oldFont) Then oldFont.Dispose()
+                If oldFont IsNot Me.Font Then oldFont.Dispose()
                 ctrl.Scale(formScale)
             Next
             originalSize = Me.ClientSize
