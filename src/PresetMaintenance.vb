@@ -1,6 +1,6 @@
 ''' <summary>
 ''' プリセットマスタ: the store's single MasterPreset row, saved to the database and to ds; the Menu
-''' rebuilds its captions from it when this screen closes (Menu.6.vb).
+''' rebuilds its captions from it when this screen closes (Menu.MenuButtons.vb).
 ''' </summary>
 Public Class PresetMaintenance
     Inherits MasterMaintenance

@@ -30,7 +30,7 @@
 --     probes for each of them with a SELECT and creates or adds it when the probe fails.
 --   * VersionTable: held by the head office only (always read with ONLINE_MODE 1).
 --   * DataBudgetResults, MasterStaffPayment: head-office tables, read only by
---     ExcelOutput.2.vb Sample1 and Sample2, which nothing calls, and in no sync list.
+--     ExcelOutput.Templates.vb Sample1 and Sample2, which nothing calls, and in no sync list.
 -- =====================================================================================
 
 BEGIN TRANSACTION;
@@ -41,7 +41,7 @@ CREATE TABLE DataUser (
     SECTYPE_CODE     int,
     SECTION_CODE     int,
     HOST_IP          nvarchar(100),            -- NULL / '' / 'localhost' = use the local file
-    USER_EXPIRED     datetime,                 -- CDate() without a null check (Menu.3.vb:31), year 2999 = bought
+    USER_EXPIRED     datetime,                 -- CDate() without a null check (Menu.Load.vb:31), year 2999 = bought
     ACTION_MODE      int,                      -- 10 = shows the master/data download and upload menus
     FNC2             int,                      -- feature switches, compared with 0 without null checks
     FNC3             int,
@@ -67,7 +67,7 @@ CREATE TABLE DataControl (
     SUMMARY_NO       int,
     SUMMARY_FLG      int,
     SUMMARY_TIME     datetime,
-    CHECK_NO         int,        -- drC("CHECK_NO") += 1 (Account.12.vb:26)
+    CHECK_NO         int,        -- drC("CHECK_NO") += 1 (Account.SalesSave.vb:26)
     BUDGET_AMOUNT    int,
     CHANGE_AMOUNT    int,
     OPEN_TIME        datetime,
@@ -92,7 +92,7 @@ CREATE TABLE MasterPreset (
     MESSAGE4             nvarchar(100),
     MESSAGE5             nvarchar(100),
     RECEIPT_PRINTER      nvarchar(200),
-    SERVICE_RATE         int,            -- percent, copied into Integer fields (TableIndicator.4.vb:145)
+    SERVICE_RATE         int,            -- percent, copied into Integer fields (TableIndicator.Drag.vb:145)
     CTAX_RATE            int,            -- percent (float also works)
     RTAX_RATE            int,            -- percent (float also works)
     ACCOUNT_MODE         int,            -- 1 = B-room, 2 = free checkout, other = keyboard
@@ -104,8 +104,8 @@ CREATE TABLE MasterPreset (
 );
 
 -- The open check for one table on one business day. Its column set must stay IDENTICAL to
--- DataSalesHeader: rows are copied by column name in both directions (Account.12.vb:93 and
--- Account.10.vb:99).
+-- DataSalesHeader: rows are copied by column name in both directions (Account.SalesSave.vb:93 and
+-- Account.CheckVoid.vb:99).
 CREATE TABLE DataHeader (
     CORP_CODE                       int NOT NULL,
     SECTYPE_CODE                    int NOT NULL,
@@ -355,7 +355,7 @@ CREATE TABLE DataReservation (
 );
 
 -- The saved order lines of a reservation. CHECK_NO holds the RESERVATION_NO. The columns are
--- the same as DataDetails, because ds "DataDetails" is inserted here (ReservationEntry.5.vb:231).
+-- the same as DataDetails, because ds "DataDetails" is inserted here (ReservationEntry.Save.vb:231).
 CREATE TABLE DataReservationDetails (
     CORP_CODE          int NOT NULL,
     SECTYPE_CODE       int NOT NULL,
@@ -568,7 +568,7 @@ CREATE TABLE DataCustomerBottle (
     LAST_UPDATE_DAY     int
 );
 
--- Monthly attendance summary. It is built in memory by ModuleGlobalAttendance.3.vb and .6.vb
+-- Monthly attendance summary. It is built in memory by ModuleGlobalAttendance.SalaryCalculation.vb and .RewardCalculation.vb
 -- and synced with the server. Key by analogy with DataStaffSalary (GUESS).
 CREATE TABLE DataAttendance (
     CORP_CODE            int NOT NULL,
@@ -887,7 +887,7 @@ CREATE TABLE MasterStaff (
     EXT_DAY          datetime,        -- leaving date, NULL = active
     E_MAIL           nvarchar(100),
     USAGE_FEE        int,
-    BACK_07          int,             -- used only by ExcelOutput.2.vb:170
+    BACK_07          int,             -- used only by ExcelOutput.Templates.vb:170
     LAST_UPDATE_DAY  int,
     PRIMARY KEY (CORP_CODE, SECTYPE_CODE, SECTION_CODE, STAFF_CODE)
 );
@@ -987,7 +987,7 @@ VALUES
 
 -- Walk-in template: unnamed guests are named CUSTOMER_NAME plus a number ("ビジター1", ...)
 -- and the floor list looks for "ビジター" (ModuleGlobalAccount.vb CustomerAdd,
--- TableIndicator.6.vb). CustomerSelectList registers no walk-ins without this row.
+-- TableIndicator.List.vb). CustomerSelectList registers no walk-ins without this row.
 INSERT INTO MasterCustomer
     (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CUSTOMER_CODE, CUSTOMER_NAME, SUBSCRIPTION_CODE,
      ZIP, ADDRESS1, ADDRESS2, ADDRESS3, PHONE_NO1, E_MAIL, MEMO, LAST_UPDATE_DAY)
