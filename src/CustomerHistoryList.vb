@@ -517,21 +517,4 @@ Public Class CustomerHistoryList
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Doubles single quotes and wraps LIKE wildcard and bracket characters in brackets so they match literally.
-    ''' </summary>
-    Private Function fncEscapeLikeText(ByVal value As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In value
-            Select Case c
-                Case "'"c
-                    sb.Append("''")
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
 End Class

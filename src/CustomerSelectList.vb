@@ -1149,27 +1149,4 @@ Public Class CustomerSelectList
 
     End Sub
 
-    ''' <summary>
-    ''' Escapes text for a LIKE pattern in a DataColumn expression. *, %, [ and ] are wrapped in
-    ''' brackets so they match literally. A single quote is doubled because the pattern sits inside
-    ''' single quotes. "50%" becomes "50[%]" and "a'b" becomes "a''b"; Nothing gives "".
-    ''' </summary>
-    Private Function fncEscapeLikeText(ByVal value As String) As String
-        '*******************************************************************************
-        '    処理　: 絞り込み式のLIKE用に文字列をエスケープ
-        '*******************************************************************************
-        If value Is Nothing Then Return ""
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In value
-            Select Case c
-                Case "*"c, "%"c, "["c, "]"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString
-    End Function
 End Class

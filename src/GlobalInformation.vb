@@ -100,6 +100,27 @@ Public Module GlobalInformation
         Return ds.Tables.Contains(TableName)
     End Function
 
+    ''' <summary>
+    ''' Escapes text for a LIKE pattern in a DataColumn expression. *, %, [ and ] are wrapped in
+    ''' brackets so they match literally. A single quote is doubled because the pattern sits inside
+    ''' single quotes. "50%" becomes "50[%]" and "a'b" becomes "a''b"; Nothing gives "".
+    ''' </summary>
+    Public Function fncEscapeLikeText(ByVal value As String) As String
+        If value Is Nothing Then Return ""
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In value
+            Select Case c
+                Case "*"c, "%"c, "["c, "]"c
+                    sb.Append("[").Append(c).Append("]")
+                Case "'"c
+                    sb.Append("''")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString
+    End Function
+
     '　条件に合う行の写しを新しい表で返す（該当なしは Nothing）
     Public Function DataSearchFirst(ByVal dt As DataTable, ByVal Filter As String, Optional ByVal Sort As String = Nothing) As DataTable
         If dt Is Nothing Then Return Nothing

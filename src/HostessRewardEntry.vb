@@ -492,8 +492,8 @@ Public Class HostessRewardEntry
                 ' Single quotes are doubled for the DataTable expression, and the * on both sides
                 ' makes a contains-match. The count is checked first because CopyToDataTable
                 ' throws on an empty set of rows.
-                If GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                    Dim dt_ As DataTable = GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                If GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                    Dim dt_ As DataTable = GlobalInformation.ds.Tables("DataHostessRewardBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                     dt_.TableName = "DataHostessReward"
                     If GlobalInformation.fncDataSetCheck(GlobalInformation.ds, "DataHostessReward") = True Then
                         GlobalInformation.ds.Tables.Remove("DataHostessReward")
@@ -511,21 +511,6 @@ Public Class HostessRewardEntry
 
         End Try
     End Sub
-
-    Private Function EscapeLikeValue(ByVal value As String) As String
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In value
-            Select Case c
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
 
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         Try

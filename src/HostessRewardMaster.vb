@@ -502,10 +502,10 @@ Public Class HostessRewardMaster
 
                 ' The pattern has "*" on both sides, so this is a contains search. For example,
                 ' "ア" matches every name containing ア.
-                If (ds.Tables("MasterHostessRewardBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").Length > 0) Then
+                If (ds.Tables("MasterHostessRewardBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Length > 0) Then
                     '0より大きい
 
-                    tbls = ds.Tables("MasterHostessRewardBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    tbls = ds.Tables("MasterHostessRewardBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                     tbls.TableName = "MasterHostessReward"
 
                     If fncDataSetCheck(ds, "MasterHostessReward") Then
@@ -526,25 +526,6 @@ Public Class HostessRewardMaster
 
         End Try
     End Sub
-    ''' <summary>
-    ''' Wraps filter wildcard and bracket characters in brackets and doubles single quotes, e.g.
-    ''' "a*b" becomes "a[*]b" and "O'N" becomes "O''N".
-    ''' </summary>
-    Private Function EscapeLikeValue(value As String) As String
-        '検索文字列をフィルター式で使えるようにエスケープする
-        Dim sb As New System.Text.StringBuilder
-        For Each ch As Char In value
-            Select Case ch
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(ch).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(ch)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         '時給単価
         Try

@@ -745,27 +745,6 @@ Public Class MasterPosition
     End Sub
 
     ''' <summary>
-    ''' Makes user text usable inside a DataColumn LIKE pattern. The wildcards * and %, and the
-    ''' brackets themselves, are wrapped in brackets so they match literally. A single quote is
-    ''' doubled so it cannot end the string literal. Example: "50%" becomes "50[%]", and "O'k"
-    ''' becomes "O''k".
-    ''' </summary>
-    Private Function EscapeFilterLikeValue(ByVal value As String) As String
-        Dim sb As New StringBuilder()
-        For Each c As Char In value
-            Select Case c
-                Case "*"c, "%"c, "["c, "]"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
-
-    ''' <summary>
     ''' Saves, then reloads the item list. Because txtSearch is cleared first, only the
     ''' unplaced-only branch can apply below.
     ''' </summary>
@@ -824,8 +803,8 @@ Public Class MasterPosition
                 If Button2.BackColor = Color.Green Then
                     ' ITEM_POSITION IS NULL keeps items that have no MasterItemPosition row, as
                     ' produced by the LEFT JOIN.
-                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                         dt.TableName = "MasterItemPositionNotExist"
 
                         If fncDataSetCheck(ds, "MasterItemPositionNotExist") Then
@@ -836,8 +815,8 @@ Public Class MasterPosition
                         ds.Tables("MasterItemPositionNotExist").Clear()
                     End If
                 Else
-                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                         dt.TableName = "MasterItemPositionNotExist"
 
                         If fncDataSetCheck(ds, "MasterItemPositionNotExist") Then
@@ -939,8 +918,8 @@ Public Class MasterPosition
             ds.Tables.Add(dt)
             If txtSearch.Text <> "" Then
                 If Button2.BackColor = Color.Green Then
-                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                         dt.TableName = "MasterItemPositionNotExist"
 
                         If fncDataSetCheck(ds, "MasterItemPositionNotExist") Then
@@ -951,8 +930,8 @@ Public Class MasterPosition
                         ds.Tables("MasterItemPositionNotExist").Clear()
                     End If
                 Else
-                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                         dt.TableName = "MasterItemPositionNotExist"
 
                         If fncDataSetCheck(ds, "MasterItemPositionNotExist") Then
@@ -1036,8 +1015,8 @@ Public Class MasterPosition
             ds.Tables.Add(dt)
             If txtSearch.Text <> "" Then
                 If Button2.BackColor = Color.Green Then
-                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_POSITION IS NULL AND ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                         dt.TableName = "MasterItemPositionNotExist"
 
                         If fncDataSetCheck(ds, "MasterItemPositionNotExist") Then
@@ -1048,8 +1027,8 @@ Public Class MasterPosition
                         ds.Tables("MasterItemPositionNotExist").Clear()
                     End If
                 Else
-                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & EscapeFilterLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                    If ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                        dt = ds.Tables("MasterItemPositionNotExistBase").Select("ITEM_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                         dt.TableName = "MasterItemPositionNotExist"
 
                         If fncDataSetCheck(ds, "MasterItemPositionNotExist") Then

@@ -564,28 +564,6 @@ Public Class StaffSalaryEntry
         End Try
     End Sub
 
-    '------------------------------
-    'LIKE検索用に特殊文字をエスケープする
-    '------------------------------
-    Private Function EscapeLikeValue(ByVal value As String) As String
-        ' This escapes text for a DataTable.Select LIKE pattern. The wildcard and bracket
-        ' characters are wrapped in brackets so they match literally. A quote is doubled because
-        ' the pattern sits inside a quoted literal. For example, "50%" becomes "50[%]" and
-        ' "O'Neil" becomes "O''Neil".
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In value
-            Select Case c
-                Case "["c, "]"c, "*"c, "%"c
-                    sb.Append("[").Append(c).Append("]")
-                Case "'"c
-                    sb.Append("''")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString
-    End Function
-
     Private Sub ButtonSearch_Click(sender As Object, e As EventArgs) Handles ButtonSearch.Click
         Dim intRowAffected As Integer
         Dim intResult As Integer
@@ -624,8 +602,8 @@ Public Class StaffSalaryEntry
                 ' This is a contains-match, with wildcards on both sides. When nothing matches,
                 ' the table is cleared instead of calling CopyToDataTable, which throws on an
                 ' empty set.
-                If ds.Tables("DataStaffSalaryBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").Count > 0 Then
-                    workTable = ds.Tables("DataStaffSalaryBase").Select("STAFF_NAME LIKE '*" & EscapeLikeValue(txtSearch.Text) & "*'").CopyToDataTable
+                If ds.Tables("DataStaffSalaryBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                    workTable = ds.Tables("DataStaffSalaryBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").CopyToDataTable
                     workTable.TableName = "DataStaffSalary"
                     If fncDataSetCheck(ds, "DataStaffSalary") Then
                         ds.Tables.Remove("DataStaffSalary")

@@ -712,27 +712,6 @@ Public Class StaffSalaryMaster
         End Try
     End Sub
 
-    ''' <summary>
-    ''' フィルター式の LIKE 用に値をエスケープ
-    ''' </summary>
-    Private Function EscapeFilterValue(ByVal value As String) As String
-        ' Makes text literal inside a DataTable.Select LIKE pattern. Single quotes are doubled,
-        ' and the wildcards * and % and the brackets are each wrapped in []. E.g. "O'Neil" becomes
-        ' "O''Neil" and "50%" becomes "50[%]".
-        Dim sb As New System.Text.StringBuilder
-        For Each ch As Char In value
-            Select Case ch
-                Case "'"c
-                    sb.Append("''")
-                Case "*"c, "%"c, "["c, "]"c
-                    sb.Append("[").Append(ch).Append("]")
-                Case Else
-                    sb.Append(ch)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
-
     Private Sub ButtonSearch_Click(sender As Object, e As EventArgs) Handles ButtonSearch.Click
         Dim pub As New InterfaceMulti
         Try
@@ -771,8 +750,8 @@ Public Class StaffSalaryMaster
 
                 ' Substring match with the pattern *text* on STAFF_NAME. The count check is needed
                 ' because CopyToDataTable throws on an empty set of rows.
-                If ds.Tables("MasterStaffSalaryBase").Select("STAFF_NAME LIKE '*" & EscapeFilterValue(txtSearch.Text) & "*'").Count > 0 Then
-                    Dim dstmp = ds.Tables("MasterStaffSalaryBase").Select("STAFF_NAME LIKE '*" & EscapeFilterValue(txtSearch.Text) & "*'")
+                If ds.Tables("MasterStaffSalaryBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'").Count > 0 Then
+                    Dim dstmp = ds.Tables("MasterStaffSalaryBase").Select("STAFF_NAME LIKE '*" & fncEscapeLikeText(txtSearch.Text) & "*'")
                     Dim dstmp1 = dstmp.CopyToDataTable
                     dstmp1.TableName = "MasterStaffSalary"
                     If fncDataSetCheck(ds, "MasterStaffSalary") Then
