@@ -39,11 +39,6 @@ Public Class MasterPosition
     ''' resets it to -1.
     ''' </summary>
     Private SelectrdItemRow As Integer = -1
-
-    ''' <summary>
-    ''' True only when PositionUpdate ran every step without stopping early.
-    ''' </summary>
-    Private PositionUpdateSucceeded As Boolean = False
     Private Sub prc_Get_MonitorResolution()
         ' PCのモニターサイズ(幅)の値を取得
         Me.monitorWidth = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
@@ -466,14 +461,13 @@ Public Class MasterPosition
     ''' Saves the layout in a fixed order: the mode 3 pass for categories, then items, then the mode
     ''' 1 pass for categories, then items. Each table is written locally before ServerUp. If a local
     ''' DataBaseUpdate returns False, the remaining steps are skipped, but server writes already
-    ''' made stay in place. ServerUp's result is not checked.
+    ''' made stay in place. ServerUp's result is not checked. Returns True only when every step ran.
     ''' </summary>
-    Private Sub PositionUpdate()
+    Private Function PositionUpdate() As Boolean
 
         Dim clsIF As New InterfaceMulti
         Dim dsUp As New DataSet
         Dim dtUp As DataTable
-        PositionUpdateSucceeded = False
 
         '-------------------------------------------------------------------------------
         '　キーの設定が収まっているデーターセットのExcuteSQLを作成する
@@ -497,7 +491,7 @@ Public Class MasterPosition
             strSQL = strSQL & " AND SECTYPE_CODE = " & ds.Tables("DataUser").Rows(0)("SECTYPE_CODE")
             strSQL = strSQL & " AND SECTION_CODE = " & ds.Tables("DataUser").Rows(0)("SECTION_CODE")
             If clsIF.DataBaseUpdate(strSQL, ds, "MasterCategoryPosition", 3, -1, False, 0) = False Then
-                Exit Sub
+                Return False
             End If
             'サーバー更新
             GlobalInformation.ServerUp(strSQL, ds, "MasterCategoryPosition", 3)
@@ -516,7 +510,7 @@ Public Class MasterPosition
             strSQL = strSQL & " AND SECTYPE_CODE = " & ds.Tables("DataUser").Rows(0)("SECTYPE_CODE")
             strSQL = strSQL & " AND SECTION_CODE = " & ds.Tables("DataUser").Rows(0)("SECTION_CODE")
             If clsIF.DataBaseUpdate(strSQL, ds, "MasterItemPosition", 3, -1, False, 0) = False Then
-                Exit Sub
+                Return False
             End If
             'サーバー更新
             GlobalInformation.ServerUp(strSQL, ds, "MasterItemPosition", 3)
@@ -531,7 +525,7 @@ Public Class MasterPosition
             strSQL = strSQL & " AND SECTYPE_CODE = " & ds.Tables("DataUser").Rows(0)("SECTYPE_CODE")
             strSQL = strSQL & " AND SECTION_CODE = " & ds.Tables("DataUser").Rows(0)("SECTION_CODE")
             If clsIF.DataBaseUpdate(strSQL, ds, "MasterCategoryPosition", 1, -1, False, 0) = False Then
-                Exit Sub
+                Return False
             End If
             'サーバー更新
             GlobalInformation.ServerUp(strSQL, ds, "MasterCategoryPosition", 1)
@@ -546,11 +540,11 @@ Public Class MasterPosition
             strSQL = strSQL & " AND SECTYPE_CODE = " & ds.Tables("DataUser").Rows(0)("SECTYPE_CODE")
             strSQL = strSQL & " AND SECTION_CODE = " & ds.Tables("DataUser").Rows(0)("SECTION_CODE")
             If clsIF.DataBaseUpdate(strSQL, ds, "MasterItemPosition", 1, -1, False, 0) = False Then
-                Exit Sub
+                Return False
             End If
             'サーバー更新
             GlobalInformation.ServerUp(strSQL, ds, "MasterItemPosition", 1)
-            PositionUpdateSucceeded = True
+            Return True
 
         Catch ex As Exception
             Dim msgfrm As New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
@@ -558,7 +552,8 @@ Public Class MasterPosition
             msgfrm.Close()
             msgfrm.Dispose()
         End Try
-    End Sub
+        Return False
+    End Function
 
     Private Sub btnCATEGORY_Click(sender As Object, e As EventArgs) Handles btnCATEGORY.Click
         Try
@@ -751,8 +746,7 @@ Public Class MasterPosition
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
 
-            PositionUpdate()
-            If Not PositionUpdateSucceeded Then
+            If Not PositionUpdate() Then
                 Exit Sub
             End If
             Dim msgfrm As New MessageFormBox With {.MessageText = "登録しました", .MessageMode = 1}
