@@ -481,20 +481,18 @@ Partial Public Class Account
                     ' SUBTOTAL_SERVICE_AMOUNT is non-zero or AUTO_ADJUST_AMOUNT is positive, so a
                     ' positive AUTO_ADJUST_AMOUNT alone still prints one here.
                     If GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT") > 0 Then
-                        If CLng(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Or CLng(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT")) <> 0 Then
-                            s1 = "サービス料"
-                            i1 = fncByteCheck(s1)
-                            i2 = GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT") +
-                             GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT")
-                            s2 = StrConv(i2.ToString("#,0"), VbStrConv.None, 0)
-                            i3 = fncByteCheck(s2)
+                        s1 = "サービス料"
+                        i1 = fncByteCheck(s1)
+                        i2 = GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT") +
+                         GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT")
+                        s2 = StrConv(i2.ToString("#,0"), VbStrConv.None, 0)
+                        i3 = fncByteCheck(s2)
 
-                            intPrintBufferCounter += 1
-                            ReDim Preserve strPrintBuffer(intPrintBufferCounter)
-                            strPrintBuffer(intPrintBufferCounter) = s1 & Space(27 - i1) & Space(11 - i3) & s2
-                            ReDim Preserve intPrintBufferCounterAttr(intPrintBufferCounter)
-                            intPrintBufferCounterAttr(intPrintBufferCounter) = 0
-                        End If
+                        intPrintBufferCounter += 1
+                        ReDim Preserve strPrintBuffer(intPrintBufferCounter)
+                        strPrintBuffer(intPrintBufferCounter) = s1 & Space(27 - i1) & Space(11 - i3) & s2
+                        ReDim Preserve intPrintBufferCounterAttr(intPrintBufferCounter)
+                        intPrintBufferCounterAttr(intPrintBufferCounter) = 0
                     Else
                         If CLng(GlobalInformation.ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Then
                             s1 = "サービス料"

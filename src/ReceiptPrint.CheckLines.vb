@@ -531,22 +531,19 @@ Partial Public Class ReceiptPrint
 
                         ' With no positive ADJUST_AMOUNT, a positive AUTO_ADJUST_AMOUNT still
                         ' prints a service line, even with no service subtotal.
-                        If CLng(ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Or CLng(ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT")) <> 0 Then
-
-                            strItemName = "サービス料"
-                            lngItemNameByte = fncByteCheck(strItemName)
-                            lngAmount = CLng(ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT") + ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT"))
-                            strItemCount = StrConv(lngAmount.ToString("#,0"), VbStrConv.None)
-                            lngItemCountByte = fncByteCheck(strItemCount)
-                            intPrintBufferCounter += 1
-                            ReDim Preserve strPrintBuffer(intPrintBufferCounter)
-                            strPrintBuffer(intPrintBufferCounter) = strItemName & _
-                                                                    Space(27 - lngItemNameByte) & _
-                                                                    Space(11 - lngItemCountByte) & _
-                                                                    strItemCount
-                            ReDim Preserve intPrintBufferCounterAttr(intPrintBufferCounter)
-                            intPrintBufferCounterAttr(intPrintBufferCounter) = 0
-                        End If
+                        strItemName = "サービス料"
+                        lngItemNameByte = fncByteCheck(strItemName)
+                        lngAmount = CLng(ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT") + ds.Tables("DataHeader").Rows(0).Item("AUTO_ADJUST_AMOUNT"))
+                        strItemCount = StrConv(lngAmount.ToString("#,0"), VbStrConv.None)
+                        lngItemCountByte = fncByteCheck(strItemCount)
+                        intPrintBufferCounter += 1
+                        ReDim Preserve strPrintBuffer(intPrintBufferCounter)
+                        strPrintBuffer(intPrintBufferCounter) = strItemName & _
+                                                                Space(27 - lngItemNameByte) & _
+                                                                Space(11 - lngItemCountByte) & _
+                                                                strItemCount
+                        ReDim Preserve intPrintBufferCounterAttr(intPrintBufferCounter)
+                        intPrintBufferCounterAttr(intPrintBufferCounter) = 0
                     Else
 
                         If CLng(ds.Tables("DataHeader").Rows(0).Item("SUBTOTAL_SERVICE_AMOUNT")) <> 0 Then
