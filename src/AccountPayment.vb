@@ -434,82 +434,48 @@ Public Class AccountPayment
                     ' the labels are the only record of the amounts.
                     Dim lpTotalAmt As Integer = 0
 
-                    lpPayCount = 0
                     If LabelPay01.Text <> "" Then
                         lpTotalAmt += CInt(LabelPay01.Text)
-                        lpPayCount += 1
                     End If
                     If LabelPay02.Text <> "" Then
                         lpTotalAmt += CInt(LabelPay02.Text)
-                        lpPayCount += 1
                     End If
                     If LabelPay03.Text <> "" Then
                         lpTotalAmt += CInt(LabelPay03.Text)
-                        lpPayCount += 1
                     End If
                     If LabelPay04.Text <> "" Then
                         lpTotalAmt += CInt(LabelPay04.Text)
-                        lpPayCount += 1
                     End If
                     If LabelPay05.Text <> "" Then
                         lpTotalAmt += CInt(LabelPay05.Text)
-                        lpPayCount += 1
                     End If
                     If LabelPay06.Text <> "" Then
                         lpTotalAmt += CInt(LabelPay06.Text)
-                        lpPayCount += 1
                     End If
 
-                    If lpPayCount < 3 Then
-
-                        If LabelPay01.Text <> "" Then
-                            ' This is the cash amount minus what cash still had to cover, which
-                            ' reduces to total paid minus claim. For example, a claim of 10,000
-                            ' with card 3,000 and cash 8,000 gives 8,000 - (10,000 - 3,000) =
-                            ' 1,000 change. A negative result shows as 0.
-                            If CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text))) > 0 Then
-                                LabelChangeAmt.Text = (CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text)))).ToString("#,0")
-                            Else
-                                LabelChangeAmt.Text = "0"
-                            End If
+                    If LabelPay01.Text <> "" Then
+                        ' This is the cash amount minus what cash still had to cover, which
+                        ' reduces to total paid minus claim. For example, a claim of 10,000
+                        ' with card 3,000 and cash 8,000 gives 8,000 - (10,000 - 3,000) =
+                        ' 1,000 change. A negative result shows as 0.
+                        If CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text))) > 0 Then
+                            LabelChangeAmt.Text = (CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text)))).ToString("#,0")
                         Else
                             LabelChangeAmt.Text = "0"
                         End If
-
-                        LabelTotalPayAmt.Text = lpTotalAmt.ToString("#,0")
-
-                        ' The balance is floored at 0 because cash can overpay. Button1 accepts
-                        ' only a balance of 0, so the floor is what allows a confirmation with
-                        ' change.
-                        If CInt(LabelClaimAmt.Text) - lpTotalAmt > 0 Then
-                            LabelBalanceAmt.Text = (CInt(LabelClaimAmt.Text) - lpTotalAmt).ToString("#,0")
-                        Else
-                            LabelBalanceAmt.Text = "0"
-                        End If
-
                     Else
+                        LabelChangeAmt.Text = "0"
+                    End If
 
-                        ' When three methods are in use, the totals are recalculated the same way,
-                        ' even when they do not yet cover the claim.
+                    LabelTotalPayAmt.Text = lpTotalAmt.ToString("#,0")
 
-                        If LabelPay01.Text <> "" Then
-                            If CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text))) > 0 Then
-                                LabelChangeAmt.Text = (CInt(LabelPay01.Text) - (CInt(LabelClaimAmt.Text) - (lpTotalAmt - CInt(LabelPay01.Text)))).ToString("#,0")
-                            Else
-                                LabelChangeAmt.Text = "0"
-                            End If
-                        Else
-                            LabelChangeAmt.Text = "0"
-                        End If
-
-                        LabelTotalPayAmt.Text = lpTotalAmt.ToString("#,0")
-
-                        If CInt(LabelClaimAmt.Text) - lpTotalAmt > 0 Then
-                            LabelBalanceAmt.Text = (CInt(LabelClaimAmt.Text) - lpTotalAmt).ToString("#,0")
-                        Else
-                            LabelBalanceAmt.Text = "0"
-                        End If
-
+                    ' The balance is floored at 0 because cash can overpay. Button1 accepts
+                    ' only a balance of 0, so the floor is what allows a confirmation with
+                    ' change.
+                    If CInt(LabelClaimAmt.Text) - lpTotalAmt > 0 Then
+                        LabelBalanceAmt.Text = (CInt(LabelClaimAmt.Text) - lpTotalAmt).ToString("#,0")
+                    Else
+                        LabelBalanceAmt.Text = "0"
                     End If
 
                     ' The selection is cleared, so the next confirmation needs a method to be
