@@ -84,6 +84,7 @@ Public Class SectionClose
 
         Catch ex As Exception
 
+
         End Try
     End Sub
 
@@ -666,6 +667,7 @@ Public Class SectionClose
 
         Catch ex As Exception
 
+
         End Try
     End Sub
 #Disable Warning IDE0051 ' 使用されていないプライベート メンバーを削除
@@ -796,6 +798,7 @@ Public Class SectionClose
             End If
 
         Catch ex As Exception
+
 
         End Try
 
@@ -1058,6 +1061,7 @@ Public Class SectionClose
             Return (True)
 
         Catch ex As Exception
+
             Return (False)
 
         End Try
@@ -1125,10 +1129,21 @@ Public Class SectionClose
             ' The overlay boxes clipped to text in Load are shown before the long close runs.
             TextBoxRun.Visible = True
             TextBoxRun2.Visible = True
-            Task.Run(Sub() CloseUpdate()).Wait()
-            Me.DialogResult = Windows.Forms.DialogResult.OK
+            If Task.Run(Function() CloseUpdate()).Result Then
+                Me.DialogResult = Windows.Forms.DialogResult.OK
+            Else
+                TextBoxRun.Visible = False
+                TextBoxRun2.Visible = False
+                Dim oFailForm As New MessageFormBox
+                oFailForm.MessageText = "閉店できませんでした"
+                oFailForm.MessageMode = MESSAGE_LEVEL.OK_ONLY
+                oFailForm.ShowDialog()
+                oFailForm.Close()
+                oFailForm.Dispose()
+            End If
 
         Catch ex As Exception
+
 
         End Try
 
