@@ -155,6 +155,7 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
+
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
@@ -200,6 +201,7 @@ Public Class QrReaderForm
             End If
 
         Catch ex As Exception
+
 
         End Try
 
@@ -309,6 +311,7 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
+
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
@@ -340,6 +343,7 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
+
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
@@ -353,6 +357,7 @@ Public Class QrReaderForm
         Try
 
             'Bitmapを更新
+            If Not IsNothing(QrReader_bmp) Then QrReader_bmp.Dispose()
             QrReader_bmp = New Bitmap(QrReader_frame.Cols, QrReader_frame.Rows, QrReader_frame.Step, Imaging.PixelFormat.Format24bppRgb, QrReader_frame.Data)
             ' This draws straight onto the PictureBox surface. PictureBox1.Image stays Nothing, so
             ' a repaint of the box erases the picture until the next frame arrives.
@@ -386,10 +391,14 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
+
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
             MessageForm.Dispose()
+
+            ' The scan stopped the worker before the text was parsed, so it is started again.
+            If Not BackgroundWorker1.IsBusy Then BackgroundWorker1.RunWorkerAsync()
 
         End Try
 
@@ -401,6 +410,7 @@ Public Class QrReaderForm
         Try
 
             'OpenCVの画像(Mat)をBitmapに変換する Mat(OpenCV) => Bitmap(Dotnet)
+            If Not IsNothing(QrReader_bmp) Then QrReader_bmp.Dispose()
             QrReader_bmp = New Bitmap(QrReader_frame.Cols, QrReader_frame.Rows, QrReader_frame.Step, Imaging.PixelFormat.Format24bppRgb, QrReader_frame.Data)
             Dim result As ZXing.Result = QrReader_reader.Decode(QrReader_bmp)
 
@@ -427,6 +437,7 @@ Public Class QrReaderForm
             End If
 
         Catch ex As Exception
+
 
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
@@ -539,6 +550,7 @@ Public Class QrReaderForm
             BackgroundWorker1.RunWorkerAsync()
 
         Catch ex As Exception
+
 
 
         End Try

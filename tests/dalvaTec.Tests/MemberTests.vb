@@ -8,31 +8,37 @@ Public Class MemberTests
     Private line As Process
 
     '　会員の QR コード（?ci=チャネル&uid=ユーザー、Base64）を映した動画を作る（カメラの代わり）
-    Private Shared Function QrVideo(ByVal userId As String) As String
+    '　foreign があれば、その文字の QR コードを先に映す
+    Private Shared Function QrVideo(ByVal userId As String, Optional ByVal foreign As String = Nothing) As String
         Dim b64 As Func(Of String, String) = Function(s) Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(s))
         Dim writer As New ZXing.BarcodeWriter With {.Format = ZXing.BarcodeFormat.QR_CODE,
             .Options = New ZXing.Common.EncodingOptions With {.Width = 480, .Height = 480}}
-        Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "dalvaTec-qr.png")
-        Using frame As New Bitmap(640, 480), code As Bitmap = writer.Write("https://line.example/?ci=" & b64("C1") & "&uid=" & b64(userId))
-            Using g As Graphics = Graphics.FromImage(frame)
-                g.Clear(Color.White)
-                g.DrawImage(code, 80, 0)
+        Dim video As String = IO.Path.Combine(IO.Path.GetTempPath(), "dalvaTec-qr.avi")
+        Dim output As OpenCvSharp.VideoWriter = Nothing
+        For Each text As String In {foreign, "https://line.example/?ci=" & b64("C1") & "&uid=" & b64(userId)}
+            If text Is Nothing Then Continue For
+            Dim picture As String = IO.Path.Combine(IO.Path.GetTempPath(), "dalvaTec-qr.png")
+            Using frame As New Bitmap(640, 480), code As Bitmap = writer.Write(text)
+                Using g As Graphics = Graphics.FromImage(frame)
+                    g.Clear(Color.White)
+                    g.DrawImage(code, 80, 0)
+                End Using
+                frame.Save(picture, Imaging.ImageFormat.Png)
             End Using
-            frame.Save(picture, Imaging.ImageFormat.Png)
-        End Using
-        Dim video As String = IO.Path.ChangeExtension(picture, ".avi")
-        ' The form grabs frames as fast as the file gives them: enough frames for the first scan.
-        Using image As OpenCvSharp.Mat = OpenCvSharp.Cv2.ImRead(picture),
-              output As New OpenCvSharp.VideoWriter(video, OpenCvSharp.FourCC.MJPG, 30, image.Size())
-            For i As Integer = 1 To 600
-                output.Write(image)
-            Next
-        End Using
+            ' The form grabs frames as fast as the file gives them: enough frames for the first scan.
+            Using image As OpenCvSharp.Mat = OpenCvSharp.Cv2.ImRead(picture)
+                If output Is Nothing Then output = New OpenCvSharp.VideoWriter(video, OpenCvSharp.FourCC.MJPG, 30, image.Size())
+                For i As Integer = 1 To 600
+                    output.Write(image)
+                Next
+            End Using
+        Next
+        output.Dispose()
         Return video
     End Function
 
     <Fact>
-    Public Sub CameraSourceThatDoesNotOpenShowsNoCamera()
+    Public Sub CameraSourceThatDoesNotOpenShowsNoCameraAndAForeignCodeKeepsTheScanGoing()
         TestDatabase.Create()
         TestDatabase.LoadGlobals()
         driver.AnswerMessages()
@@ -41,6 +47,14 @@ Public Class MemberTests
             Assert.Equal(DialogResult.Abort, form.ShowDialog())
         End Using
         Assert.Equal({"カメラが接続されていません"}, messages)
+        '　会員のものでない QR コードはエラーを出して読み取りを続け、次の会員コードで閉じる
+        dalvaTec.My.MySettings.Default("QrCameraSource") = QrVideo("U1", "https://shop.example/menu")
+        Using form As New QrReaderForm, limit As New Timer With {.Interval = 60000, .Enabled = True}
+            AddHandler limit.Tick, Sub() form.Close()
+            Assert.Equal(DialogResult.OK, form.ShowDialog())
+            Assert.Equal("U1", form.LINE_UserID)
+        End Using
+        Assert.Equal(2, messages.Count)
     End Sub
 
     '　本部の会員データ（チャネル C1、会員 2 人）と LINE の代わり（友だち 3 人）を用意し、営業日を今日にする
