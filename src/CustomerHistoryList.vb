@@ -150,9 +150,9 @@ Public Class CustomerHistoryList
 
                 End Try
                 For Each dr As Object In dsCustomerHistory.Tables("MasterCustomerVisitBase").Rows
-                    ' Only the first plan with a matching code is used. Customers whose plan code
-                    ' has no match keep whatever SUBSCRIPTION_NAME already holds.
-                    If dsCustomerHistory.Tables("MasterSubscription").Select("SUBSCRIPTION_CODE = " & dr("SUBSCRIPTION_CODE")).Length > 0 Then
+                    ' Only the first plan with a matching code is used. Customers with no plan code,
+                    ' or one with no match, keep whatever SUBSCRIPTION_NAME already holds.
+                    If Not IsDBNull(dr("SUBSCRIPTION_CODE")) AndAlso dsCustomerHistory.Tables("MasterSubscription").Select("SUBSCRIPTION_CODE = " & dr("SUBSCRIPTION_CODE")).Length > 0 Then
                         Dim dtDr As Data.DataRow() = dsCustomerHistory.Tables("MasterSubscription").Select("SUBSCRIPTION_CODE = " & dr("SUBSCRIPTION_CODE"))
                         dr("SUBSCRIPTION_NAME") = dtDr(0)("SUBSCRIPTION_NAME")
                     End If
@@ -185,6 +185,13 @@ Public Class CustomerHistoryList
 
         Catch ex As Exception
 
+            Dim MsgBox As New MessageFormBox With {
+                .MessageText = ex.Message,
+                .MessageMode = 0
+            }
+            MsgBox.ShowDialog()
+            MsgBox.Close()
+            MsgBox.Dispose()
         End Try
     End Sub
 
@@ -385,8 +392,9 @@ Public Class CustomerHistoryList
             End With
 
         Catch ex As Exception
-            ' Errors while building the grid are shown here. The load and search handlers swallow
-            ' their own errors.
+
+            ' Errors while building the grid are shown here. The search handler swallows its own
+            ' errors.
             Dim MsgBox As New MessageFormBox With {
                 .MessageText = ex.Message,
                 .MessageMode = 0
@@ -424,6 +432,7 @@ Public Class CustomerHistoryList
             End Select
 
         Catch ex As Exception
+
             Dim MsgBox As New MessageFormBox With {
                 .MessageText = ex.Message,
                 .MessageMode = 0
@@ -513,6 +522,7 @@ Public Class CustomerHistoryList
             subDataGridViewCustomerList(DataGridView2, dsCustomerHistory.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
+
 
         End Try
     End Sub
