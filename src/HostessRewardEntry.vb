@@ -262,6 +262,7 @@ Public Class HostessRewardEntry
             ServerUp(strSQL, ds2, "DataHostessReward", 2)
 
         Catch ex As Exception
+
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -302,6 +303,7 @@ Public Class HostessRewardEntry
             SelectClearDisplay()
 
         Catch ex As Exception
+
 
         End Try
 
@@ -410,6 +412,7 @@ Public Class HostessRewardEntry
 
         Catch ex As Exception
 
+
         End Try
     End Sub
     Private Sub SelectClearDisplay()
@@ -438,6 +441,7 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
+
 
         End Try
 
@@ -542,6 +546,7 @@ Public Class HostessRewardEntry
 
         Catch ex As Exception
 
+
         End Try
     End Sub
 
@@ -569,6 +574,8 @@ Public Class HostessRewardEntry
 
 
         Catch ex As Exception
+
+
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -600,6 +607,12 @@ Public Class HostessRewardEntry
 
         Catch ex As Exception
 
+            Dim MsgFrm As New MessageFormBox
+            MsgFrm.MessageText = ex.Message.ToString
+            MsgFrm.MessageMode = 0
+            MsgFrm.ShowDialog()
+            MsgFrm.Close()
+            MsgFrm.Dispose()
         End Try
     End Sub
 
@@ -629,6 +642,7 @@ Public Class HostessRewardEntry
             End Select
 
         Catch ex As Exception
+
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -688,6 +702,7 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -718,6 +733,7 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -746,6 +762,7 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0

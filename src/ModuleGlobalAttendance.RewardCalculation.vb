@@ -474,10 +474,11 @@ Partial Module ModuleGlobalAttendance
             MsSqlCeDataBase.MsSqlCeDataBaseClose(MsSqlCeConnection, False, ErrNumber)
 
         Catch ex As Exception
-            ' Exceptions are not rethrown, so the caller gets no signal that the totals were not
-            ' saved.
+
+            ' The exception is passed on, so the caller learns that the totals were not saved.
             ErrNumber = 0
             MsSqlCeDataBase.MsSqlCeDataBaseClose(MsSqlCeConnection, False, ErrNumber)
+            Throw
         End Try
     End Sub
 

@@ -971,9 +971,11 @@ Partial Module ModuleGlobalAttendance
 
         Catch ex As Exception
 
-            ' Any exception only closes the connection. Nothing is reported to the caller and no
-            ' commit runs.
+
+            ' Any exception closes the connection without a commit and is passed on to the caller.
             retval = MsSqlCeDataBase.MsSqlCeDataBaseClose(SqlConnection, False, 0)
+
+            Throw
 
         End Try
 

@@ -136,6 +136,7 @@ Public Class StaffSalaryEntry
             ListDisplay()
 
         Catch ex As Exception
+
             ShowErrorMessage(ex.Message)
         End Try
 
@@ -334,6 +335,7 @@ Public Class StaffSalaryEntry
             ServerUp(strSQL, udt_DataSet, "DataStaffSalary", 2)
 
         Catch ex As Exception
+
             ShowErrorMessage(ex.Message)
             Exit Sub
         End Try
@@ -381,6 +383,8 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
+
+
             ShowErrorMessage(ex.Message)
         End Try
 
@@ -485,6 +489,7 @@ Public Class StaffSalaryEntry
             End With
 
         Catch ex As Exception
+
             Dim frmMessage As New MessageFormBox
             frmMessage.MessageText = ex.Message
             frmMessage.MessageMode = 0
@@ -503,6 +508,7 @@ Public Class StaffSalaryEntry
 
         Catch ex As Exception
 
+
         End Try
     End Sub
     Private Sub SelectDataDisplay(ByVal Row As Integer)
@@ -515,6 +521,7 @@ Public Class StaffSalaryEntry
             Label18.Text = CInt(ds.Tables("DataStaffSalary").Rows(Row)("通勤課税")).ToString("#,0")
 
         Catch ex As Exception
+
 
         End Try
 
@@ -619,6 +626,8 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
+
+
 
         End Try
 
@@ -733,6 +742,7 @@ Public Class StaffSalaryEntry
 
         Catch ex As Exception
 
+            ShowErrorMessage(ex.Message)
         End Try
     End Sub
 
@@ -826,6 +836,7 @@ Public Class StaffSalaryEntry
             ListDisplay()
 
         Catch ex As Exception
+
             Dim frmMessage As New MessageFormBox
             frmMessage.MessageText = ex.Message.ToString
             frmMessage.MessageMode = 0
@@ -932,6 +943,8 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
+
+
 
         End Try
     End Sub
