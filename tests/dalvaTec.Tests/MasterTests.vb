@@ -117,17 +117,19 @@ Public Class MasterTests
         Assert.Contains("生ビール", Names("MasterItemPositionNotExist", "ITEM_NAME"))
 
         TestDatabase.Sqlite("INSERT INTO MasterCategoryPosition (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CATEGORY_PAGE, CATEGORY_POSITION, CATEGORY_NAME) VALUES (1, 1, 1, 1, 1001, 'ドリンク');" &
-                            "INSERT INTO MasterItemPosition (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CATEGORY_PAGE, CATEGORY_POSITION, ITEM_POSITION, ITEM_CODE, ITEM_NAME) VALUES (1, 1, 1, 1, 1001, 1, 1, '生ビール');")
+                            "INSERT INTO MasterItemPosition (CORP_CODE, SECTYPE_CODE, SECTION_CODE, CATEGORY_PAGE, CATEGORY_POSITION, ITEM_POSITION, ITEM_CODE, ITEM_NAME) VALUES (1, 1, 1, 1, 1001, 1, 1, '生ビール');" &
+                            "INSERT INTO DataIndicator VALUES (1, 1, 1, 1, 1, 0, 1, 'A', 100, 100, 100, 100, 0);")
         Dim sold As String() = Nothing
-        Dim account As New Account With {.RESERVATION_NO = 0, .ACT_MODE = 1, .CHECK_NO = 0, .TABLE_NO = 1, .TABLE_NAME = "1", .SERVICE_RATE = 10}
-        TestDatabase.WhenShown(Of Account)(Sub(a)
-                                               DirectCast(a.Panel6.Controls("Button1001"), Button).PerformClick()
-                                               DirectCast(a.Panel4.Controls("Button01"), Button).PerformClick()
-                                               sold = Names("DataDetails", "MULTI_NAME")
-                                               a.Close()
-                                           End Sub)
-        account.ShowDialog()
-        account.Dispose()
+        FloorTests.ShowFloor(0, Sub(f)
+                                    TestDatabase.WhenShown(Of Account)(Sub(a)
+                                                                           DirectCast(a.Panel6.Controls("Button1001"), Button).PerformClick()
+                                                                           DirectCast(a.Panel4.Controls("Button01"), Button).PerformClick()
+                                                                           sold = Names("DataDetails", "MULTI_NAME")
+                                                                           a.Button204.PerformClick()
+                                                                       End Sub)
+                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Down", 5, 5)
+                                    FloorTests.Mouse(f.PanelIndicator.Controls("1"), "Up", 5, 5)
+                                End Sub)
         Assert.Contains("生ビール", sold)
     End Sub
 
