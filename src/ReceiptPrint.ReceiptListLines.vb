@@ -10,8 +10,7 @@ Partial Public Class ReceiptPrint
         ' so new lines follow whatever intPrintBufferCounter already points at. Every figure is
         ' read from row 0 of DataSalesSummary, DataControl and MasterPreset, so each table needs
         ' at least one row. Any exception, such as a missing row, CInt on a DBNull or a negative
-        ' padding width, is caught and dropped. The report then just ends at the line that failed,
-        ' and the lines already added stay in the buffer.
+        ' padding width, is passed on to PrintStart, which shows it and prints nothing.
         Try
             Dim strTitle As String
             Dim lngTitleByte As Long
@@ -1045,6 +1044,8 @@ Partial Public Class ReceiptPrint
             intPrintBufferCounterAttr(intPrintBufferCounter) = 0 '印字属性（０：なし　１：太文字　２：倍角＆太　３：倍角　４：極太
 
         Catch ex As Exception
+
+            Throw
         End Try
     End Sub
 #End Region
