@@ -270,6 +270,7 @@ Public Class CustomerSelectList
             subDataGridViewCustomerBottleList(Me.DataGridView3, GlobalInformation.ds.Tables("DataCustomerBottle"))
 
         Catch ex As Exception
+
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -531,6 +532,7 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
+
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -672,6 +674,7 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
+
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -755,6 +758,7 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
+
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -823,10 +827,15 @@ Public Class CustomerSelectList
 
         Catch ex As Exception
 
+            Dim frm As New MessageFormBox With {.MessageText = ex.Message,
+            .MessageMode = 0}
+            frm.ShowDialog()
+            frm.Close()
+            frm.Dispose()
         End Try
 
         ' OK is returned whatever happened above, including when nothing was registered or an
-        ' exception was caught.
+        ' exception was shown, so the slip is redrawn with the guests that were added.
         Me.DialogResult = DialogResult.OK
     End Sub
 
@@ -837,6 +846,8 @@ Public Class CustomerSelectList
 
 
         Catch ex As Exception
+
+
 
         End Try
     End Sub
@@ -930,6 +941,7 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
+
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -944,6 +956,7 @@ Public Class CustomerSelectList
             Dim RowIndex As Integer = e.RowIndex
 
         Catch ex As Exception
+
 
         End Try
     End Sub
@@ -1016,6 +1029,7 @@ Public Class CustomerSelectList
             subDataGridViewCustomerList(Me.DataGridView2, GlobalInformation.ds.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
+
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -1143,6 +1157,7 @@ Public Class CustomerSelectList
             subDataGridViewItemList(Me.DataGridView1, GlobalInformation.ds.Tables("MasterItemNumber"))
 
         Catch ex As Exception
+
 
         End Try
 

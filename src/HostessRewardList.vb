@@ -107,6 +107,7 @@ Public Class HostessRewardList
 
         Catch ex As Exception
 
+
         End Try
     End Sub
 
@@ -176,7 +177,7 @@ Public Class HostessRewardList
     ''' <summary>
     ''' Loads the stored reward rows for the logged-in user's company, business type and section,
     ''' for the period shown on the date buttons. It rebuilds DataHostessReward with a totals row
-    ''' and rebinds the grid. Errors here are swallowed without a message.
+    ''' and rebinds the grid. Errors here are shown in a message.
     ''' </summary>
     Protected Overridable Sub ListDisplay()
 
@@ -287,6 +288,12 @@ Public Class HostessRewardList
 
         Catch ex As Exception
 
+            Dim MSG As New MessageFormBox
+            MSG.MessageText = ex.Message.ToString()
+            MSG.MessageMode = 0
+            MSG.ShowDialog()
+            MSG.Close()
+            MSG.Dispose()
         End Try
 
     End Sub
@@ -922,6 +929,7 @@ Public Class HostessRewardList
             End With
 
         Catch ex As Exception
+
             Dim MSG As New MessageFormBox
             ' ErrorToString gives the message of the current Err object, which the catch has set.
             MSG.MessageText = ErrorToString()
@@ -951,6 +959,7 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -985,6 +994,7 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -1016,6 +1026,7 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -1041,6 +1052,7 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
+
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -1127,6 +1139,7 @@ Public Class HostessRewardList
             RowIndex = e.RowIndex
 
         Catch ex As Exception
+
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0

@@ -22,7 +22,7 @@ Partial Class Menu
             Dim ReturnValue As Integer
             ' The last two characters of the button name select the action, e.g. "MenuButton07"
             ' gives 7. Every menu button name must end in two digits. Otherwise CInt throws and
-            ' the outer Catch silently ends the click.
+            ' the outer Catch ends the click with the error.
             lwIndex = CInt(Microsoft.VisualBasic.Right(CType(sender, Button).Name, 2))
             ' CategoryButtonNo holds the category whose labels the menu buttons currently show.
             ' The same lwIndex means a different screen in each category.
@@ -321,8 +321,8 @@ Partial Class Menu
                             CategoryButton06.BackColor = Color.FromArgb(2, 8, 138)
                             CategoryButtonNo = 6
                             ' MenuPanel must contain MenuButton01 to MenuButton36. A missing name
-                            ' returns Nothing, and the resulting exception is swallowed by the
-                            ' outer Catch, leaving the panel half-rebuilt.
+                            ' returns Nothing, and the resulting exception ends in the outer
+                            ' Catch, leaving the panel half-rebuilt.
                             For IX = 1 To 36
                                 MenuPanel.Controls("MenuButton" & IX.ToString("00")).Enabled = True
                                 Select Case IX
@@ -656,8 +656,7 @@ Partial Class Menu
                                     ' Wait blocks the UI thread until the download ends, so the
                                     ' menu cannot take input meanwhile. If the download throws,
                                     ' Wait rethrows it as an AggregateException. The outer Catch
-                                    ' then drops it silently, and the lines that hide TextBoxRun
-                                    ' and TextBoxRun2 are skipped.
+                                    ' then hides TextBoxRun and TextBoxRun2 and shows the error.
                                     Task1Returndata.Wait() 'ただし、非同期処理が完了するまで待機してくれないので
                                     TextBoxRun.Visible = False
                                     TextBoxRun2.Visible = False
@@ -897,7 +896,14 @@ Partial Class Menu
                     End Select
             End Select
         Catch ex As Exception
-
+            TextBoxRun.Visible = False
+            TextBoxRun2.Visible = False
+            Dim DialogMessageBox As New MessageFormBox
+            DialogMessageBox.MessageText = ex.Message
+            DialogMessageBox.MessageMode = 0
+            DialogMessageBox.ShowDialog()
+            DialogMessageBox.Close()
+            DialogMessageBox.Dispose()
         End Try
     End Sub
 
