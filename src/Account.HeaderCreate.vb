@@ -467,7 +467,6 @@ Partial Public Class Account
             End If
 
         Catch ex As Exception
-
             Dim ERR_MessageFormBox As New MessageFormBox
             ERR_MessageFormBox.MessageText = ex.Message
             ERR_MessageFormBox.MessageMode = 0 ' // 確認情報 // 1:エラー情報 // 2:警告情報 // 3:スタッフ呼び出し // 4: 確認削除

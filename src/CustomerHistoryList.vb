@@ -184,7 +184,6 @@ Public Class CustomerHistoryList
             subDataGridViewCustomerList(DataGridView2, dsCustomerHistory.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
-
             Dim MsgBox As New MessageFormBox With {
                 .MessageText = ex.Message,
                 .MessageMode = 0
@@ -392,7 +391,6 @@ Public Class CustomerHistoryList
             End With
 
         Catch ex As Exception
-
             ' Errors while building the grid are shown here. The search handler swallows its own
             ' errors.
             Dim MsgBox As New MessageFormBox With {
@@ -432,7 +430,6 @@ Public Class CustomerHistoryList
             End Select
 
         Catch ex As Exception
-
             Dim MsgBox As New MessageFormBox With {
                 .MessageText = ex.Message,
                 .MessageMode = 0
@@ -522,7 +519,6 @@ Public Class CustomerHistoryList
             subDataGridViewCustomerList(DataGridView2, dsCustomerHistory.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
-
 
         End Try
     End Sub

@@ -270,7 +270,6 @@ Public Class CustomerSelectList
             subDataGridViewCustomerBottleList(Me.DataGridView3, GlobalInformation.ds.Tables("DataCustomerBottle"))
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -532,7 +531,6 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -674,7 +672,6 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -758,7 +755,6 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -826,7 +822,6 @@ Public Class CustomerSelectList
             End If
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -846,8 +841,6 @@ Public Class CustomerSelectList
 
 
         Catch ex As Exception
-
-
 
         End Try
     End Sub
@@ -941,7 +934,6 @@ Public Class CustomerSelectList
             End With
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -956,7 +948,6 @@ Public Class CustomerSelectList
             Dim RowIndex As Integer = e.RowIndex
 
         Catch ex As Exception
-
 
         End Try
     End Sub
@@ -1029,7 +1020,6 @@ Public Class CustomerSelectList
             subDataGridViewCustomerList(Me.DataGridView2, GlobalInformation.ds.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
-
             Dim frm As New MessageFormBox With {.MessageText = ex.Message,
             .MessageMode = 0}
             frm.ShowDialog()
@@ -1157,7 +1147,6 @@ Public Class CustomerSelectList
             subDataGridViewItemList(Me.DataGridView1, GlobalInformation.ds.Tables("MasterItemNumber"))
 
         Catch ex As Exception
-
 
         End Try
 

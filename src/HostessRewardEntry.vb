@@ -262,7 +262,6 @@ Public Class HostessRewardEntry
             ServerUp(strSQL, ds2, "DataHostessReward", 2)
 
         Catch ex As Exception
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -303,7 +302,6 @@ Public Class HostessRewardEntry
             SelectClearDisplay()
 
         Catch ex As Exception
-
 
         End Try
 
@@ -412,7 +410,6 @@ Public Class HostessRewardEntry
 
         Catch ex As Exception
 
-
         End Try
     End Sub
     Private Sub SelectClearDisplay()
@@ -441,7 +438,6 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
-
 
         End Try
 
@@ -546,7 +542,6 @@ Public Class HostessRewardEntry
 
         Catch ex As Exception
 
-
         End Try
     End Sub
 
@@ -574,8 +569,6 @@ Public Class HostessRewardEntry
 
 
         Catch ex As Exception
-
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -606,7 +599,6 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -642,7 +634,6 @@ Public Class HostessRewardEntry
             End Select
 
         Catch ex As Exception
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -702,7 +693,6 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -733,7 +723,6 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0
@@ -762,7 +751,6 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MsgFrm As New MessageFormBox
             MsgFrm.MessageText = ex.Message.ToString
             MsgFrm.MessageMode = 0

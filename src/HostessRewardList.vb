@@ -107,7 +107,6 @@ Public Class HostessRewardList
 
         Catch ex As Exception
 
-
         End Try
     End Sub
 
@@ -287,7 +286,6 @@ Public Class HostessRewardList
             End With
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -929,7 +927,6 @@ Public Class HostessRewardList
             End With
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             ' ErrorToString gives the message of the current Err object, which the catch has set.
             MSG.MessageText = ErrorToString()
@@ -959,7 +956,6 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -994,7 +990,6 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -1026,7 +1021,6 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -1052,7 +1046,6 @@ Public Class HostessRewardList
             ListDisplay()
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0
@@ -1139,7 +1132,6 @@ Public Class HostessRewardList
             RowIndex = e.RowIndex
 
         Catch ex As Exception
-
             Dim MSG As New MessageFormBox
             MSG.MessageText = ex.Message.ToString()
             MSG.MessageMode = 0

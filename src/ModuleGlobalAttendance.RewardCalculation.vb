@@ -474,7 +474,6 @@ Partial Module ModuleGlobalAttendance
             MsSqlCeDataBase.MsSqlCeDataBaseClose(MsSqlCeConnection, False, ErrNumber)
 
         Catch ex As Exception
-
             ' The exception is passed on, so the caller learns that the totals were not saved.
             ErrNumber = 0
             MsSqlCeDataBase.MsSqlCeDataBaseClose(MsSqlCeConnection, False, ErrNumber)

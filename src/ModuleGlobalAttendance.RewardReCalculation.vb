@@ -647,7 +647,6 @@ Partial Module ModuleGlobalAttendance
             MsSqlCe.MsSqlCeDataBaseClose(cn, False, 0)
 
         Catch ex As Exception
-
             '-----<データベースの切断>-------------------------------------------------------------------
             MsSqlCe.MsSqlCeDataBaseClose(cn, False, 0)
 

@@ -971,7 +971,6 @@ Partial Module ModuleGlobalAttendance
 
         Catch ex As Exception
 
-
             ' Any exception closes the connection without a commit and is passed on to the caller.
             retval = MsSqlCeDataBase.MsSqlCeDataBaseClose(SqlConnection, False, 0)
 

@@ -155,7 +155,6 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
-
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
@@ -201,7 +200,6 @@ Public Class QrReaderForm
             End If
 
         Catch ex As Exception
-
 
         End Try
 
@@ -311,7 +309,6 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
-
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
@@ -342,7 +339,6 @@ Public Class QrReaderForm
             End While
 
         Catch ex As Exception
-
 
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
@@ -391,7 +387,6 @@ Public Class QrReaderForm
 
         Catch ex As Exception
 
-
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
             MessageForm.Close()
@@ -437,7 +432,6 @@ Public Class QrReaderForm
             End If
 
         Catch ex As Exception
-
 
             Dim MessageForm = New MessageFormBox With {.MessageText = ex.Message, .MessageMode = 0}
             MessageForm.ShowDialog()
@@ -550,7 +544,6 @@ Public Class QrReaderForm
             BackgroundWorker1.RunWorkerAsync()
 
         Catch ex As Exception
-
 
 
         End Try

@@ -1044,7 +1044,6 @@ Partial Public Class ReceiptPrint
             intPrintBufferCounterAttr(intPrintBufferCounter) = 0 '印字属性（０：なし　１：太文字　２：倍角＆太　３：倍角　４：極太
 
         Catch ex As Exception
-
             Throw
         End Try
     End Sub

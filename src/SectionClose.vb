@@ -84,7 +84,6 @@ Public Class SectionClose
 
         Catch ex As Exception
 
-
         End Try
     End Sub
 
@@ -667,7 +666,6 @@ Public Class SectionClose
 
         Catch ex As Exception
 
-
         End Try
     End Sub
 #Disable Warning IDE0051 ' 使用されていないプライベート メンバーを削除
@@ -798,7 +796,6 @@ Public Class SectionClose
             End If
 
         Catch ex As Exception
-
 
         End Try
 
@@ -1061,7 +1058,6 @@ Public Class SectionClose
             Return (True)
 
         Catch ex As Exception
-
             Return (False)
 
         End Try
@@ -1143,7 +1139,6 @@ Public Class SectionClose
             End If
 
         Catch ex As Exception
-
 
         End Try
 

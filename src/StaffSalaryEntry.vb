@@ -136,7 +136,6 @@ Public Class StaffSalaryEntry
             ListDisplay()
 
         Catch ex As Exception
-
             ShowErrorMessage(ex.Message)
         End Try
 
@@ -335,7 +334,6 @@ Public Class StaffSalaryEntry
             ServerUp(strSQL, udt_DataSet, "DataStaffSalary", 2)
 
         Catch ex As Exception
-
             ShowErrorMessage(ex.Message)
             Exit Sub
         End Try
@@ -383,8 +381,6 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
-
-
             ShowErrorMessage(ex.Message)
         End Try
 
@@ -489,7 +485,6 @@ Public Class StaffSalaryEntry
             End With
 
         Catch ex As Exception
-
             Dim frmMessage As New MessageFormBox
             frmMessage.MessageText = ex.Message
             frmMessage.MessageMode = 0
@@ -508,7 +503,6 @@ Public Class StaffSalaryEntry
 
         Catch ex As Exception
 
-
         End Try
     End Sub
     Private Sub SelectDataDisplay(ByVal Row As Integer)
@@ -521,7 +515,6 @@ Public Class StaffSalaryEntry
             Label18.Text = CInt(ds.Tables("DataStaffSalary").Rows(Row)("通勤課税")).ToString("#,0")
 
         Catch ex As Exception
-
 
         End Try
 
@@ -626,8 +619,6 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
-
-
 
         End Try
 
@@ -741,7 +732,6 @@ Public Class StaffSalaryEntry
             ListDisplay()
 
         Catch ex As Exception
-
             ShowErrorMessage(ex.Message)
         End Try
     End Sub
@@ -836,7 +826,6 @@ Public Class StaffSalaryEntry
             ListDisplay()
 
         Catch ex As Exception
-
             Dim frmMessage As New MessageFormBox
             frmMessage.MessageText = ex.Message.ToString
             frmMessage.MessageMode = 0
@@ -943,8 +932,6 @@ Public Class StaffSalaryEntry
 
 
         Catch ex As Exception
-
-
 
         End Try
     End Sub
