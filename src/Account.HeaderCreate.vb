@@ -467,12 +467,7 @@ Partial Public Class Account
             End If
 
         Catch ex As Exception
-            Dim ERR_MessageFormBox As New MessageFormBox
-            ERR_MessageFormBox.MessageText = ex.Message
-            ERR_MessageFormBox.MessageMode = 0 ' // 確認情報 // 1:エラー情報 // 2:警告情報 // 3:スタッフ呼び出し // 4: 確認削除
-            ERR_MessageFormBox.ShowDialog()
-            ERR_MessageFormBox.Close()  '/* フォームクローズ */
-            ERR_MessageFormBox.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
 
     End Sub

@@ -184,13 +184,7 @@ Public Class CustomerHistoryList
             subDataGridViewCustomerList(DataGridView2, dsCustomerHistory.Tables("MasterCustomerVisit"))
 
         Catch ex As Exception
-            Dim MsgBox As New MessageFormBox With {
-                .MessageText = ex.Message,
-                .MessageMode = 0
-            }
-            MsgBox.ShowDialog()
-            MsgBox.Close()
-            MsgBox.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
     End Sub
 

@@ -822,11 +822,7 @@ Public Class CustomerSelectList
             End If
 
         Catch ex As Exception
-            Dim frm As New MessageFormBox With {.MessageText = ex.Message,
-            .MessageMode = 0}
-            frm.ShowDialog()
-            frm.Close()
-            frm.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
 
         ' OK is returned whatever happened above, including when nothing was registered or an

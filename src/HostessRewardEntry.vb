@@ -599,12 +599,7 @@ Public Class HostessRewardEntry
             ListDisplay()
 
         Catch ex As Exception
-            Dim MsgFrm As New MessageFormBox
-            MsgFrm.MessageText = ex.Message.ToString
-            MsgFrm.MessageMode = 0
-            MsgFrm.ShowDialog()
-            MsgFrm.Close()
-            MsgFrm.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
     End Sub
 

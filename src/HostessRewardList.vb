@@ -286,12 +286,7 @@ Public Class HostessRewardList
             End With
 
         Catch ex As Exception
-            Dim MSG As New MessageFormBox
-            MSG.MessageText = ex.Message.ToString()
-            MSG.MessageMode = 0
-            MSG.ShowDialog()
-            MSG.Close()
-            MSG.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
 
     End Sub

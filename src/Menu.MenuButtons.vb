@@ -898,12 +898,7 @@ Partial Class Menu
         Catch ex As Exception
             TextBoxRun.Visible = False
             TextBoxRun2.Visible = False
-            Dim DialogMessageBox As New MessageFormBox
-            DialogMessageBox.MessageText = ex.Message
-            DialogMessageBox.MessageMode = 0
-            DialogMessageBox.ShowDialog()
-            DialogMessageBox.Close()
-            DialogMessageBox.Dispose()
+            ShowMessage(ex.Message, 0)
         End Try
     End Sub
 

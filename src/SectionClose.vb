@@ -1130,12 +1130,7 @@ Public Class SectionClose
             Else
                 TextBoxRun.Visible = False
                 TextBoxRun2.Visible = False
-                Dim oFailForm As New MessageFormBox
-                oFailForm.MessageText = "閉店できませんでした"
-                oFailForm.MessageMode = MESSAGE_LEVEL.OK_ONLY
-                oFailForm.ShowDialog()
-                oFailForm.Close()
-                oFailForm.Dispose()
+                ShowMessage("閉店できませんでした", MESSAGE_LEVEL.OK_ONLY)
             End If
 
         Catch ex As Exception
